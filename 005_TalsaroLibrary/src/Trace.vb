@@ -116,7 +116,7 @@ Public Class Trace
     '''
     ''' <param name="v_ssFileName"></param>
     ''' -----------------------------------------------------------------------------
-    Public Shared Sub Initialize(ByVal v_ssFileName As String)
+    Public Shared Sub Initialize(Optional ByVal v_ssFileName As String = Nothing)
         Dim lssFileName As String
 
         ' Priority v_ssFileName/<App>.config/<App>.config
