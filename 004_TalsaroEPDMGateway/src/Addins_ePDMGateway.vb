@@ -1854,7 +1854,7 @@ Public Class Addins_ePDMGateway
     ''' Reads back the file-and-folder version list that AddVersionToppoData stored at launch under
     ''' "FileAndParentID".
     ''' </summary>
-    Private Function GetVersionToppoData(myPDMStandard As Standard, otaskInstance As IEdmTaskInstance) As List(Of FileAndParentID)
+    Private Function GetVersionToppoData(myPDMStandard As ePDMGatewayStandard2014.Standard, otaskInstance As IEdmTaskInstance) As List(Of FileAndParentID)
         Try
             Dim strFileAndParentID As String = ""
             strFileAndParentID = CStr(otaskInstance.GetValEx("FileAndParentID"))
@@ -1959,7 +1959,7 @@ Public Class Addins_ePDMGateway
     ''' Turns the command rows into file/folder pairs and appends to the list passed in, which is
     ''' also returned.
     ''' </summary>
-    Private Function GetFilesAndParentsForppoData(epdmGatewayStandard As Standard, v_ppoData As Array, Task_ToolsUsed As TaskConfigData.ToolsName, _gliedmFilesAndParents As List(Of FileAndParent)) As List(Of FileAndParent)
+    Private Function GetFilesAndParentsForppoData(epdmGatewayStandard As ePDMGatewayStandard2014.Standard, v_ppoData As Array, Task_ToolsUsed As TaskConfigData.ToolsName, _gliedmFilesAndParents As List(Of FileAndParent)) As List(Of FileAndParent)
         Dim iedmf5File As IEdmFile5
         Dim iedmfParent As IEdmFolder5
         Dim inFileID As Integer
@@ -2522,7 +2522,7 @@ Public Class Addins_ePDMGateway
 	''' Shows the configuration dialog filled from the task settings. OK writes the choice back into
 	''' rtcmTaskConfigMng and returns True; cancel returns False and cancels the launch.
 	''' </summary>
-	Private Function LoadfrmAskOptionsConfigExport(lstBomHeads As List(Of FileAndParent), ByRef rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), epdmGatewayStandard As Standard) As Boolean
+	Private Function LoadfrmAskOptionsConfigExport(lstBomHeads As List(Of FileAndParent), ByRef rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), epdmGatewayStandard As ePDMGatewayStandard2014.Standard) As Boolean
         'liste des configurations
         Dim lsmConfigurations As List(Of String) = New List(Of String)
         ' Collects each configuration name once across all BOM heads, in first-seen order.
@@ -2698,7 +2698,7 @@ Public Class Addins_ePDMGateway
     ''' List tool on the client: records the current local version of each selected file, so the
     ''' host queues that version and not a later one.
     ''' </summary>
-    Private Function AddVersionToppoData(v_ppoData As Array, mpoVault As EdmVault5, otaskInstance As IEdmTaskInstance, language As Integer, myPDMStandardDocPublication As Standard) As Boolean
+    Private Function AddVersionToppoData(v_ppoData As Array, mpoVault As EdmVault5, otaskInstance As IEdmTaskInstance, language As Integer, myPDMStandardDocPublication As ePDMGatewayStandard2014.Standard) As Boolean
         Try
 
             Dim _gliedmFiles4Version As List(Of FileAndParentID) = New List(Of FileAndParentID)()

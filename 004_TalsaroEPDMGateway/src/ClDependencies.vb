@@ -4,7 +4,7 @@ Imports Talsaro.EPDM.Gateway.ePDMGatewayStandard2014.StandardShared
 Imports System.Collections.Generic
 Imports EPDM.Interop.epdm
 Imports System.IO
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 
 ''' <summary>
 ''' Builds the checkable dependency tree for the rebuild dialog and collects the files left checked.

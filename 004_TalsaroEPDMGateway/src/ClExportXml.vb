@@ -62,7 +62,7 @@ Friend Class ClExportXml
 
     Private Ovault As IEdmVault11
 
-    Public Sub New(_ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), iedmVault As EPDM.Interop.epdm.IEdmVault11, rssExportDirectory As String, dtDate As Date)
+    Public Sub New(_ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), iedmVault As Global.EPDM.Interop.epdm.IEdmVault11, rssExportDirectory As String, dtDate As Date)
         ePDMGatewayStandard = _ePDMGatewayStandard
         _rtcmTaskConfigMng = rtcmTaskConfigMng
         _rssExportDirectory = rssExportDirectory

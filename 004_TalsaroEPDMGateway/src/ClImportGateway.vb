@@ -2,6 +2,7 @@ Imports EPDM.Interop.epdm
 Imports ePDMGatewayStandard2014.Talsaro.Library
 Imports Talsaro.EPDM.Library
 Imports ePDMGatewayStandard2014.Talsaro.EPDM.Library
+Imports Talsaro.EPDM.Gateway.ImportFromERP
 Imports System.Data.OleDb
 Imports System.IO
 Imports System.Text.RegularExpressions
@@ -352,7 +353,7 @@ Public Class ClImportGateway
                         ElseIf slTypeImport = "Import_Attributs" Then
 
                             Select Case _rtcmTaskConfigMng.Configuration.TaskImport_TypeModification
-                                Case TaskConfigData.eTypeModification.SQL
+                                Case TaskConfigData.eTypeModificationImport.API
                                     AddErrorLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg038", "", "", "", "", "", ""))
                                     If Not ImportAttributsAPI(glFilesAndParents, blSearchConfigToProcess) Then
                                         blMoveFile = False
@@ -1018,7 +1019,7 @@ searchedcasenext:
 
                 efile.Refresh()
 
-                If _rtcmTaskConfigMng.Configuration.TaskImport_TypeModification = TaskConfigData.eTypeModification.SQL Then
+                If _rtcmTaskConfigMng.Configuration.TaskImport_TypeModification = TaskConfigData.eTypeModificationImport.API Then
                     If Not efile.IsLocked Then
                         Try
                             AddErrorLog("Extraction du document  : " & efile.Name)
@@ -1920,7 +1921,7 @@ searchedcasenext:
 
                     ElseIf icsvImportTable = "Import_Attributs" Then
                         Select Case _rtcmTaskConfigMng.Configuration.TaskImport_TypeModification
-                            Case TaskConfigData.eTypeModification.SQL
+                            Case TaskConfigData.eTypeModificationImport.API
                                 AddErrorLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg038", "", "", "", "", "", ""))
                                 If Not ImportAttributsAPI(gliedmFilesAndParents, blSearchConfigToProcess) Then
                                     blResult = False

@@ -31,7 +31,7 @@ Friend Class GeneratePDF
 
     Public stInfoGateway As String
 
-    Private myPDMStandard As Standard
+    Private myPDMStandard As ePDMGatewayStandard2014.Standard
     Private myPDMSolidWorks As ePDMGatewaySolidworks2014.SolidWorks
 
 #Region "PRINT-Objects (delegate)"
@@ -42,7 +42,7 @@ Friend Class GeneratePDF
 
 #End Region
 
-    Public Sub New(ByVal v_riedmOnCmdVault As IEdmVault11, ByVal v_redmCmd As EdmCmd, ByVal _myPDMStandard As Standard, ByVal _PDFCheckConfig As Boolean)
+    Public Sub New(ByVal v_riedmOnCmdVault As IEdmVault11, ByVal v_redmCmd As EdmCmd, ByVal _myPDMStandard As ePDMGatewayStandard2014.Standard, ByVal _PDFCheckConfig As Boolean)
         Try
             _riedmOnCmdVault = v_riedmOnCmdVault
             _redmCmd = v_redmCmd

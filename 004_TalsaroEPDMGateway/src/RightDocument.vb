@@ -120,7 +120,7 @@ Friend Class RightDocument
     Public Sub LoadData(stNameFolder)
 
         Try
-            myStandard.mcmyCAD.TraductionsForm(Me, Me)
+            myStandard.mcmyCAD.TraductionsForm(Me, Me, Nothing)
 
             ' Combo items and list groups are added in the same order, msg01 then msg02.
             ' addUserInGroup relies on index 0 and 1 meaning the same right in both.

@@ -4,7 +4,7 @@ Imports Talsaro.EPDM
 Friend NotInheritable Class SharedFunction
 
     Shared Function StartExe(_rtcmTaskConfigMng As Gateway.TaskConfigurationManagement(Of Gateway.TaskConfigData), ePDMGatewayStandard As ePDMGatewayStandard2014.Standard,
-                             stPathExport As String, pathFile As String, Filemode As Boolean) As Boolean
+                             stPathExport As String, Optional pathFile As String = "", Optional Filemode As Boolean = False) As Boolean
         Try
             ' A disabled launch, or a mode that does not apply to this call, returns True, so not
             ' launching never counts as a failure.
@@ -184,8 +184,8 @@ Friend NotInheritable Class SharedFunction
     End Function
 
     Shared Sub ExtractBomInformationFromCell(ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, _rtcmTaskConfigMng As Gateway.TaskConfigurationManagement(Of Gateway.TaskConfigData),
-                                             fcFieldConverter As ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2, ByVal v_redmBomCells As EPDM.Interop.epdm.EdmBomCell, ByVal v_rfRefData As Gateway.RefData,
-                                             ByVal v_rfRefLink As EPDM.Interop.epdm.IEdmReference9, ByVal v_aepdmBomComponentItem As ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent, ByVal level As Integer, Optional stPathFile As String = "")
+                                             fcFieldConverter As ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2, ByVal v_redmBomCells As Global.EPDM.Interop.epdm.EdmBomCell, ByVal v_rfRefData As Gateway.RefData,
+                                             ByVal v_rfRefLink As Global.EPDM.Interop.epdm.IEdmReference9, ByVal v_aepdmBomComponentItem As ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent, ByVal level As Integer, Optional stPathFile As String = "")
         Try
 
             Dim stPath As String = ""
@@ -246,7 +246,7 @@ Friend NotInheritable Class SharedFunction
     End Sub
 
     Shared Function GetValueAttributComponent(ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, fcFieldConverter As ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2, ByVal fField As Gateway.TaskConfigData.ExportData,
-                                              ByVal v_redmBomCells As EPDM.Interop.epdm.EdmBomCell, ByVal v_rfRefData As Gateway.RefData, ByVal orefLink As EPDM.Interop.epdm.IEdmReference9, ByVal v_aepdmBomItem As ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent, ByRef oformatVar As String, ByVal level As Integer) As String
+                                              ByVal v_redmBomCells As Global.EPDM.Interop.epdm.EdmBomCell, ByVal v_rfRefData As Gateway.RefData, ByVal orefLink As Global.EPDM.Interop.epdm.IEdmReference9, ByVal v_aepdmBomItem As ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent, ByRef oformatVar As String, ByVal level As Integer) As String
         Try
             Dim stConfig As String
             If Not v_rfRefData Is Nothing Then
@@ -313,7 +313,7 @@ Friend NotInheritable Class SharedFunction
                     Return ""
                 End If
 
-                v_redmBomCells.GetVar(fField.EPDMVarID, EPDM.Interop.epdm.EdmBomColumnType.EdmBomCol_Variable, vValue, vValue1, vValue2, vValue3)
+                v_redmBomCells.GetVar(fField.EPDMVarID, Global.EPDM.Interop.epdm.EdmBomColumnType.EdmBomCol_Variable, vValue, vValue1, vValue2, vValue3)
                 If Not vValue Is Nothing Then
                     stResult = vValue.ToString()
                 Else
@@ -333,8 +333,8 @@ Friend NotInheritable Class SharedFunction
     Shared Sub ExtractBomHeaderInformation(ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, _rtcmTaskConfigMng As Gateway.TaskConfigurationManagement(Of Gateway.TaskConfigData), ByRef v_aepdmBom As ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOM, ByVal v_sbFirstLevel As Boolean, v_sQuantity As String, Optional blMigration As Boolean = False)
         Try
 
-            Dim RiedmCurrentFile As EPDM.Interop.epdm.IEdmFile5 = v_aepdmBom.Epdmfile
-            Dim RiedmCurrentFolder As EPDM.Interop.epdm.IEdmFolder5 = v_aepdmBom.EpdmParentFolder
+            Dim RiedmCurrentFile As Global.EPDM.Interop.epdm.IEdmFile5 = v_aepdmBom.Epdmfile
+            Dim RiedmCurrentFolder As Global.EPDM.Interop.epdm.IEdmFolder5 = v_aepdmBom.EpdmParentFolder
 
             'Ajouter toute les colone du header
             If v_aepdmBom.biBomHeader IsNot Nothing AndAlso v_aepdmBom.biBomHeader.glProperties.Count = 0 Then
@@ -408,7 +408,7 @@ Friend NotInheritable Class SharedFunction
         End Try
     End Sub
 
-    Friend Shared Function GetTypeArticleExtract(ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, _rtcmTaskConfigMng As Gateway.TaskConfigurationManagement(Of Gateway.TaskConfigData), fcFieldConverter As ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2, ByVal riedmCurrentFile As EPDM.Interop.epdm.IEdmFile5) As BOM_TYPE
+    Friend Shared Function GetTypeArticleExtract(ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, _rtcmTaskConfigMng As Gateway.TaskConfigurationManagement(Of Gateway.TaskConfigData), fcFieldConverter As ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2, ByVal riedmCurrentFile As Global.EPDM.Interop.epdm.IEdmFile5) As BOM_TYPE
         Dim varEPDMArticle As Boolean = False
         Try
             If _rtcmTaskConfigMng.Configuration.UseExportFilter = False Then
@@ -613,7 +613,7 @@ Friend NotInheritable Class SharedFunction
         End Try
     End Function
 
-    Public Shared Function RetrieveVaultDataFromRegistry(ByVal _riedmVault As EPDM.Interop.epdm.IEdmVault8) As Dictionary(Of String, String)
+    Public Shared Function RetrieveVaultDataFromRegistry(ByVal _riedmVault As Global.EPDM.Interop.epdm.IEdmVault8) As Dictionary(Of String, String)
         Try
             Dim localVault As String = _riedmVault.Name
 

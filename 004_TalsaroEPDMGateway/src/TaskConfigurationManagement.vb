@@ -395,6 +395,7 @@ Public Class TaskConfigData
     Public Enum eNomenclatureType
         Calculated
         Nammed
+        Wizard = Calculated
     End Enum
 
     <Serializable()>
@@ -409,6 +410,7 @@ Public Class TaskConfigData
     Public Enum eExportTypeCsv
         Generique
         Clipper
+        Generic = Generique
     End Enum
 
     <Serializable()>
@@ -440,18 +442,23 @@ Public Class TaskConfigData
     Public Enum eExportTypeXml
         Format2012
         Format2015
+        Ancien_Format = Format2012
+        XSLTDefinedByAddin = Format2012
     End Enum
 
     <Serializable()>
     Public Enum eExportMode
         XML
         CSV
+        Vault = XML
+        TXT = XML
     End Enum
 
     <Serializable()>
     Public Enum eTypeModificationImport
         API
         SQL
+        AllOrUserCheckedOut = API
     End Enum
 
     <Serializable()>
@@ -465,6 +472,7 @@ Public Class TaskConfigData
         FirstTable
         NammedTable
         AllTable
+        None = -1
     End Enum
 
     <Serializable()>
@@ -480,6 +488,8 @@ Public Class TaskConfigData
         FiltredConfig
         NammedConfig
         AllConfig
+        NammedConfigFilter = FiltredConfig
+        eExportAll = FiltredConfig
     End Enum
 
     <Serializable()>
@@ -515,6 +525,7 @@ Public Class TaskConfigData
         Migration
         ExportDocument
         List
+        Report = Export
     End Enum
 
 #End Region

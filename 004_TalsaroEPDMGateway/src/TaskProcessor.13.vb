@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 Imports System.IO
 Imports ePDMGatewayStandard2014.Talsaro.EPDM.Library
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 
 Imports EPDM.Interop.epdm
 

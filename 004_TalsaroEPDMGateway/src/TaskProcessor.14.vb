@@ -55,12 +55,12 @@ Partial Friend Class TaskProcessor
                         convert = New Library.FieldConverter2(EpdmFile, ParentEpdmFolder, _glBoms.Item(_glBoms.Count - 1).Configuration, Me.SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, dtStartTask, -1, False)
                         ' Every converter built in this method gets the same InternalTaskCounter
                         ' value.
-                        convert.ValueCounterInterne = InternalTaskCounter
+                        convert.ValueCounterInterne = GTW_Global.InternalTaskCounter
                     Else
                         EpdmFile = _glArticles.Item(_glArticles.Count - 1).Epdmfile
                         ParentEpdmFolder = _glArticles.Item(_glArticles.Count - 1).EpdmParentFolder
                         convert = New Library.FieldConverter2(EpdmFile, ParentEpdmFolder, _glArticles.Item(_glArticles.Count - 1).InfoConfiguration, Me.SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, dtStartTask, -1, False)
-                        convert.ValueCounterInterne = InternalTaskCounter
+                        convert.ValueCounterInterne = GTW_Global.InternalTaskCounter
                     End If
                     ' Each pipe-delimited segment such as "|ref|", pipes included, is replaced by
                     ' the result of matchEvaluatorFunction. In "ART_|ref|", only "|ref|" is
@@ -94,7 +94,7 @@ Partial Friend Class TaskProcessor
                         EpdmFile = EpdmArticles.Epdmfile
                         ParentEpdmFolder = EpdmArticles.EpdmParentFolder
                         convert = New Library.FieldConverter2(EpdmFile, ParentEpdmFolder, EpdmArticles.InfoConfiguration, Me.SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, dtStartTask, -1, False)
-                        convert.ValueCounterInterne = InternalTaskCounter
+                        convert.ValueCounterInterne = GTW_Global.InternalTaskCounter
                         stFieldValue += EpdmArticles.ToClipper(convert, stSeparateur)
                         stFieldValue += Environment.NewLine
                     Next
@@ -152,7 +152,7 @@ Partial Friend Class TaskProcessor
                     EpdmFile = EpdmBom.Epdmfile
                     ParentEpdmFolder = EpdmBom.EpdmParentFolder
                     Dim convertBom As New Library.FieldConverter2(EpdmFile, ParentEpdmFolder, EpdmBom.Configuration, Me.SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, dtStartTask, -1, False)
-                    convertBom.ValueCounterInterne = InternalTaskCounter
+                    convertBom.ValueCounterInterne = GTW_Global.InternalTaskCounter
                     stFileName = Regex.Replace(_rtcmTaskConfigMng.Configuration.BomFileName, "[|]{1}([^|]*)[|]{1}", AddressOf convertBom.matchEvaluatorFunction)
                     stFileResult = Path.Combine(stTempExportFolder, Path.GetFileName(stFileName))
                     Dim stFileBOM As String = Tools.AddOnlyKnownExtension(stFileResult, ".csv", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension)
@@ -312,7 +312,7 @@ Partial Friend Class TaskProcessor
     ''' it. Returns the copies created, and returns an empty list when UseXSLT is False.
     ''' </summary>
     Private Function ApplyTransformationXSLT(ByVal oenmType As TaskConfigData.TypeXSLT, ByVal stClassName As String, _
-                   ByRef xmlNode As XmlNode, ByVal stFileDocument As String, ByVal stNameXML As String) As List(Of String)
+                   ByRef xmlNode As XmlNode, Optional ByVal stFileDocument As String = Nothing, Optional ByVal stNameXML As String = "") As List(Of String)
         Try
             Dim stClass As String = ""
             Dim lsXSLT As List(Of TaskConfigData.XSLTInfo)

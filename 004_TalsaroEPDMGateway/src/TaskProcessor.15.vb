@@ -5,7 +5,7 @@ Imports System.Text
 Imports System.Xml.XPath
 Imports System.Security.AccessControl
 Imports System.Collections.Generic
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 Imports Talsaro.EPDM.Gateway.rendWinPDM
 Imports System.Data.OleDb
 Imports System.Threading
@@ -17,7 +17,7 @@ Imports ePDMGatewayStandard2014
 Partial Friend Class TaskProcessor
 
 
-    Public Function ApplyXSLTAndCopyFile(ByVal stTempPathXml As String, ByVal stDestPathXml As String, ByVal otype As TaskConfigData.TypeXSLT, ByVal otypeXSL As TypeXSLT2012) As Boolean
+    Public Function ApplyXSLTAndCopyFile(ByVal stTempPathXml As String, ByVal stDestPathXml As String, ByVal otype As TaskConfigData.TypeXSLT, Optional ByVal otypeXSL As TypeXSLT2012 = TypeXSLT2012.None) As Boolean
         Dim ostNewTmpFile As List(Of String)
 
         ' The destination folder is created through the vault helper before any transform, so the
@@ -26,7 +26,7 @@ Partial Friend Class TaskProcessor
             ePDMGatewayStandard.mcPdm.CheckAndCreateFolder(Path.GetDirectoryName(stDestPathXml), _riedmVault)
         End If
 
-        If _rtcmTaskConfigMng.Configuration.ExportTypeXml = TaskConfigData.ePreExportTypeXml.XSLTDefinedByAddin Then
+        If _rtcmTaskConfigMng.Configuration.ExportTypeXml = TaskConfigData.eExportTypeXml.XSLTDefinedByAddin Then
             ApplyTransformationXSLT2012(stTempPathXml, otypeXSL, Nothing, stTempPathXml)
 
         End If

@@ -152,7 +152,7 @@ Partial Friend Class TaskProcessor
                 ' In AllOrUserCheckedOut mode, an unlocked file is checked out here by the task. A
                 ' file that is already locked is used only if the logged-in user holds the lock.
                 ' In any other mode, only files not checked out are written, and no lock is taken.
-                If _rtcmTaskConfigMng.Configuration.ImportTypeModification = TaskConfigData.eImportTypeModification.AllOrUserCheckedOut Then
+                If _rtcmTaskConfigMng.Configuration.ImportTypeModification = TaskConfigData.eTypeModificationImport.AllOrUserCheckedOut Then
                     If edmFile.IsLocked = False Then
                         Try
                             ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg209", "", "", "", "", "", "") & edmFile.Name, False)

@@ -6,7 +6,7 @@ Imports ePDMGatewayStandard2014.Talsaro.EPDM.Library
 Imports SolidWorks.Interop.swdocumentmgr
 Imports System.Xml
 Imports Microsoft.Win32
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 Imports <xmlns:ns="ePDMGateway.xsd">
 
 

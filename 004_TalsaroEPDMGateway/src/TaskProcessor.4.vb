@@ -3,7 +3,7 @@ Imports ePDMGatewayStandard2014.Talsaro.EPDM.Library
 Imports ePDMGatewayStandard2014
 Imports EPDM.Interop.epdm
 Imports System.IO
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 Imports System.Xml.Serialization
 Imports System.Text.RegularExpressions
 

@@ -4,7 +4,7 @@ Imports System.IO
 
 Imports ePDMGatewayStandard2014.Talsaro.EPDM.Library
 Imports ePDMGatewayStandard2014.Talsaro.EPDM.Xml
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 Imports System.Text.RegularExpressions
 Imports ePDMGatewayRdWpfTitle2014.Talsaro.EPDM.Library
 

@@ -11,7 +11,7 @@ Imports System.Security.AccessControl
 Imports System.Web
 Imports System.Runtime.InteropServices
 Imports ePDMGatewayStandard2014
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 
 
 Friend Partial Class TaskProcessor

@@ -289,7 +289,7 @@ Partial Friend Class TaskProcessor
                     If Me._rtcmTaskConfigMng.Configuration.Clipper_CheckPiece Then
                         sValue = partDoc.FileConverter.getFieldValue(Me._rtcmTaskConfigMng.Configuration.Clipper_VariablePiece, 0)
                         oBomComponent.CheckPieceClipper = True
-                        If Me._rtcmTaskConfigMng.Configuration.Clipper_VariableCondition = EpdmSearchCondition.Equal Then
+                        If Me._rtcmTaskConfigMng.Configuration.Clipper_VariableCondition = TaskConfigData.enconditionVar.Equal Then
                             If sValue.ToLower = Me._rtcmTaskConfigMng.Configuration.Clipper_VariablePieceValue.ToLower Then
                                 iIndexEnfant += 1
                                 bIsPiecePlit = True

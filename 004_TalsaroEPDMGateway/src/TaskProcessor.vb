@@ -3,7 +3,7 @@ Imports EPDM.Interop.epdm
 Imports ePDMGatewayStandard2014.Talsaro
 Imports ePDMGatewayStandard2014.Talsaro.EPDM.Library
 Imports ePDMGatewayStandard2014.Talsaro.Library
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 
 Imports TxtLanguageTitle = ePDMGatewayRdWpfTitle.resources.TxtLanguage
 

@@ -3,7 +3,7 @@ Imports EPDM.Interop.epdm
 Imports ePDMGatewayStandard2014.Standard
 Imports ePDMGatewayStandard2014.Talsaro.Library
 Imports ePDMGatewayStandard2014.Talsaro.EPDM.Library
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 Imports System.Text
 Imports System.Text.RegularExpressions
 Imports System.IO

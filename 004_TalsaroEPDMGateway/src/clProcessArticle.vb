@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Reflection
-Imports Addins_ePDMGateway
+Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 Imports EPDM.Interop.epdm
 
 Partial Friend Class clProcessArticle
@@ -1086,7 +1086,7 @@ Partial Friend Class clProcessArticle
         Dim _fcFieldConverter As ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2 = Nothing
         Dim iconfigNamesResult As String() = Nothing
         Try
-            If _rtcmTaskConfigMng.Configuration.teExportConfigType = TaskConfigData.enExportConfigType.eExportAll Then
+            If _rtcmTaskConfigMng.Configuration.teExportConfigType = TaskConfigData.eExportConfigType.eExportAll Then
                 Dim p_IEdmPos5 As IEdmPos5
                 Dim aoConfig As String
                 If ssFilterVariable <> "" AndAlso ssFilterValue <> "" Then

@@ -4,7 +4,7 @@ Imports System.Data.OleDb
 ''' or any other member. Otherwise those calls hit Nothing and fall into their catch.
 ''' </summary>
 Friend Class ePDMControler
-    Private _SelectedPDMVault As EPDM.Interop.epdm.IEdmVault12
+    Private _SelectedPDMVault As Global.EPDM.Interop.epdm.IEdmVault12
 
     Public Sub New()
     End Sub
@@ -29,13 +29,13 @@ Friend Class ePDMControler
             Dim _ePDMViews() As String
 
             ' Each call replaces the vault object, so Login has to follow the latest view listing.
-            _SelectedPDMVault = New EPDM.Interop.epdm.EdmVault5
+            _SelectedPDMVault = New Global.EPDM.Interop.epdm.EdmVault5
             _SelectedPDMVault.GetVaultViews(SelectedPDMViews, False)
 
             ReDim _ePDMViews(SelectedPDMViews.Length - 1)
             If (SelectedPDMViews IsNot Nothing) Then
                 Dim i As Integer = 0
-                For Each varInfo As EPDM.Interop.epdm.EdmViewInfo In SelectedPDMViews
+                For Each varInfo As Global.EPDM.Interop.epdm.EdmViewInfo In SelectedPDMViews
                     _ePDMViews(i) = varInfo.mbsVaultName
                     i = i + 1
                 Next
@@ -73,9 +73,9 @@ Friend Class ePDMControler
     Public Function FillVarsList() As String()
         Try
 
-            Dim objVariable As EPDM.Interop.epdm.IEdmVariable5 = Nothing
-            Dim objVariableMgr As EPDM.Interop.epdm.IEdmVariableMgr5 = Nothing
-            Dim objVariablePos As EPDM.Interop.epdm.IEdmPos5 = Nothing
+            Dim objVariable As Global.EPDM.Interop.epdm.IEdmVariable5 = Nothing
+            Dim objVariableMgr As Global.EPDM.Interop.epdm.IEdmVariableMgr5 = Nothing
+            Dim objVariablePos As Global.EPDM.Interop.epdm.IEdmPos5 = Nothing
             ' Starts with one slot, and Resize(i) then grows it one name at a time, so n variables
             ' give n names. With no variables the result is a single Nothing entry, not an empty
             ' array.
@@ -97,9 +97,9 @@ Friend Class ePDMControler
     End Function
     Public Function FillWorkFlows() As String()
         Try
-            Dim mgr As EPDM.Interop.epdm.IEdmWorkflowMgr6
-            mgr = CType(_SelectedPDMVault, EPDM.Interop.epdm.IEdmWorkflowMgr6)
-            Dim wfpos As EPDM.Interop.epdm.IEdmPos5 = Nothing
+            Dim mgr As Global.EPDM.Interop.epdm.IEdmWorkflowMgr6
+            mgr = CType(_SelectedPDMVault, Global.EPDM.Interop.epdm.IEdmWorkflowMgr6)
+            Dim wfpos As Global.EPDM.Interop.epdm.IEdmPos5 = Nothing
             Dim _ePDMWorkFlows() As String
             Dim i As Integer = 1
 
@@ -119,9 +119,9 @@ Friend Class ePDMControler
     End Function
     Public Function FillUserList() As String()
         Try
-            Dim mgr As EPDM.Interop.epdm.IEdmUserMgr7
-            mgr = CType(_SelectedPDMVault, EPDM.Interop.epdm.IEdmUserMgr7)
-            Dim lstUserPos As EPDM.Interop.epdm.IEdmPos5 = Nothing
+            Dim mgr As Global.EPDM.Interop.epdm.IEdmUserMgr7
+            mgr = CType(_SelectedPDMVault, Global.EPDM.Interop.epdm.IEdmUserMgr7)
+            Dim lstUserPos As Global.EPDM.Interop.epdm.IEdmPos5 = Nothing
             Dim i As Integer = 1
             ' Same one-slot start: no users yields a single Nothing entry.
             Dim _ePDMUsers(i - 1) As String
@@ -138,16 +138,16 @@ Friend Class ePDMControler
     End Function
     Public Function FillWorkFlowState(ByVal sWorkFlowName As String) As String()
         Try
-            Dim mgr As EPDM.Interop.epdm.IEdmWorkflowMgr6
-            mgr = CType(_SelectedPDMVault, EPDM.Interop.epdm.IEdmWorkflowMgr6)
-            Dim stPos As EPDM.Interop.epdm.IEdmPos5 = Nothing
-            Dim wfpos As EPDM.Interop.epdm.IEdmPos5 = Nothing
+            Dim mgr As Global.EPDM.Interop.epdm.IEdmWorkflowMgr6
+            mgr = CType(_SelectedPDMVault, Global.EPDM.Interop.epdm.IEdmWorkflowMgr6)
+            Dim stPos As Global.EPDM.Interop.epdm.IEdmPos5 = Nothing
+            Dim wfpos As Global.EPDM.Interop.epdm.IEdmPos5 = Nothing
             Dim _ePDMStates() As String
             Dim i As Integer = 1
             wfpos = mgr.GetFirstWorkflowPosition()
             ReDim _ePDMStates(0)
             While Not wfpos.IsNull
-                Dim wf As EPDM.Interop.epdm.IEdmWorkflow6 = mgr.GetNextWorkflow(wfpos)
+                Dim wf As Global.EPDM.Interop.epdm.IEdmWorkflow6 = mgr.GetNextWorkflow(wfpos)
                 ' The match is exact. States from every workflow with this name are appended in
                 ' order. If no workflow matches, the single Nothing entry remains.
                 If sWorkFlowName = wf.Name Then
@@ -171,11 +171,11 @@ Friend Class ePDMControler
             Dim sFileName As String = ""
 
             If (_SelectedPDMVault.IsLoggedIn = True) Then
-                Dim ePdmlist As EPDM.Interop.epdm.EdmStrLst5
+                Dim ePdmlist As Global.EPDM.Interop.epdm.EdmStrLst5
 
                 ePdmlist = _SelectedPDMVault.BrowseForFile(0, 8, sfilter, "", "", "", "")
 
-                Dim pos As EPDM.Interop.epdm.IEdmPos5
+                Dim pos As Global.EPDM.Interop.epdm.IEdmPos5
                 pos = ePdmlist.GetHeadPosition()
 
                 ' Only the last entry of the returned list is kept. The result is "" when not
@@ -191,7 +191,7 @@ Friend Class ePDMControler
     End Function
     Public Function GetFolderFromePDM(sMessage As String) As String
         Try
-            Dim oEPDMFolder As EPDM.Interop.epdm.IEdmFolder5 = Nothing
+            Dim oEPDMFolder As Global.EPDM.Interop.epdm.IEdmFolder5 = Nothing
 
             ' When not logged in, the folder stays Nothing, so LocalPath throws and the catch
             ' returns Nothing.

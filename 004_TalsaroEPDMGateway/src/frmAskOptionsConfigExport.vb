@@ -1,5 +1,5 @@
 Public Class frmAskOptionsConfigExport
-    Dim edmVault As EPDM.Interop.epdm.IEdmVault5
+    Dim edmVault As Global.EPDM.Interop.epdm.IEdmVault5
 
     Private Sub swfbOK_Click(sender As Object, e As EventArgs) Handles swfbOK.Click
         Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -13,10 +13,10 @@ Public Class frmAskOptionsConfigExport
 
     Private Sub frmAskOptionsConfigExport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Dim myEdmVar As EPDM.Interop.epdm.IEdmVariable5
+        Dim myEdmVar As Global.EPDM.Interop.epdm.IEdmVariable5
         ' Uses the vault stored by New, which always runs before Load.
-        Dim mycfg As EPDM.Interop.epdm.IEdmVariableMgr5 = CType(edmVault, EPDM.Interop.epdm.IEdmVariableMgr5)
-        Dim myEdmCfgPos As EPDM.Interop.epdm.IEdmPos5 = mycfg.GetFirstVariablePosition
+        Dim mycfg As Global.EPDM.Interop.epdm.IEdmVariableMgr5 = CType(edmVault, Global.EPDM.Interop.epdm.IEdmVariableMgr5)
+        Dim myEdmCfgPos As Global.EPDM.Interop.epdm.IEdmPos5 = mycfg.GetFirstVariablePosition
 
         ' GetNextVariable advances the position, so the loop stops after the last variable; with
         ' none defined the list stays empty.
@@ -27,7 +27,7 @@ Public Class frmAskOptionsConfigExport
     End Sub
 
 
-    Public Sub New(_edmVault As EPDM.Interop.epdm.IEdmVault5)
+    Public Sub New(_edmVault As Global.EPDM.Interop.epdm.IEdmVault5)
 
         ' Cet appel est requis par le concepteur.
         InitializeComponent()

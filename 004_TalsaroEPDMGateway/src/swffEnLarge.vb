@@ -1,6 +1,6 @@
 Public Class swffEnLarge
 
-    Dim EdmVault As EPDM.Interop.epdm.IEdmVault5
+    Dim EdmVault As Global.EPDM.Interop.epdm.IEdmVault5
     Dim myPDMStandard As ePDMGatewayStandard2014.Standard
     Dim Value As String
     Public Sub New()
@@ -16,7 +16,7 @@ Public Class swffEnLarge
     ''' Load passes these values to the field selector; the parameterless constructor leaves them
     ''' Nothing.
     ''' </summary>
-    Public Sub New(ByVal _EdmVault As EPDM.Interop.epdm.IEdmVault5, ByVal _myPDMStandard As ePDMGatewayStandard2014.Standard, ByVal _Value As String)
+    Public Sub New(ByVal _EdmVault As Global.EPDM.Interop.epdm.IEdmVault5, ByVal _myPDMStandard As ePDMGatewayStandard2014.Standard, ByVal _Value As String)
 
         ' Cet appel est requis par le concepteur.
         InitializeComponent()

@@ -53,7 +53,7 @@ Public Class ucTaskBOM
             Next
 
             tbxExportedNom.Text = rtcmTaskConfigMng.Configuration.ExportedNomenclature
-            If rtcmTaskConfigMng.Configuration.NomenclatureType = ePDMGatewayStandard2014.TaskConfigData.eNomenclatureType.Calculated Then
+            If rtcmTaskConfigMng.Configuration.NomenclatureType = TaskConfigData.eNomenclatureType.Calculated Then
                 rbCalculatedNom.Checked = True
                 rbNammedNom.Checked = False
                 tbxExportedNom.Enabled = True
@@ -97,11 +97,11 @@ Public Class ucTaskBOM
                 cbEpdmVar.SelectedIndex = rtcmTaskConfigMng.Configuration.ConfigFilter.SelectedIndex
                 txtFiltreValue.Text = rtcmTaskConfigMng.Configuration.ConfigFilter.FilterValue
             End If
-            If rtcmTaskConfigMng.Configuration.teExportConfigType = ePDMGatewayStandard2014.TaskConfigData.eExportConfigType.FiltredConfig Then
+            If rtcmTaskConfigMng.Configuration.teExportConfigType = TaskConfigData.eExportConfigType.FiltredConfig Then
                 rbFiltredConfig.Checked = True
                 rbNammedConfig.Checked = False
                 rbAllConfig.Checked = False
-            ElseIf rtcmTaskConfigMng.Configuration.teExportConfigType = ePDMGatewayStandard2014.TaskConfigData.eExportConfigType.AllConfig Then
+            ElseIf rtcmTaskConfigMng.Configuration.teExportConfigType = TaskConfigData.eExportConfigType.AllConfig Then
                 rbAllConfig.Checked = True
                 rbFiltredConfig.Checked = False
                 rbNammedConfig.Checked = False
@@ -261,7 +261,7 @@ Public Class ucTaskBOM
                         rtcmTaskConfigMng.Configuration.SWBomVariables.AddRange(uExportBOM.ExportedVariables)
                     End If
                     If rbFiltredConfig.Checked Then
-                        rtcmTaskConfigMng.Configuration.teExportConfigType = ePDMGatewayStandard2014.TaskConfigData.eExportConfigType.FiltredConfig
+                        rtcmTaskConfigMng.Configuration.teExportConfigType = TaskConfigData.eExportConfigType.FiltredConfig
                         ' Filtered mode needs a variable selected in cbEpdmVar. Otherwise
                         ' SelectedItem is Nothing, the exception is caught below, and the command
                         ' is cancelled. The index is stored with the name and is positional in the
@@ -269,9 +269,9 @@ Public Class ucTaskBOM
                         Dim configfilter As New TaskConfigData.SWConfigFilter(cbEpdmVar.SelectedItem.ToString, txtFiltreValue.Text, cbEpdmVar.SelectedIndex)
                         rtcmTaskConfigMng.Configuration.ConfigFilter = configfilter
                     ElseIf rbAllConfig.Checked Then
-                        rtcmTaskConfigMng.Configuration.teExportConfigType = ePDMGatewayStandard2014.TaskConfigData.eExportConfigType.AllConfig
+                        rtcmTaskConfigMng.Configuration.teExportConfigType = TaskConfigData.eExportConfigType.AllConfig
                     Else
-                        rtcmTaskConfigMng.Configuration.teExportConfigType = ePDMGatewayStandard2014.TaskConfigData.eExportConfigType.NammedConfig
+                        rtcmTaskConfigMng.Configuration.teExportConfigType = TaskConfigData.eExportConfigType.NammedConfig
                         rtcmTaskConfigMng.Configuration.ExportedConfiguration = tbxExportedConfig.Text
                     End If
 
@@ -312,7 +312,7 @@ Public Class ucTaskBOM
                 swfpbOptions.Tag = "BOMSOLIDWORKS"
                 cbExport3D.Enabled = True
                 bSettingsSW3D.Enabled = True
-                rtcmTaskConfigMng.Configuration.NomenclatureType = ePDMGatewayStandard2014.TaskConfigData.eNomenclatureType.Nammed
+                rtcmTaskConfigMng.Configuration.NomenclatureType = TaskConfigData.eNomenclatureType.Nammed
                 ' Under CadReview the other pages are left as they are. The named radio is
                 ' disabled there anyway.
                 If Not ePDMGStandard.mcmyCAD.TypeLicence = ePDMGatewayStandard2014.clmyCAD.e_TypeLicence.CadReview Then
@@ -350,7 +350,7 @@ Public Class ucTaskBOM
                 bSettingsSW3D.Enabled = False
                 Title1.mcHelpTitle = "BOM"
                 swfpbOptions.Tag = "BOM"
-                rtcmTaskConfigMng.Configuration.NomenclatureType = ePDMGatewayStandard2014.TaskConfigData.eNomenclatureType.Calculated
+                rtcmTaskConfigMng.Configuration.NomenclatureType = TaskConfigData.eNomenclatureType.Calculated
                 tbxExportedNom.Enabled = True
                 swfupOptionsConfig.Enabled = True
                 rbFiltredConfig.Enabled = True

@@ -16,7 +16,7 @@ Public Class ucTaskClassesFolders
     Private ptMouse As Drawing.Point
     Public ucListArticle As ucTaskExportVariable
     Private ucExport As ucTaskTransformationXSLT
-    Private ePDMGStandard As Standard
+    Private ePDMGStandard As ePDMGatewayStandard2014.Standard
     ''' <summary>
     ''' Adds one class from the edit fields to both the ListView and ListofVariables, in the same
     ''' order. Returns False when the variable or value is empty or when an exception is logged.

@@ -26,7 +26,7 @@ Public Class ucTaskExportDocClassesArticle
     Public ucListArticle As ucTaskExportDocVariable
 
     Private blIsCollaboration As Boolean
-    Private ePDMGStandard As Standard
+    Private ePDMGStandard As ePDMGatewayStandard2014.Standard
 #End Region
     ''' <summary>
     ''' Setting this picks the help topic for the title and the options icon, then reloads the
@@ -321,7 +321,7 @@ step03:
 #End Region
 
 #Region "Initialisation de la liste"
-    Public Sub New(ByVal v_riedmVault As IEdmVault11, ByRef r_rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), ByVal _ePDMGStandard As Standard)
+    Public Sub New(ByVal v_riedmVault As IEdmVault11, ByRef r_rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), ByVal _ePDMGStandard As ePDMGatewayStandard2014.Standard)
         MyBase.New()
 
         ' This call is required by the Windows Form Designer.

@@ -11,7 +11,7 @@ Public Class ucTaskExportDocOptions
     Dim _ValidatedFont As Font
     Dim _DefautFont As Font
     Dim oFormPropValue As swffModifyProp
-    Dim ePDMGStandard As Standard
+    Dim ePDMGStandard As ePDMGatewayStandard2014.Standard
     Dim _edmCmd As Global.EPDM.Interop.epdm.EdmCmd
     Dim ucListvar As ucTaskExportDocVariable
     Dim ucClass As ucTaskExportDocClassesArticle
@@ -23,7 +23,7 @@ Public Class ucTaskExportDocOptions
     ''' lock their controls.
     ''' </summary>
     Public Sub New(ByVal v_riedmVault As Global.EPDM.Interop.epdm.IEdmVault11, ByRef r_rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), _
-                   _ePDMGStandard As Standard, _ucListvar As ucTaskExportDocVariable, _ucClass As ucTaskExportDocClassesArticle, _ucOption As ucTaskExportDocOptionsEx)
+                   _ePDMGStandard As ePDMGatewayStandard2014.Standard, _ucListvar As ucTaskExportDocVariable, _ucClass As ucTaskExportDocClassesArticle, _ucOption As ucTaskExportDocOptionsEx)
         ' Cet appel est requis par le concepteur.
         InitializeComponent()
         _riedmVault = v_riedmVault
@@ -541,7 +541,7 @@ Public Class ucTaskExportDocOptions
                 ucClass.EnabledPanel = False
                 ' In VB the second = is a comparison, so the options panel stays enabled only when
                 ' Windows export is not selected.
-                ucOption.EnabledPanel = rbWindows.Checked = False
+                ucOption.EnabledDelete(rbWindows.Checked) = rbWindows.Checked = False
             Case Else
                 upNotif.Visible = True
                 UserPanelFieldSystem.Visible = True
@@ -554,7 +554,7 @@ Public Class ucTaskExportDocOptions
                 ucListvar.Enabled = True
                 ucClass.EnabledPanel = True
 
-                ucOption.EnabledPanel = True
+                ucOption.EnabledDelete(rbWindows.Checked) = True
         End Select
     End Sub
 

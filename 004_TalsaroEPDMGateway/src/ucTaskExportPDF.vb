@@ -19,7 +19,7 @@ Public Class ucTaskExportPDF
     Private _DefautFont As Font
     Private _edmCmd As EdmCmd
     Private _rdmDictionaryManagement As DictionaryManagement
-    Private ePDMGStandard As Standard
+    Private ePDMGStandard As ePDMGatewayStandard2014.Standard
 #End Region
 
 #Region "New"
@@ -39,7 +39,7 @@ Public Class ucTaskExportPDF
     Public Sub New(ByVal v_riedmVault As IEdmVault11,
                       ByRef r_rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData),
                       ByVal v_rdmDictionaryManagement As DictionaryManagement,
-                      ByVal _ePDMGStandard As Standard)
+                      ByVal _ePDMGStandard As ePDMGatewayStandard2014.Standard)
         ' Cet appel est requis par le concepteur.
         InitializeComponent()
 

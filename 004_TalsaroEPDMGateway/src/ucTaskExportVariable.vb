@@ -275,7 +275,7 @@ Partial Public Class ucTaskExportVariable
     ''' Always returns True. If the lookup throws, the entry keeps its previous ID and type and the
     ''' error is not logged.
     ''' </summary>
-    Private Function UpdateVar(ByRef oVar As TaskConfigData.ExportData) As Boolean
+    Private Function UpdateVar(ByVal oVar As TaskConfigData.ExportData) As Boolean
         Dim iVarID As Integer
         Dim Type As String
         Try

@@ -14,7 +14,7 @@ Public Class ucTaskImportOptions
 
     Dim oFormPropValue As swffModifyProp
 
-    Private ePDMGStandard As Standard
+    Private ePDMGStandard As ePDMGatewayStandard2014.Standard
     Private _edmCmd As EdmCmd
     Private oucTaskImportAvanced As ucTaskImportAvanced
     Private oucTaskImportVariable As ucTaskImportVariable
@@ -26,7 +26,7 @@ Public Class ucTaskImportOptions
     ''' <param name="r_rtcmTaskConfigMng"></param>
     ''' <remarks></remarks>
     Public Sub New(ByVal v_riedmVault As IEdmVault11, ByRef r_rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), _
-    ByVal _ePDMGStandard As Standard, _
+    ByVal _ePDMGStandard As ePDMGatewayStandard2014.Standard, _
     ByVal _oucTaskImportAvanced As ucTaskImportAvanced, _
     ByVal _oucTaskImportVariable As ucTaskImportVariable)
 

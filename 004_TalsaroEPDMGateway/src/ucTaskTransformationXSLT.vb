@@ -21,7 +21,7 @@ Public Class ucTaskTransformationXSLT
     Private _ValidatedFont As System.Drawing.Font
     Private _DefautFont As System.Drawing.Font
     Dim oFormPropValue As swffModifyProp
-    Private ePDMGStandard As Standard
+    Private ePDMGStandard As ePDMGatewayStandard2014.Standard
     Public Property isSwExport As Boolean
 #End Region
 
@@ -33,7 +33,7 @@ Public Class ucTaskTransformationXSLT
     ''' </summary>
     Public Sub New(ByVal v_riedmVault As IEdmVault11, _
                    ByRef r_rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), _
-                   ByVal _ePDMGStandard As Standard)
+                   ByVal _ePDMGStandard As ePDMGatewayStandard2014.Standard)
 
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucTaskTransformationXSLT))
 

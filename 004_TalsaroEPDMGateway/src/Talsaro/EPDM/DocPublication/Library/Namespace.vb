@@ -21,6 +21,7 @@ Public Enum TypeXSLT2012
     BOMMulti
     BOMMultiPartOnly
     None
+    ModifiedEpdm = Article
 End Enum
 Friend Enum BOM_TYPE
     eArticle_OUI = 0
@@ -40,4 +41,21 @@ Public Enum enmtypeDoc
     SW2D = 0
     SW3D = 1
     All = 2
+End Enum
+
+''' <summary>
+''' Check-in flags the response import hands to UnlockFile; the sums are the flags the ERP import
+''' passes as numbers (44 keeps the state, 108 also replaces the local copy).
+''' </summary>
+Friend Enum ECheckinOption
+    ECheckin_Default = 0
+    ECheckin_SameState = 44
+    ECheckin_ReplaceLocal = 64
+End Enum
+
+''' <summary>
+''' TaskExportDoc_VdocAction: index of the action chosen on ucTaskExportDocOptions.
+''' </summary>
+Friend Enum enuVdocAction
+    ExportDataSheet = 1
 End Enum
