@@ -809,7 +809,7 @@ Friend Class ClExportXml
 
         Dim ListPathFileImport As List(Of String)
 
-        If _rtcmTaskConfigMng.Configuration.ExportTypeXml = Talsaro.EPDM.Gateway.ExportTypeXML.epdmGtw2012 Then
+        If _rtcmTaskConfigMng.Configuration.ExportTypeXml = TaskConfigData.eExportTypeXml.epdmGtw2012 Then
             ApplyTransformationXSLT2012(stTempPathXml, otypeXSL, Nothing, stTempPathXml)
         End If
 

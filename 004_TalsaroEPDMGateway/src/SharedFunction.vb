@@ -297,7 +297,7 @@ Friend NotInheritable Class SharedFunction
                 ' Each |token| is replaced through the converter's evaluator, and text outside the
                 ' pipes is kept as written. For example, "|Name|-|Rev|" yields both values joined
                 ' by "-".
-                stResult = System.Text.RegularExpressions.Regex.Replace(fField.EPDMVar, "[|]{1}([^|]*)[|]{1}", New System.Text.RegularExpressions.MatchEvaluator(fcFieldConverter.matchEvaluatorFunction))
+                stResult = System.Text.RegularExpressions.Regex.Replace(fField.EPDMVar, "[|]{1}([^|]*)[|]{1}", New System.Text.RegularExpressions.MatchEvaluator(AddressOf fcFieldConverter.matchEvaluatorFunction))
                 oformatVar = "char"
             ElseIf fcFieldConverter IsNot Nothing Then
                 stResult = fcFieldConverter.getFieldValue(fField.EPDMVar, fField.EPDMVarID)
@@ -363,7 +363,7 @@ Friend NotInheritable Class SharedFunction
                             stFormatV = "number"
                         ElseIf oExportData.EPDMVar.Contains("|") Then
                             stFormatV = "char"
-                            stValue = System.Text.RegularExpressions.Regex.Replace(oExportData.EPDMVar, "[|]{1}([^|]*)[|]{1}", New System.Text.RegularExpressions.MatchEvaluator(v_aepdmBom.FileConverter.matchEvaluatorFunction))
+                            stValue = System.Text.RegularExpressions.Regex.Replace(oExportData.EPDMVar, "[|]{1}([^|]*)[|]{1}", New System.Text.RegularExpressions.MatchEvaluator(AddressOf v_aepdmBom.FileConverter.matchEvaluatorFunction))
                         Else
                             stValue = v_aepdmBom.FileConverter.getFieldValue(oExportData.EPDMVar, oExportData.EPDMVarID)
                             stFormatV = oExportData.ePDMVarType
@@ -387,7 +387,7 @@ Friend NotInheritable Class SharedFunction
                             stValue = 0
                             stFormatV = "number"
                         ElseIf oExportData.EPDMVar.Contains("|") Then
-                            stValue = System.Text.RegularExpressions.Regex.Replace(oExportData.EPDMVar, "[|]{1}([^|]*)[|]{1}", New System.Text.RegularExpressions.MatchEvaluator(v_aepdmBom.FileConverter.matchEvaluatorFunction))
+                            stValue = System.Text.RegularExpressions.Regex.Replace(oExportData.EPDMVar, "[|]{1}([^|]*)[|]{1}", New System.Text.RegularExpressions.MatchEvaluator(AddressOf v_aepdmBom.FileConverter.matchEvaluatorFunction))
                         Else
                             stValue = v_aepdmBom.FileConverter.getFieldValue(oExportData.EPDMVar, oExportData.EPDMVarID)
                         End If
@@ -564,7 +564,7 @@ Friend NotInheritable Class SharedFunction
             For Each item In extractInfo
                 Dim stValue As String
                 If (item.EPDMVar.Contains("|")) Then
-                    stValue = System.Text.RegularExpressions.Regex.Replace(item.EPDMVar, "[|]{1}([^|]*)[|]{1}", New System.Text.RegularExpressions.MatchEvaluator(ofolder.ofolderConverter.matchEvaluatorFunction))
+                    stValue = System.Text.RegularExpressions.Regex.Replace(item.EPDMVar, "[|]{1}([^|]*)[|]{1}", New System.Text.RegularExpressions.MatchEvaluator(AddressOf ofolder.ofolderConverter.matchEvaluatorFunction))
                 Else
                     stValue = ofolder.ofolderConverter.getFieldValue(item.EPDMVar, item.EPDMVarID)
                 End If

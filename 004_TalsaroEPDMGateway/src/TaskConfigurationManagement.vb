@@ -396,6 +396,7 @@ Public Class TaskConfigData
         Calculated
         Nammed
         Wizard = Calculated
+        PLAN = Nammed
     End Enum
 
     <Serializable()>
@@ -444,6 +445,8 @@ Public Class TaskConfigData
         Format2015
         Ancien_Format = Format2012
         XSLTDefinedByAddin = Format2012
+        Attributes = Format2012
+        epdmGtw2012 = Format2012
     End Enum
 
     <Serializable()>
@@ -452,6 +455,7 @@ Public Class TaskConfigData
         CSV
         Vault = XML
         TXT = XML
+        Export = XML
     End Enum
 
     <Serializable()>

@@ -125,7 +125,7 @@ Partial Friend Class TaskProcessor
                             xmlContainer.AppendChild(xmlRoot)
                             xmlContainer.AppendChild(xmlRoot2)
                             _alxmlARTICLEXML.SetAttributeValue(xmlRoot, "", "name", "Type")
-                            If _rtcmTaskConfigMng.Configuration.ExportTypeXml = ExportTypeXml.Attributes Then
+                            If _rtcmTaskConfigMng.Configuration.ExportTypeXml = TaskConfigData.eExportTypeXml.Attributes Then
                                 _alxmlARTICLEXML.SetAttributeValue(xmlRoot, "", "value", "Export_BOM_Attributs")
                             Else
                                 _alxmlARTICLEXML.SetAttributeValue(xmlRoot, "", "value", "Export_Articles_2015")
@@ -134,7 +134,7 @@ Partial Friend Class TaskProcessor
                             xmlResult = glfile.ToXML(stArticleId, _rtcmTaskConfigMng.Configuration.ArticleConfigIdent, _alxmlARTICLEXML, Nothing, Nothing, 0)
 
 
-                            If _rtcmTaskConfigMng.Configuration.ExportTypeXml = ExportTypeXml.Attributes Then
+                            If _rtcmTaskConfigMng.Configuration.ExportTypeXml = TaskConfigData.eExportTypeXml.Attributes Then
 
                                 ' In attribute mode the 2012 transform runs once on the whole
                                 ' result. Each child then gets the per-class transform before it
@@ -161,7 +161,7 @@ Partial Friend Class TaskProcessor
 
                         Catch ex As Exception
                             Try
-                                Dim foa As FileAndParent = _gliedmFilesAndParents.Find(Function(p) p.onlyFilename = glfile.Epdmfile.Name)
+                                Dim foa As FileAndParent = _gliedmFilesAndParents.Find(Function(p) p.EpdmFile.Name = glfile.Epdmfile.Name)
                                 If foa IsNot Nothing Then foa.Status = FileAndParent.enmStatus.Err
 
                             Catch
@@ -207,7 +207,7 @@ Partial Friend Class TaskProcessor
                                 ePDMGatewayStandard.myCAD_WriteInLog("ApplyXSLTAndCopyFile erreur -> " & _glFileToExportXML.Item1)
                                 ePDMGatewayStandard.myCAD_WriteInLog(ex.Message)
                                 Try
-                                    Dim foa As FileAndParent = _gliedmFilesAndParents.Find(Function(p) p.onlyFilename = _glFileToExportXML.Item1)
+                                    Dim foa As FileAndParent = _gliedmFilesAndParents.Find(Function(p) p.EpdmFile.Name = _glFileToExportXML.Item2.Epdmfile.Name)
                                     If foa IsNot Nothing Then foa.Status = FileAndParent.enmStatus.Err
 
                                 Catch ex2 As Exception
@@ -292,7 +292,7 @@ Partial Friend Class TaskProcessor
 
                                     ' BOM response files are tracked only in Export mode, unlike
                                     ' article ones.
-                                    If _rtcmTaskConfigMng.Configuration.ExportMode = ExportMode.Export Then
+                                    If _rtcmTaskConfigMng.Configuration.ExportMode = TaskConfigData.eExportMode.Export Then
                                         If _rtcmTaskConfigMng.Configuration.ImportUseReponseFile = True Then
                                             If Path.GetFileName(stFileBom) = Path.GetFileName(stFileBomImport) Then
                                                 stFileBomImport = Path.GetFileName(stFileBom)
@@ -383,7 +383,7 @@ Partial Friend Class TaskProcessor
 
                                 Catch ex As Exception
                                     Try
-                                        Dim foa As FileAndParent = _gliedmFilesAndParents.Find(Function(p) p.onlyFilename = _bomdone.Item1)
+                                        Dim foa As FileAndParent = _gliedmFilesAndParents.Find(Function(p) p.EpdmFile.Name = _bomdone.Item2.Epdmfile.Name)
                                         If foa IsNot Nothing Then foa.Status = FileAndParent.enmStatus.Err
 
                                     Catch ex1 As Exception
@@ -424,7 +424,7 @@ Partial Friend Class TaskProcessor
                                     ePDMGatewayStandard.mcIO.IsCorrectFileName(stFileBomImport)
 
 
-                                    If _rtcmTaskConfigMng.Configuration.ExportMode = ExportMode.Export Then
+                                    If _rtcmTaskConfigMng.Configuration.ExportMode = TaskConfigData.eExportMode.Export Then
                                         If _rtcmTaskConfigMng.Configuration.ImportUseReponseFile = True Then
                                             If Path.GetFileName(stFileBom) = Path.GetFileName(stFileBomImport) Then
                                                 stFileBomImport = Path.GetFileName(stFileBom)

@@ -226,7 +226,7 @@ Partial Friend Class TaskProcessor
                             If ProcessImportFile(oImportFile.stFileImport, stListOfError, sxsltPath) = False Then
                                 Try
                                     'Pace File Status in error => No datacard / No Coulour / Not in the PDM bvwait for next passage
-                                    Dim oFileAndPArent As Addins_ePDMGateway.FileAndParent = _gliedmFilesAndParents.Find(Function(ofileImport As Addins_ePDMGateway.FileAndParent) ofileImport.fileaParent._stFilePath = oImportFile.stFileImport)
+                                    Dim oFileAndPArent As Addins_ePDMGateway.FileAndParent = _gliedmFilesAndParents.Find(Function(ofileImport As Addins_ePDMGateway.FileAndParent) ofileImport.EpdmFile.ID = oImportFile.fileaParent._iedmFile.ID)
                                     If Not oFileAndPArent Is Nothing Then
                                         oFileAndPArent.Status = Addins_ePDMGateway.FileAndParent.enmStatus.Err
                                     End If
@@ -338,7 +338,7 @@ Partial Friend Class TaskProcessor
                             ' ran, so this timeout line appears only for a zero or negative wait.
                             If blnImportFileNotFound Then Me.ePDMGatewayStandard.myCAD_WriteInLog(vbTab & vbTab & "-> TIME OUT  " & DateTime.Now & stImportedFileName, False)
 
-                            Dim oFileAndPArent As Addins_ePDMGateway.FileAndParent = _gliedmFilesAndParents.Find(Function(ofileImport As Addins_ePDMGateway.FileAndParent) ofileImport.fileaParent._iedmFile.ID = oimportFile.fileaParent._iedmFile.ID)
+                            Dim oFileAndPArent As Addins_ePDMGateway.FileAndParent = _gliedmFilesAndParents.Find(Function(ofileImport As Addins_ePDMGateway.FileAndParent) ofileImport.EpdmFile.ID = oimportFile.fileaParent._iedmFile.ID)
                             If Not oFileAndPArent Is Nothing Then
                                 oFileAndPArent.Status = Addins_ePDMGateway.FileAndParent.enmStatus.Err
                             End If

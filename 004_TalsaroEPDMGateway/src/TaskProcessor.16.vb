@@ -392,7 +392,7 @@ Partial Friend Class TaskProcessor
                                 Next
                                 oFileAndParent.Properties = Props
                                 'on cree une liste comparant les .fileid
-                                Dim theNode As ImportFromERP.FileAndParent = Results.Find(Function(mc) mc.fileid = oFileAndParent.fileid)
+                                Dim theNode As ImportFromERP.FileAndParent = Results.Find(Function(mc) mc.EpdmFile.ID = oFileAndParent.EpdmFile.ID)
 
                                 'si le .fileid n'existe pas on rajoute le node dans le tableau des nodes
                                 'si le .fileid existe pas on va parcourir les propriétés du node et les rajouter ou les modifiés dans la liste

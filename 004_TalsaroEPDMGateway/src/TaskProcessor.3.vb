@@ -253,7 +253,7 @@ Partial Friend Class TaskProcessor
 
                                 Dim rvField As TaskConfigData.ExportData
 
-                                rvField = _rtcmTaskConfigMng.Configuration.SWBomVariables.Find(Function(rv) rv.VariableName = stCellText)
+                                rvField = _rtcmTaskConfigMng.Configuration.SWBomVariables.Find(Function(rv) rv.EPDMVar = stCellText)
 
                                 If rvField IsNot Nothing Then
                                     stCellText = rvField.ERPField
@@ -512,7 +512,7 @@ Partial Friend Class TaskProcessor
 
                 Dim rvField As TaskConfigData.ExportData
 
-                rvField = _rtcmTaskConfigMng.Configuration.SWBomVariables.Find(Function(rv) rv.VariableName = stName)
+                rvField = _rtcmTaskConfigMng.Configuration.SWBomVariables.Find(Function(rv) rv.EPDMVar = stName)
 
                 If rvField IsNot Nothing Then
                     stName = rvField.ERPField

@@ -10,6 +10,7 @@ Imports System.IO
 Imports System.Security.AccessControl
 Imports System.Web
 Imports System.Runtime.InteropServices
+Imports Talsaro.EPDM.Gateway.SharedFunction
 Imports ePDMGatewayStandard2014
 Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 
@@ -33,7 +34,7 @@ Friend Partial Class TaskProcessor
                 Dim _aEpdmFile As IEdmFile6 = DirectCast(_gliedmFilesAndParents(cpt).EpdmFile, IEdmFile6)
 
                 'Drawings are skipped when the nomenclature is built from the plan
-                If Not _aEpdmFile.Name.ToLower.EndsWith("slddrw") OrElse _rtcmTaskConfigMng.Configuration.NomenclatureType <> nomenclatureType.PLAN Then
+                If Not _aEpdmFile.Name.ToLower.EndsWith("slddrw") OrElse _rtcmTaskConfigMng.Configuration.NomenclatureType <> TaskConfigData.eNomenclatureType.PLAN Then
 
                     If _aEpdmFile.Name.ToUpper.EndsWith("PRT") Then
                         Dim _aEpdmFolder As IEdmFolder5 = _gliedmFilesAndParents(cpt).ParentFolder

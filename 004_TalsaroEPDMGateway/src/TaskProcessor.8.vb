@@ -4,6 +4,7 @@ Imports Microsoft.Win32
 Imports ePDMGatewayStandard2014
 Imports System.xml
 Imports ePDMGatewayStandard2014.Talsaro.EPDM.Library
+Imports Talsaro.EPDM.Gateway.SharedFunction
 
 Partial Friend Class TaskProcessor
 

@@ -87,6 +87,15 @@ Partial Friend Class clProcessArticle
     Dim stMsg228 As String
 
     Public Delegate Sub ChangeStateForm()
+    ''' <summary>
+    ''' Shows the progress texts on the status form given as oUserControl.
+    ''' </summary>
+    Private Sub ChangeState()
+        Dim frmStatus As frmStatusMigration = CType(oUserControl, frmStatusMigration)
+        frmStatus.swflInfo.Text = stInfo & vbCrLf & stInfo4
+        frmStatus.swflNumberAll.Text = stInfo2
+        frmStatus.swflInfoNumberRefAlready.Text = stInfo3
+    End Sub
 #End Region
 #Region "New"
     ''' <summary>
