@@ -285,7 +285,7 @@ Partial Friend Class TaskProcessor
             End If
             ' Articles are matched by file name alone, so the same file reached through several
             ' BOM entries yields one article.
-            Dim oArticle = (From m In oProcessArticle._glArticles Where m.ArticleName = aepdmBOMComponent._Bom.Epdmfile.Name).FirstOrDefault
+            Dim oArticle = (From m In oProcessArticle._glArticles Where m.Name = aepdmBOMComponent._Bom.Epdmfile.Name).FirstOrDefault
             Dim blAddConfig As Boolean = False
             If oArticle Is Nothing Then
                 oArticle = New Article(_riedmVault, aepdmBOMComponent._Bom.Epdmfile, aepdmBOMComponent._Bom.EpdmParentFolder, _OptionPDF, ePDMGatewayStandard, SQLConnection)
@@ -327,7 +327,7 @@ Partial Friend Class TaskProcessor
         If _rtcmTaskConfigMng.Configuration.ExportAllArticles = False Then
             Return
         End If
-        Dim oArticle = (From m In oProcessArticle._glArticles Where m.ArticleName = aepdmBOM.Epdmfile.Name).FirstOrDefault
+        Dim oArticle = (From m In oProcessArticle._glArticles Where m.Name = aepdmBOM.Epdmfile.Name).FirstOrDefault
         Dim blAddConfig As Boolean = False
         If oArticle Is Nothing Then
             oArticle = New Article(_riedmVault, aepdmBOM.Epdmfile, aepdmBOM.EpdmParentFolder, _OptionPDF, ePDMGatewayStandard, SQLConnection)

@@ -286,7 +286,7 @@ Friend Partial Class TaskProcessor
 
     Private Function SW_ExtractInfo() As Boolean
 
-        Dim lstVariables As List(Of String) = _OptionPDF.PDFVariablesData
+        Dim lstVariables As List(Of Attribut) = _OptionPDF.PDFVariablesData
 
         Dim FilterVariable As String
         Dim FilterValue As String

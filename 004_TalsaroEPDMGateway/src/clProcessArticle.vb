@@ -103,7 +103,7 @@ Partial Friend Class clProcessArticle
     ''' log file under Logs in the export directory. The database connection is opened here and
     ''' stays open until Dispose.
     ''' </summary>
-    Public Sub New(ByVal ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, ByVal riedmVault As IEdmVault10, ByVal rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), ByVal allFilesAndParents As List(Of FileAndParent), ByVal _rssExportDirectory As String, ByVal TaskInstance As IEdmTaskInstance, ByVal stNameProcess As String)
+    Public Sub New(ByVal ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, ByVal riedmVault As IEdmVault10, ByVal rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), ByVal allFilesAndParents As List(Of FileAndParent), ByVal _rssExportDirectory As String, ByVal TaskInstance As IEdmTaskInstance, Optional ByVal stNameProcess As String = "")
 
         oWatch.Start()
 
