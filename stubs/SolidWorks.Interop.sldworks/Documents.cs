@@ -16,7 +16,7 @@ namespace SolidWorks.Interop.sldworks
         protected readonly CadFile file;
         readonly Dictionary<int, string> summary = new Dictionary<int, string>();
         string activeConfiguration;
-        protected XElement selection;
+        XElement selection;
 
         protected ModelDocument(SldWorksClass app, CadFile file)
         {
@@ -118,7 +118,7 @@ namespace SolidWorks.Interop.sldworks
             return file.Configurations.Select(c => CadFile.Attr(c, "name")).ToArray();
         }
 
-        public Configuration GetActiveConfiguration() { return new ConfigurationItem(this, activeConfiguration); }
+        public Configuration GetActiveConfiguration() { return new ConfigurationItem(this); }
 
         public bool ShowConfiguration2(string name)
         {
@@ -127,8 +127,6 @@ namespace SolidWorks.Interop.sldworks
             activeConfiguration = CadFile.Attr(configuration, "name");
             return true;
         }
-
-        internal string ActiveConfigurationName { get { return activeConfiguration; } }
 
         internal virtual Component2 RootComponent() { return null; }
 
@@ -227,9 +225,7 @@ namespace SolidWorks.Interop.sldworks
     {
         readonly ModelDocument document;
 
-        public ConfigurationItem(ModelDocument document, string name) { this.document = document; Name = name; }
-
-        public string Name { get; private set; }
+        public ConfigurationItem(ModelDocument document) { this.document = document; }
 
         public Component2 GetRootComponent() { return document.RootComponent(); }
     }

@@ -124,7 +124,6 @@ namespace SolidWorks.Interop.sldworks
 
     public interface Configuration
     {
-        string Name { get; }
         Component2 GetRootComponent();
     }
 

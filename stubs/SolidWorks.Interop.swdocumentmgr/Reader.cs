@@ -7,19 +7,15 @@ namespace SolidWorks.Interop.swdocumentmgr
 {
     public class SwDMClassFactory
     {
-        // The key is the caller's: it is kept as given and not judged.
+        // The key is the caller's: it is taken as given and not judged.
         public SwDMApplication GetApplication(string licenseKey)
         {
-            return new DMApplication(licenseKey);
+            return new DMApplication();
         }
     }
 
     internal sealed class DMApplication : SwDMApplication
     {
-        readonly string licenseKey;
-
-        public DMApplication(string licenseKey) { this.licenseKey = licenseKey; }
-
         public SwDMDocument15 GetDocument(string FullPathName, SwDmDocumentType docType, bool allowReadOnly, out SwDmDocumentOpenError result)
         {
             CadFile file = CadFile.Load(FullPathName, out result);
