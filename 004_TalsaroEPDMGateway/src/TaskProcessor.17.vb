@@ -306,7 +306,7 @@ Partial Friend Class TaskProcessor
             Else
                 ' For an existing article, a configuration is added only if Version(0) does not
                 ' already hold it. A repeated file and configuration pair is ignored.
-                blAddConfig = (From m In oArticle.Version(0).AllConfiguration Where m.Configuration = aepdmBOMComponent._Bom.Configuration).FirstOrDefault Is Nothing
+                blAddConfig = (From m In oArticle.Version(0).AllConfiguration Where m.name = aepdmBOMComponent._Bom.Configuration).FirstOrDefault Is Nothing
             End If
             If blAddConfig Then
                 Dim ofc As New FieldConverter2(aepdmBOMComponent._Bom.Epdmfile, aepdmBOMComponent._Bom.EpdmParentFolder, aepdmBOMComponent._Bom.Configuration, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, Date.MinValue, -1, False)
@@ -345,7 +345,7 @@ Partial Friend Class TaskProcessor
             blAddConfig = True
         Else
             ' A configuration already present on Version(0) is not added a second time.
-            blAddConfig = (From m In oArticle.Version(0).AllConfiguration Where m.Configuration = aepdmBOM.Configuration).FirstOrDefault Is Nothing
+            blAddConfig = (From m In oArticle.Version(0).AllConfiguration Where m.name = aepdmBOM.Configuration).FirstOrDefault Is Nothing
         End If
         If blAddConfig Then
             Dim ofc As New FieldConverter2(aepdmBOM.Epdmfile, aepdmBOM.EpdmParentFolder, aepdmBOM.Configuration, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, Date.MinValue, -1, False)
