@@ -193,8 +193,8 @@ _exit:
 
                 oFormPropValue.lsvItem = subItem
                 oFormPropValue.dbWidth = ItemRect.Width
-                Dim ptPosition As New Drawing.Point(Me.Location.X + dblSpace + GroupBox1.Location.X + 7, _
-                     Me.Location.Y + (GroupBox1.Location.Y) _
+                Dim ptPosition As New Drawing.Point(Me.Location.X + dblSpace + swfgbClass.Location.X + 7, _
+                     Me.Location.Y + (swfgbClass.Location.Y) _
                     + 57 _
                     + subItem.Bounds.Y)
 

@@ -193,7 +193,7 @@ Public Class ucTaskClassesFolders
                     oFormPropValue.lsvItem = lvSubItem
                     oFormPropValue.dbWidth = Rect.Width
                     Dim locationParent As System.Drawing.Point = Me.Location
-                    ptLocation = New Point(locationParent.X + itemLeft + Me.GroupBox1.Location.X + 7, locationParent.Y + Me.GroupBox1.Location.Y + 57 + Rect.Y)
+                    ptLocation = New Point(locationParent.X + itemLeft + Me.swfgbClass.Location.X + 7, locationParent.Y + Me.swfgbClass.Location.Y + 57 + Rect.Y)
 
                     oFormPropValue.StartPosition = FormStartPosition.Manual
                     oFormPropValue.Left = Rect.X + Me.Left + 18

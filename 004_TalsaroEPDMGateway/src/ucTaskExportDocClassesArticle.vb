@@ -259,7 +259,7 @@ step03:
                 oFormPropValue.lsvItem = iSelSubItem
                 ' Set SubItem Rect X and Width
                 oFormPropValue.dbWidth = r_rectSelSubItem.Width
-                Dim ptLeftTopEditForm As Point = New Point(Me.Location.X + iScroll + GroupBox1.Location.X + 7, Me.Location.Y + GroupBox1.Location.Y + 57 + r_rectSelSubItem.Y)
+                Dim ptLeftTopEditForm As Point = New Point(Me.Location.X + iScroll + swfgbClass.Location.X + 7, Me.Location.Y + swfgbClass.Location.Y + 57 + r_rectSelSubItem.Y)
                 oFormPropValue.StartPosition = FormStartPosition.Manual
                 oFormPropValue.Left = r_rectSelSubItem.X + Me.Left + 18
                 oFormPropValue.Top = ptLeftTopEditForm.Y

@@ -485,7 +485,7 @@ Public Class ucTaskTransformationXSLT
                 Dim posUcY As Integer = .Y
                 Dim locItem As New Point(posUcX _
                                      + iXpos _
-                                     + Me.GroupBox1.Location.X + 7, posUcY + Me.GroupBox1.Location.Y + 57 + lvRectIt.Y)
+                                     + Me.Panel1.Location.X + 7, posUcY + Me.Panel1.Location.Y + 57 + lvRectIt.Y)
 
                 Me.oFormPropValue.StartPosition = FormStartPosition.Manual
                 Me.oFormPropValue.Left = lvRectIt.X + Me.Left + 18
