@@ -1,6 +1,7 @@
 Imports System
 Imports System.Globalization
 Imports System.IO
+Imports ePDMGatewayStandard2014.ePDMGatewaySolidworks2014
 
 Public MustInherit Class StandardShared
 
@@ -62,6 +63,9 @@ Public MustInherit Class StandardShared
             pLogFile.Flush()
         Catch exErr As Exception
         End Try
+    End Sub
+    Friend Sub ralreTia_WriteErrInLog(ex As Exception, oErr As ErrObject)
+        myCAD_WriteErrInLog(ex, oErr)
     End Sub
     Public Function CreateLogFile(stnameTools As String, stPath As String, IntDay As Integer, Optional blSepcificLog As Boolean = False, Optional blappend As Boolean = False) As StreamWriter
         Try

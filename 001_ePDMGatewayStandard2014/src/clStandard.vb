@@ -350,10 +350,10 @@ Partial Public Class clStandard
         Try
             ' Timer counts seconds since midnight. DoEvents runs in the loop until dbDelais
             ' seconds have passed.
-            Dim _start As Double = Timer
+            Dim _start As Double = DateAndTime.Timer
             Do
                 System.Windows.Forms.Application.DoEvents()
-            Loop Until Math.Abs(_start + dbDelais) < Timer
+            Loop Until Math.Abs(_start + dbDelais) < DateAndTime.Timer
         Catch ex As Exception
             ralreTia_WriteErrInLog(ex, Err)
         End Try

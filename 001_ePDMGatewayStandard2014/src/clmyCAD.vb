@@ -18,6 +18,12 @@ Public Class clmyCAD
         no = 0
         ShowIfNoLicence = 1
         AlwaysShow = 2
+        ' The add-in's names: the Registration command and the licence button always show the form,
+        ' task setup shows it when no licence is valid, a task run only checks (and logs).
+        ShowRegistration = AlwaysShow
+        ShowEditorLicence = AlwaysShow
+        ShowInTask = ShowIfNoLicence
+        ShowInLog = no
     End Enum
 
     Public Enum e_RootRegistry
@@ -65,6 +71,53 @@ Public Class clmyCAD
         ePDMGatewayAllExport = 3
         ePDMGatewayDoc = 4
         ePDMGatewayList = 5
+        ' Names the add-in's pages test. CheckValidity sets none of them.
+        Advanced = 6
+        CadReview = 7
+        Created = 8
+        Demo = 9
+        e_complete = 10
+        e_migration = 11
+        e_migration_Solidworks = 12
+        eExport3DOnly = 13
+        eMigrationOnly = 14
+        Enterprise = 15
+        EnterpriseCP = 16
+        EnterpriseEdrawing = 17
+        ePDMGate = 18
+        ePDMGateway_CONF = 19
+        ePDMGateway_Isoflex = 20
+        ePDMGateway_Isoflex_Doc = 21
+        ePDMGateway_SWRETAIL = 22
+        ePDMGatewayEG = 23
+        ePDMGatewayIlligalServer = 24
+        ePDMGatewayOF = 25
+        ePDMGatewayParapheur = 26
+        ePDMGatewayPDM = 27
+        ePDMGatewayPDMandParapheur = 28
+        ePDMLibrary = 29
+        ePDMPack = 30
+        ePDMPowerPack = 31
+        eUnKnow = 32
+        Free = 33
+        Full = 34
+        LicenceNone = 35
+        LicenceReadOnly = 36
+        Max = 37
+        NO_LICENCE = 38
+        NoSelection = 39
+        Pro = 40
+        Standard = 41
+        TEST = 42
+        TL_Dealer = 43
+        TL_Licence = 44
+        TL_Licence_NFR = 45
+        TOPSOLID_Design = 46
+        TOPSOLID_Settings = 47
+        TOPSOLID_Standard = 48
+        Trial = 49
+        View = 50
+        Viewer = 51
     End Enum
 
     ''' <summary>
@@ -1461,7 +1514,7 @@ Public Class clmyCAD
     ''' <param name="myCADmarket">ByPass inactivity check</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function RegistrationsPDM(ByVal stVersion As String, stVaultname As String, ByVal ePDMVault As EPDM.Interop.epdm.IEdmVault11, ByVal eShow As enmShowRegistration, ByVal myCADmarket As Boolean) As Boolean
+    Public Function RegistrationsPDM(ByVal stVersion As String, stVaultname As String, ByVal ePDMVault As EPDM.Interop.epdm.IEdmVault11, ByVal eShow As enmShowRegistration, Optional ByVal myCADmarket As Boolean = False) As Boolean
 
         ' Copies the licence keys kept in the vault dictionary into local files for the
         ' registration service. It then checks validity, shows the registration form according to
@@ -2240,7 +2293,7 @@ Search:
     ''' <param name="oForm">Form of the control</param>
     ''' <param name="oToolTip">ToolTip of the form</param>
     ''' <remarks></remarks>
-    Public Sub TraductionsForm(ByVal oControlParent As System.Windows.Forms.Control, ByVal oForm As System.Windows.Forms.Control, ByVal oToolTip As ToolTip)
+    Public Sub TraductionsForm(ByVal oControlParent As System.Windows.Forms.Control, ByVal oForm As System.Windows.Forms.Control, Optional ByVal oToolTip As ToolTip = Nothing)
         ' Translates a control, then its children, using keys "Form.Control.Text" and
         ' "Form.Control.ToolTip". Tab pages, columns, groups and menu items add their own name
         ' parts.

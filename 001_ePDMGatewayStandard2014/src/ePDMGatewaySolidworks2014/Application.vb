@@ -73,7 +73,7 @@ Public Class Application
     ''' logged. The application folder itself is returned without an existence check. Lang is the
     ''' lang subfolder for the current language, and Materials sits under Lang.
     ''' </summary>
-    Public Function GetSolidWorksFolders(ByVal swApp As SolidWorks.Interop.sldworks.SldWorks, ByVal Which As e_SolidWorks_Folders) As String
+    Public Function GetSolidWorksFolders(ByVal swApp As Global.SolidWorks.Interop.sldworks.SldWorks, ByVal Which As e_SolidWorks_Folders) As String
         Try
 
             Dim stPathAppSolidWorks As String = swApp.GetExecutablePath()
@@ -115,7 +115,7 @@ Public Class Application
     ''' opaque Color. For example, 255 gives red (R=255, G=0, B=0). Zero or a negative value gives
     ''' black. An exception returns the default Color value.
     ''' </summary>
-    Public Function GetSystemColor(ByVal swApp As SolidWorks.Interop.sldworks.SldWorks, ByVal inItem As SolidWorks.Interop.swconst.swUserPreferenceIntegerValue_e) As System.Drawing.Color
+    Public Function GetSystemColor(ByVal swApp As Global.SolidWorks.Interop.sldworks.SldWorks, ByVal inItem As Global.SolidWorks.Interop.swconst.swUserPreferenceIntegerValue_e) As System.Drawing.Color
         Try
             Dim lngColor As Integer
             Dim clrColor As System.Drawing.Color
@@ -136,7 +136,7 @@ Public Class Application
     'http://forum.solidworks.com/thread/39876
     'http://www.cad-comp.co.uk/fr/installation/solidworks/vbnet/forengineers/enumerateassembly
 
-    Public Function GetAllDocumentDependencies(ByVal swApp As SolidWorks.Interop.sldworks.SldWorks, ByVal stPathName As String) As System.Array
+    Public Function GetAllDocumentDependencies(ByVal swApp As Global.SolidWorks.Interop.sldworks.SldWorks, ByVal stPathName As String) As System.Array
         Try
             Dim varRefTable As System.Array
             Dim strRefName As String
@@ -174,7 +174,7 @@ Public Class Application
     ''' Same as GetAllDocumentDependencies, except that blTraverse is passed as both the traverse
     ''' flag and the search flag.
     ''' </summary>
-    Public Function GetAllDocumentDependencies2(ByVal swApp As SolidWorks.Interop.sldworks.SldWorks, ByVal stPathName As String, ByVal blTraverse As Boolean) As System.Array
+    Public Function GetAllDocumentDependencies2(ByVal swApp As Global.SolidWorks.Interop.sldworks.SldWorks, ByVal stPathName As String, ByVal blTraverse As Boolean) As System.Array
         Try
             Dim varRefTable As System.Array
             Dim strRefName As String
@@ -1190,7 +1190,7 @@ GoVersionMini:
     ''' Maps a single macro error code to its message. Any code not listed here, including success,
     ''' returns "ok".
     ''' </summary>
-    Public Function ErrorRunMacroVBA(ByVal inErrors As SolidWorks.Interop.swconst.swRunMacroError_e, Optional ByVal stLanguage As String = "en") As String
+    Public Function ErrorRunMacroVBA(ByVal inErrors As Global.SolidWorks.Interop.swconst.swRunMacroError_e, Optional ByVal stLanguage As String = "en") As String
         Dim stErrors As String = "ok"
         Try
             Select Case inErrors

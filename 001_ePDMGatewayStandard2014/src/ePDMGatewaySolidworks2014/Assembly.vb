@@ -33,22 +33,22 @@ Public Class Assembly
     ''' <param name="btGreen">0 à 255</param>
     ''' <param name="btBlue">0 à 255</param>
     ''' <param name="blSubLevel">True : Va dans un niveau plus bas / False sinon</param>
-    Public Function ChangeAssemblyColor(ByVal swAssemblyDoc As SolidWorks.Interop.sldworks.AssemblyDoc, Optional ByVal btRed As Byte = 0, Optional ByVal btGreen As Byte = 0, Optional ByVal btBlue As Byte = 0, Optional ByVal blSubLevel As Boolean = False, Optional ByVal oColor As Object = Nothing) As Boolean
+    Public Function ChangeAssemblyColor(ByVal swAssemblyDoc As Global.SolidWorks.Interop.sldworks.AssemblyDoc, Optional ByVal btRed As Byte = 0, Optional ByVal btGreen As Byte = 0, Optional ByVal btBlue As Byte = 0, Optional ByVal blSubLevel As Boolean = False, Optional ByVal oColor As Object = Nothing) As Boolean
 
         Try
             ' Components come back depth-first, each one before its own children.
-            Dim clComposants As Microsoft.VisualBasic.Collection = Me.GetComponentsInCollection(CType(swAssemblyDoc, SolidWorks.Interop.sldworks.ModelDoc2), False)
+            Dim clComposants As Microsoft.VisualBasic.Collection = Me.GetComponentsInCollection(CType(swAssemblyDoc, Global.SolidWorks.Interop.sldworks.ModelDoc2), False)
 
-            For Each swCompsant As SolidWorks.Interop.sldworks.Component2 In clComposants
+            For Each swCompsant As Global.SolidWorks.Interop.sldworks.Component2 In clComposants
 
-                Dim mDoc As SolidWorks.Interop.sldworks.ModelDoc2 = CType(swCompsant.GetModelDoc, SolidWorks.Interop.sldworks.ModelDoc2)
+                Dim mDoc As Global.SolidWorks.Interop.sldworks.ModelDoc2 = CType(swCompsant.GetModelDoc, Global.SolidWorks.Interop.sldworks.ModelDoc2)
 
                 ' Only components whose model is loaded and is a part are recoloured; sub-assembly
                 ' components are skipped.
-                If (Not mDoc Is Nothing AndAlso mDoc.GetType = SolidWorks.Interop.swconst.swDocumentTypes_e.swDocPART) Then
+                If (Not mDoc Is Nothing AndAlso mDoc.GetType = Global.SolidWorks.Interop.swconst.swDocumentTypes_e.swDocPART) Then
                     ' Both the part document and the component instance get the colour, so the
                     ' part shows it whether opened alone or in the assembly.
-                    mcPart.ChangePartColor(CType(mDoc, SolidWorks.Interop.sldworks.PartDoc), btRed, btGreen, btBlue, oColor)
+                    mcPart.ChangePartColor(CType(mDoc, Global.SolidWorks.Interop.sldworks.PartDoc), btRed, btGreen, btBlue, oColor)
                     ChangeComponentColor(swCompsant, btRed, btGreen, btBlue, oColor)
                 End If
 
@@ -71,17 +71,17 @@ Public Class Assembly
     ''' Returns Nothing when the document is not an assembly. If the walk throws, the components
     ''' gathered so far are returned.
     ''' </summary>
-    Public Function GetComponentsInCollection(ByVal swAssemblyDoc As SolidWorks.Interop.sldworks.ModelDoc2, ByVal blSubLevel As Boolean) As Microsoft.VisualBasic.Collection
+    Public Function GetComponentsInCollection(ByVal swAssemblyDoc As Global.SolidWorks.Interop.sldworks.ModelDoc2, ByVal blSubLevel As Boolean) As Microsoft.VisualBasic.Collection
 
         Dim clComponentList As New Microsoft.VisualBasic.Collection()
 
-        Dim swRootComp As SolidWorks.Interop.sldworks.Component2
+        Dim swRootComp As Global.SolidWorks.Interop.sldworks.Component2
 
         Try
 
-            If swAssemblyDoc.GetType <> SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY Then Return Nothing
+            If swAssemblyDoc.GetType <> Global.SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY Then Return Nothing
 
-            swRootComp = CType(CType(swAssemblyDoc.GetActiveConfiguration(), SolidWorks.Interop.sldworks.Configuration).GetRootComponent(), SolidWorks.Interop.sldworks.Component2)
+            swRootComp = CType(CType(swAssemblyDoc.GetActiveConfiguration(), Global.SolidWorks.Interop.sldworks.Configuration).GetRootComponent(), Global.SolidWorks.Interop.sldworks.Component2)
 
             TraverseComponent(swRootComp, clComponentList, blSubLevel, 1)
 
@@ -100,14 +100,14 @@ Public Class Assembly
     ''' <summary>
     ''' Returns -1 when the document is not an assembly or the walk throws.
     ''' </summary>
-    Public Function GetAssemblyLevelCount(ByVal swAssemblyDoc As SolidWorks.Interop.sldworks.ModelDoc2) As Integer
+    Public Function GetAssemblyLevelCount(ByVal swAssemblyDoc As Global.SolidWorks.Interop.sldworks.ModelDoc2) As Integer
 
         Try
             Dim inLevel As Integer
 
-            If swAssemblyDoc.GetType <> SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY Then Return -1
+            If swAssemblyDoc.GetType <> Global.SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY Then Return -1
 
-            Dim swRootComp As SolidWorks.Interop.sldworks.Component2 = CType(CType(swAssemblyDoc.GetActiveConfiguration(), SolidWorks.Interop.sldworks.Configuration).GetRootComponent(), SolidWorks.Interop.sldworks.Component2)
+            Dim swRootComp As Global.SolidWorks.Interop.sldworks.Component2 = CType(CType(swAssemblyDoc.GetActiveConfiguration(), Global.SolidWorks.Interop.sldworks.Configuration).GetRootComponent(), Global.SolidWorks.Interop.sldworks.Component2)
             Dim clComponentList As New Microsoft.VisualBasic.Collection()
 
             Me.TraverseComponent(swRootComp, clComponentList, True, inLevel)
@@ -129,7 +129,7 @@ Public Class Assembly
     ''' <param name="btRed">0 à 255</param>
     ''' <param name="btGreen">0 à 255</param>
     ''' <param name="btBlue">0 à 255</param>
-    Public Function ChangeComponentColor(ByVal swComponent As SolidWorks.Interop.sldworks.Component2, Optional ByVal btRed As Byte = 0, Optional ByVal btGreen As Byte = 0, Optional ByVal btBlue As Byte = 0, Optional ByVal oColor As Object = Nothing) As Boolean
+    Public Function ChangeComponentColor(ByVal swComponent As Global.SolidWorks.Interop.sldworks.Component2, Optional ByVal btRed As Byte = 0, Optional ByVal btGreen As Byte = 0, Optional ByVal btBlue As Byte = 0, Optional ByVal oColor As Object = Nothing) As Boolean
 
         Try
             ' The property is read and written back as a whole array, so every entry after the
@@ -176,7 +176,7 @@ Public Class Assembly
     ''' Procédure permettant de récupérer le nombre de composant virtuel
     ''' </summary>
     ''' <param name="swThisDoc">Document à gérer</param>
-    Public Function GetVirtualComponentsCount(ByRef swThisDoc As SolidWorks.Interop.sldworks.ModelDoc2, Optional TopOnly As Boolean = True) As Integer
+    Public Function GetVirtualComponentsCount(ByRef swThisDoc As Global.SolidWorks.Interop.sldworks.ModelDoc2, Optional TopOnly As Boolean = True) As Integer
         ' Returns -1 for a non-assembly or on error, so callers can tell that apart from zero
         ' virtual components.
         Dim intCount As Integer = 0
@@ -184,15 +184,15 @@ Public Class Assembly
 
         Try
 
-            If swThisDoc.GetType <> SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY Then Return -1
+            If swThisDoc.GetType <> Global.SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY Then Return -1
 
             Dim vComponents As Array
             ' With TopOnly True, only direct children of the top-level assembly are counted.
-            vComponents = CType(CType(swThisDoc, SolidWorks.Interop.sldworks.AssemblyDoc).GetComponents(TopOnly), Array)
+            vComponents = CType(CType(swThisDoc, Global.SolidWorks.Interop.sldworks.AssemblyDoc).GetComponents(TopOnly), Array)
 
             For Each ichild In vComponents
 
-                If CType(ichild, SolidWorks.Interop.sldworks.Component2).IsVirtual Then
+                If CType(ichild, Global.SolidWorks.Interop.sldworks.Component2).IsVirtual Then
                     intCount = intCount + 1
                 End If
 
@@ -220,12 +220,12 @@ Public Class Assembly
     ''' Depth-first walk that adds each child before walking into it, so parents always come before
     ''' their children in the collection.
     ''' </summary>
-    Private Sub TraverseComponent(ByRef swComponent As SolidWorks.Interop.sldworks.Component2, ByRef clComponents As Microsoft.VisualBasic.Collection, ByVal blSubLevel As Boolean, ByRef inLevel As Integer)
+    Private Sub TraverseComponent(ByRef swComponent As Global.SolidWorks.Interop.sldworks.Component2, ByRef clComponents As Microsoft.VisualBasic.Collection, ByVal blSubLevel As Boolean, ByRef inLevel As Integer)
 
         Dim vChildComp As Array
         vChildComp = CType(swComponent.GetChildren(), Array)
 
-        For Each swChildComp As SolidWorks.Interop.sldworks.Component2 In vChildComp
+        For Each swChildComp As Global.SolidWorks.Interop.sldworks.Component2 In vChildComp
 
             If blSubLevel = True Or inLevel = 1 Then
                 clComponents.Add(swChildComp)

@@ -16,7 +16,7 @@ Public Class Drawing
     ''' Procédure permettant d'activer la première mise en page
     ''' </summary>
     ''' <param name="swDraw">Document</param>
-    Public Sub ActivateFirstSheet(ByRef swDraw As SolidWorks.Interop.sldworks.DrawingDoc)
+    Public Sub ActivateFirstSheet(ByRef swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc)
         ' Returns without result when the drawing has no sheets, because the failed index is
         ' caught and logged.
         Dim vSheetNames As Object
@@ -41,10 +41,10 @@ Public Class Drawing
     ''' </summary>
     ''' <param name="swDraw">Document</param>
     ''' <param name="inCpte">Numéro de la mise en page</param>
-    Public Function ActivateSheet(ByRef swDraw As SolidWorks.Interop.sldworks.DrawingDoc, ByRef inCpte As Integer) As SolidWorks.Interop.sldworks.Sheet
+    Public Function ActivateSheet(ByRef swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc, ByRef inCpte As Integer) As Global.SolidWorks.Interop.sldworks.Sheet
         ' inCpte is 1-based: 1 selects the first name from GetSheetNames. A value above the sheet
         ' count gives Nothing. Zero or a negative value fails on the index and also gives Nothing.
-        Dim swSheet As SolidWorks.Interop.sldworks.Sheet
+        Dim swSheet As Global.SolidWorks.Interop.sldworks.Sheet
 
         Try
 
@@ -58,7 +58,7 @@ Public Class Drawing
             ' Activating the sheet is a side effect that remains after the call returns.
             swDraw.ActivateSheet(stSheetName)
 
-            swSheet = CType(swDraw.GetCurrentSheet(), SolidWorks.Interop.sldworks.Sheet)
+            swSheet = CType(swDraw.GetCurrentSheet(), Global.SolidWorks.Interop.sldworks.Sheet)
 
         Catch ex As Exception
             '' Log Err
@@ -74,17 +74,17 @@ Public Class Drawing
     ''' Procédure permettant de récupérer la mise en page suivante
     ''' </summary>
     ''' <param name="swDraw">Document</param>
-    Public Function GetNextSheet(ByRef swDraw As SolidWorks.Interop.sldworks.DrawingDoc) As SolidWorks.Interop.sldworks.Sheet
-        Dim swSheet As SolidWorks.Interop.sldworks.Sheet
+    Public Function GetNextSheet(ByRef swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc) As Global.SolidWorks.Interop.sldworks.Sheet
+        Dim swSheet As Global.SolidWorks.Interop.sldworks.Sheet
 
         Try
             Dim stSheetName As String
 
             ' The current name is kept because the end of the sheet list is detected by the name
             ' staying the same after SheetNext.
-            stSheetName = CType(swDraw.GetCurrentSheet(), SolidWorks.Interop.sldworks.Sheet).GetName()
+            stSheetName = CType(swDraw.GetCurrentSheet(), Global.SolidWorks.Interop.sldworks.Sheet).GetName()
             swDraw.SheetNext()
-            swSheet = CType(swDraw.GetCurrentSheet(), SolidWorks.Interop.sldworks.Sheet)
+            swSheet = CType(swDraw.GetCurrentSheet(), Global.SolidWorks.Interop.sldworks.Sheet)
 
             ' No change of sheet means the last sheet was already active, so Nothing marks the end
             ' of the walk.
@@ -104,8 +104,8 @@ Public Class Drawing
     ''' </summary>
     ''' <param name="g_swApp">Solidworks</param>
     ''' <param name="swView">Vue de mise en page</param>
-    Public Function GetReferencedViewDocument(ByVal g_swApp As SolidWorks.Interop.sldworks.SldWorks, ByVal swView As SolidWorks.Interop.sldworks.View) As SolidWorks.Interop.sldworks.ModelDoc2
-        Dim swREfDraw As SolidWorks.Interop.sldworks.ModelDoc2
+    Public Function GetReferencedViewDocument(ByVal g_swApp As Global.SolidWorks.Interop.sldworks.SldWorks, ByVal swView As Global.SolidWorks.Interop.sldworks.View) As Global.SolidWorks.Interop.sldworks.ModelDoc2
+        Dim swREfDraw As Global.SolidWorks.Interop.sldworks.ModelDoc2
 
         Try
             ' ReferencedDocument is Nothing when the model is not loaded in memory, so the file is
@@ -115,7 +115,7 @@ Public Class Drawing
 
             If (swREfDraw Is Nothing) Then
 
-                Dim intDocType As SolidWorks.Interop.swconst.swDocumentTypes_e
+                Dim intDocType As Global.SolidWorks.Interop.swconst.swDocumentTypes_e
                 Dim intOpenDocErrors, intOpenDocWarnings As Integer
 
                 Dim stRefDraw As String = swView.GetReferencedModelName
@@ -126,9 +126,9 @@ Public Class Drawing
 
                 Select Case stExt
                     Case "PRT"
-                        intDocType = SolidWorks.Interop.swconst.swDocumentTypes_e.swDocPART
+                        intDocType = Global.SolidWorks.Interop.swconst.swDocumentTypes_e.swDocPART
                     Case "ASM"
-                        intDocType = SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY
+                        intDocType = Global.SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY
                 End Select
 
                 swREfDraw = g_swApp.OpenDoc6(stRefDraw, intDocType, 1, stRefConfig, intOpenDocErrors, intOpenDocWarnings)
@@ -156,16 +156,16 @@ Public Class Drawing
     ''' </summary>
     ''' <param name="g_swApp">Solidworks</param>
     ''' <param name="swDraw">Document</param>
-    Public Function GetReferencedDrawDocument(ByVal g_swApp As SolidWorks.Interop.sldworks.SldWorks, ByVal swDraw As SolidWorks.Interop.sldworks.DrawingDoc, ByRef stConfiguration As String) As SolidWorks.Interop.sldworks.ModelDoc2
-        Dim swREfDraw As SolidWorks.Interop.sldworks.ModelDoc2
+    Public Function GetReferencedDrawDocument(ByVal g_swApp As Global.SolidWorks.Interop.sldworks.SldWorks, ByVal swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc, ByRef stConfiguration As String) As Global.SolidWorks.Interop.sldworks.ModelDoc2
+        Dim swREfDraw As Global.SolidWorks.Interop.sldworks.ModelDoc2
 
-        Dim stView As SolidWorks.Interop.sldworks.View
+        Dim stView As Global.SolidWorks.Interop.sldworks.View
 
         Try
             ' The first view returned is the sheet itself, so the next one is the first real
             ' drawing view on the active sheet. Only that view is used.
-            stView = CType(swDraw.GetFirstView(), SolidWorks.Interop.sldworks.View)
-            stView = CType(stView.GetNextView(), SolidWorks.Interop.sldworks.View)
+            stView = CType(swDraw.GetFirstView(), Global.SolidWorks.Interop.sldworks.View)
+            stView = CType(stView.GetNextView(), Global.SolidWorks.Interop.sldworks.View)
 
             If stView Is Nothing Then Return Nothing
 
@@ -194,10 +194,10 @@ Public Class Drawing
     ''' <summary>
     ''' Procédure permettant de récupérer les pièces et assemblages associés à un plan
     ''' </summary>
-    Public Function GetAllReferencedDrawDocument(ByVal g_swApp As SolidWorks.Interop.sldworks.SldWorks, ByVal swDraw As SolidWorks.Interop.sldworks.DrawingDoc) As Microsoft.VisualBasic.Collection
-        Dim swREfDraw As SolidWorks.Interop.sldworks.ModelDoc2
-        Dim swSheet As SolidWorks.Interop.sldworks.Sheet
-        Dim swView As SolidWorks.Interop.sldworks.View
+    Public Function GetAllReferencedDrawDocument(ByVal g_swApp As Global.SolidWorks.Interop.sldworks.SldWorks, ByVal swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc) As Microsoft.VisualBasic.Collection
+        Dim swREfDraw As Global.SolidWorks.Interop.sldworks.ModelDoc2
+        Dim swSheet As Global.SolidWorks.Interop.sldworks.Sheet
+        Dim swView As Global.SolidWorks.Interop.sldworks.View
         Dim stCurrentSheet As String
         Dim clReferences As New Microsoft.VisualBasic.Collection
 
@@ -205,13 +205,13 @@ Public Class Drawing
 
             ' The active sheet is remembered so it can be activated again after the walk through
             ' all sheets.
-            stCurrentSheet = CType(swDraw.GetCurrentSheet(), SolidWorks.Interop.sldworks.Sheet).GetName()
+            stCurrentSheet = CType(swDraw.GetCurrentSheet(), Global.SolidWorks.Interop.sldworks.Sheet).GetName()
 
             ActivateFirstSheet(swDraw)
-            swSheet = CType(swDraw.GetCurrentSheet(), SolidWorks.Interop.sldworks.Sheet)
+            swSheet = CType(swDraw.GetCurrentSheet(), Global.SolidWorks.Interop.sldworks.Sheet)
 
             Do
-                swView = CType(swDraw.GetFirstView(), SolidWorks.Interop.sldworks.View)
+                swView = CType(swDraw.GetFirstView(), Global.SolidWorks.Interop.sldworks.View)
 
                 Do
                     If Not swView Is Nothing Then
@@ -225,7 +225,7 @@ Public Class Drawing
                     End If
                     ' The sheet's own view is visited too; for it GetReferencedViewDocument gives
                     ' Nothing when nothing can be resolved.
-                    swView = CType(swView.GetNextView(), SolidWorks.Interop.sldworks.View)
+                    swView = CType(swView.GetNextView(), Global.SolidWorks.Interop.sldworks.View)
                 Loop While Not swView Is Nothing
 
                 ' Each call activates the next sheet; Nothing means the last sheet has been
@@ -250,7 +250,7 @@ Public Class Drawing
     ''' Procédure permettant de renvoyer le format du plan
     ''' </summary>
     ''' <param name="swSheet">Mise en page</param>
-    Public Function GetFormat(ByVal swSheet As SolidWorks.Interop.sldworks.Sheet) As SolidWorks.Interop.swconst.swDwgPaperSizes_e
+    Public Function GetFormat(ByVal swSheet As Global.SolidWorks.Interop.sldworks.Sheet) As Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e
 
         Dim vProperties As Object
         Dim dProperties() As Double
@@ -273,38 +273,38 @@ Public Class Drawing
             ' A predefined size code is returned as it stands; the dimension checks below only run
             ' for other codes.
             Select Case intType
-                Case SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4size
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4size
+                Case Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4size
 
-                Case SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4sizeVertical
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4sizeVertical
+                Case Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4sizeVertical
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4sizeVertical
 
-                Case SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA3size
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA3size
+                Case Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA3size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA3size
 
-                Case SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA2size
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA2size
+                Case Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA2size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA2size
 
-                Case SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA1size
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA1size
+                Case Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA1size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA1size
 
-                Case SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA0size
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA0size
+                Case Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA0size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA0size
 
             End Select
 
             '210
             If dWidth >= 210 - dTolerance AndAlso dWidth <= 210 + dTolerance Then
-                Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4sizeVertical
+                Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4sizeVertical
             End If
 
             '297
             If dWidth >= 297 - dTolerance AndAlso dWidth <= 297 + dTolerance Then
                 If dHeight >= 210 - dTolerance AndAlso dHeight <= 210 + dTolerance Then
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA4size
                 End If
                 If dHeight >= 420 - dTolerance AndAlso dHeight <= 420 + dTolerance Then
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA3size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA3size
                 End If
                 ' Returning Nothing from an enum function gives the enum's zero value. Unmatched
                 ' heights for a known width, and any exception, end up there.
@@ -314,10 +314,10 @@ Public Class Drawing
             '420
             If dWidth >= 420 - dTolerance AndAlso dWidth <= 420 + dTolerance Then
                 If dHeight >= 297 - dTolerance AndAlso dHeight <= 297 + dTolerance Then
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA3size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA3size
                 End If
                 If dHeight >= 594 - dTolerance AndAlso dHeight <= 594 + dTolerance Then
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA2size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA2size
                 End If
                 Return Nothing
             End If
@@ -325,10 +325,10 @@ Public Class Drawing
             '594
             If dWidth >= 594 - dTolerance AndAlso dWidth <= 594 + dTolerance Then
                 If dHeight >= 420 - dTolerance AndAlso dHeight <= 420 + dTolerance Then
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA2size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA2size
                 End If
                 If dHeight >= 840 - dTolerance AndAlso dHeight <= 840 + dTolerance Then
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA1size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA1size
                 End If
                 Return Nothing
             End If
@@ -336,21 +336,21 @@ Public Class Drawing
             '840
             If dWidth >= 840 - dTolerance AndAlso dWidth <= 840 + dTolerance Then
                 If dHeight >= 594 - dTolerance AndAlso dHeight <= 594 + dTolerance Then
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA1size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA1size
                 End If
                 If dHeight >= 1188 - dTolerance AndAlso dHeight <= 1188 + dTolerance Then
-                    Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA0size
+                    Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA0size
                 End If
                 Return Nothing
             End If
 
             '1188
             If dWidth >= 1188 - dTolerance AndAlso dWidth <= 1188 + dTolerance Then
-                Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA0size
+                Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPaperA0size
             End If
 
             ' Any width that matched none of the checks above counts as user-defined.
-            Return SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPapersUserDefined
+            Return Global.SolidWorks.Interop.swconst.swDwgPaperSizes_e.swDwgPapersUserDefined
 
 
         Catch ex As Exception
@@ -366,20 +366,20 @@ Public Class Drawing
     ''' Procédure permettant de récupérer la dernière vue de la mise en page
     ''' </summary>
     ''' <param name="swDraw">Document</param>
-    Public Function GetLastView(ByVal swDraw As SolidWorks.Interop.sldworks.DrawingDoc) As SolidWorks.Interop.sldworks.View
+    Public Function GetLastView(ByVal swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc) As Global.SolidWorks.Interop.sldworks.View
 
-        Dim swView As SolidWorks.Interop.sldworks.View
-        Dim swLastView As SolidWorks.Interop.sldworks.View
+        Dim swView As Global.SolidWorks.Interop.sldworks.View
+        Dim swLastView As Global.SolidWorks.Interop.sldworks.View
 
         Try
             swLastView = Nothing
             ' The walk starts at the sheet view, so a sheet with no drawing views returns the
             ' sheet view itself.
-            swView = CType(swDraw.GetFirstView(), SolidWorks.Interop.sldworks.View)
+            swView = CType(swDraw.GetFirstView(), Global.SolidWorks.Interop.sldworks.View)
 
             Do
                 swLastView = swView
-                swView = CType(swView.GetNextView(), SolidWorks.Interop.sldworks.View)
+                swView = CType(swView.GetNextView(), Global.SolidWorks.Interop.sldworks.View)
             Loop While Not swView Is Nothing
 
             Return swLastView
@@ -397,7 +397,7 @@ Public Class Drawing
     ''' Procédure permettant de récupérer la hauteur et la longueur d'un tableau
     ''' </summary>
     ''' <param name="swTable">Tableau</param>
-    Public Function GetTableAnnotationSize(ByRef swTable As SolidWorks.Interop.sldworks.TableAnnotation) As Double()
+    Public Function GetTableAnnotationSize(ByRef swTable As Global.SolidWorks.Interop.sldworks.TableAnnotation) As Double()
 
         ' Rows and columns are indexed from zero. An empty table gives {0, 0}. On error the
         ' function returns Nothing.
@@ -435,22 +435,22 @@ Public Class Drawing
     ''' Procédure permettant de récupérer la vue située sous le point d'insertion
     ''' </summary>
     ''' <param name="swdoc">Document à gérer</param>
-    Public Function Drawing_View_GetActiveViewByPickPoint(ByVal swdoc As SolidWorks.Interop.sldworks.ModelDoc2) As SolidWorks.Interop.sldworks.View
+    Public Function Drawing_View_GetActiveViewByPickPoint(ByVal swdoc As Global.SolidWorks.Interop.sldworks.ModelDoc2) As Global.SolidWorks.Interop.sldworks.View
 
         Try
 
             If swdoc Is Nothing Then Return Nothing
 
-            Dim swDraw As SolidWorks.Interop.sldworks.DrawingDoc = CType(swdoc, SolidWorks.Interop.sldworks.DrawingDoc)
+            Dim swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc = CType(swdoc, Global.SolidWorks.Interop.sldworks.DrawingDoc)
 
             Dim vViewPickPoint As Double() = CType(swDraw.GetInsertionPoint(), Double())
 
-            Dim swView As SolidWorks.Interop.sldworks.View
+            Dim swView As Global.SolidWorks.Interop.sldworks.View
 
-            swView = CType(swDraw.GetFirstView(), SolidWorks.Interop.sldworks.View)
+            swView = CType(swDraw.GetFirstView(), Global.SolidWorks.Interop.sldworks.View)
 
             'Vue activée
-            swView = CType(swView.GetNextView(), SolidWorks.Interop.sldworks.View)
+            swView = CType(swView.GetNextView(), Global.SolidWorks.Interop.sldworks.View)
 
             Do
                 'N'a pas sélectionné une vue
@@ -464,7 +464,7 @@ Public Class Drawing
                 If ((vPickedView(0) < vViewPickPoint(0)) AndAlso (vViewPickPoint(0) < vPickedView(2)) AndAlso (vPickedView(1) < vViewPickPoint(1)) AndAlso (vViewPickPoint(1) < vPickedView(3))) Then
                     Return swView
                 Else 'prend prochaine vue
-                    swView = CType(swView.GetNextView(), SolidWorks.Interop.sldworks.View)
+                    swView = CType(swView.GetNextView(), Global.SolidWorks.Interop.sldworks.View)
                 End If
 
             Loop While Not swView Is Nothing
@@ -486,12 +486,12 @@ Public Class Drawing
     ''' <param name="swDraw">Document à gérer</param>
     ''' <param name="swSheet">Mise en page à dupliquer</param>
     ''' <param name="stNewName">Nouveau nom de la mise en page</param>
-    Public Function DuplicateSheet(ByVal swDraw As SolidWorks.Interop.sldworks.DrawingDoc, Optional ByVal swSheet As SolidWorks.Interop.sldworks.Sheet = Nothing, Optional ByVal stNewName As String = "") As SolidWorks.Interop.sldworks.Sheet
+    Public Function DuplicateSheet(ByVal swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc, Optional ByVal swSheet As Global.SolidWorks.Interop.sldworks.Sheet = Nothing, Optional ByVal stNewName As String = "") As Global.SolidWorks.Interop.sldworks.Sheet
 
         Try
 
-            If swSheet Is Nothing Then swSheet = CType(swDraw.GetCurrentSheet(), SolidWorks.Interop.sldworks.Sheet)
-            Dim swModel As SolidWorks.Interop.sldworks.ModelDoc2 = CType(swDraw, SolidWorks.Interop.sldworks.ModelDoc2)
+            If swSheet Is Nothing Then swSheet = CType(swDraw.GetCurrentSheet(), Global.SolidWorks.Interop.sldworks.Sheet)
+            Dim swModel As Global.SolidWorks.Interop.sldworks.ModelDoc2 = CType(swDraw, Global.SolidWorks.Interop.sldworks.ModelDoc2)
 
 
             ' Clearing first makes the copy hold only the sheet selected on the next line.
@@ -503,7 +503,7 @@ Public Class Drawing
             If stNewName <> "" Then
                 ' After the paste the new sheet is the active one, which is why the current sheet
                 ' is the one renamed.
-                swSheet = CType(swDraw.GetCurrentSheet, SolidWorks.Interop.sldworks.Sheet)
+                swSheet = CType(swDraw.GetCurrentSheet, Global.SolidWorks.Interop.sldworks.Sheet)
                 swSheet.SetName(stNewName)
             End If
 
@@ -527,7 +527,7 @@ Public Class Drawing
     ''' </summary>
     ''' <param name="swDraw">Document à gérer</param>
     ''' <param name="stFolderName">Chemin du dossier</param>
-    Public Function ExportBomTable(ByVal swDraw As SolidWorks.Interop.sldworks.DrawingDoc, ByVal stFolderName As String) As Integer
+    Public Function ExportBomTable(ByVal swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc, ByVal stFolderName As String) As Integer
 
         Dim intCount As Integer = 0
 
@@ -538,14 +538,14 @@ Public Class Drawing
             Dim stBomPNTable As String
             Dim stFileName As String
 
-            Dim swSheet As SolidWorks.Interop.sldworks.Sheet = Nothing
-            Dim swView As SolidWorks.Interop.sldworks.View = Nothing
+            Dim swSheet As Global.SolidWorks.Interop.sldworks.Sheet = Nothing
+            Dim swView As Global.SolidWorks.Interop.sldworks.View = Nothing
             Dim vTableAnnotations As Array
 
 
             ' Files are named drawing-sheet-n.csv, for example "Plan-Sheet1-1.csv", with ";" as
             ' the separator.
-            stFileName = IO.Path.GetFileNameWithoutExtension(CType(swDraw, SolidWorks.Interop.sldworks.ModelDoc2).GetPathName())
+            stFileName = IO.Path.GetFileNameWithoutExtension(CType(swDraw, Global.SolidWorks.Interop.sldworks.ModelDoc2).GetPathName())
 
             inSheets = swDraw.GetSheetCount
 
@@ -555,7 +555,7 @@ Public Class Drawing
                 ' sheet. The last sheet stays active afterwards.
                 swSheet = Me.ActivateSheet(swDraw, i)
 
-                swView = CType(swDraw.GetFirstView, SolidWorks.Interop.sldworks.View)
+                swView = CType(swDraw.GetFirstView, Global.SolidWorks.Interop.sldworks.View)
 
                 stBomPNTable = IO.Path.Combine(stFolderName, stFileName & "-" & swSheet.GetName() & "-")
 
@@ -571,7 +571,7 @@ Public Class Drawing
 
                     If Not vTableAnnotations Is Nothing Then
 
-                        For Each obj As SolidWorks.Interop.sldworks.TableAnnotation In vTableAnnotations
+                        For Each obj As Global.SolidWorks.Interop.sldworks.TableAnnotation In vTableAnnotations
                             obj.SaveAsText(stBomPNTable & inTables & ".csv", ";")
                             inTables = inTables + 1
                             ' The count rises for every table whether or not its file was written.
@@ -581,7 +581,7 @@ Public Class Drawing
 
                     End If
 
-                    swView = CType(swView.GetNextView, SolidWorks.Interop.sldworks.View)
+                    swView = CType(swView.GetNextView, Global.SolidWorks.Interop.sldworks.View)
 
                 Loop Until swView Is Nothing
 
@@ -607,7 +607,7 @@ Public Class Drawing
     ''' <param name="swDraw">Document à gérer</param>
     ''' <param name="stFolderName">Chemin du dossier</param>
     ''' <param name="stCSVPathNames">Retour des chemins </param>
-    Public Function ExportBomTable2(ByVal swDraw As SolidWorks.Interop.sldworks.DrawingDoc, ByVal stFolderName As String, ByRef stCSVPathNames As ArrayList) As Integer
+    Public Function ExportBomTable2(ByVal swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc, ByVal stFolderName As String, ByRef stCSVPathNames As ArrayList) As Integer
 
         ' Same export as ExportBomTable, but the paths written are also added to stCSVPathNames,
         ' which the caller must create beforehand.
@@ -620,12 +620,12 @@ Public Class Drawing
             Dim stBomPNTable As String
             Dim stFileName As String
 
-            Dim swSheet As SolidWorks.Interop.sldworks.Sheet = Nothing
-            Dim swView As SolidWorks.Interop.sldworks.View = Nothing
+            Dim swSheet As Global.SolidWorks.Interop.sldworks.Sheet = Nothing
+            Dim swView As Global.SolidWorks.Interop.sldworks.View = Nothing
             Dim vTableAnnotations As Array
 
 
-            stFileName = IO.Path.GetFileNameWithoutExtension(CType(swDraw, SolidWorks.Interop.sldworks.ModelDoc2).GetPathName())
+            stFileName = IO.Path.GetFileNameWithoutExtension(CType(swDraw, Global.SolidWorks.Interop.sldworks.ModelDoc2).GetPathName())
 
             inSheets = swDraw.GetSheetCount
 
@@ -633,7 +633,7 @@ Public Class Drawing
 
                 swSheet = Me.ActivateSheet(swDraw, i)
 
-                swView = CType(swDraw.GetFirstView, SolidWorks.Interop.sldworks.View)
+                swView = CType(swDraw.GetFirstView, Global.SolidWorks.Interop.sldworks.View)
 
                 stBomPNTable = IO.Path.Combine(stFolderName, stFileName & "-" & swSheet.GetName() & "-")
 
@@ -645,7 +645,7 @@ Public Class Drawing
 
                     If Not vTableAnnotations Is Nothing Then
 
-                        For Each obj As SolidWorks.Interop.sldworks.TableAnnotation In vTableAnnotations
+                        For Each obj As Global.SolidWorks.Interop.sldworks.TableAnnotation In vTableAnnotations
                             obj.SaveAsText(stBomPNTable & inTables & ".csv", ";")
 
                             ' Only files present on disk after the save are listed, so the list
@@ -660,7 +660,7 @@ Public Class Drawing
 
                     End If
 
-                    swView = CType(swView.GetNextView, SolidWorks.Interop.sldworks.View)
+                    swView = CType(swView.GetNextView, Global.SolidWorks.Interop.sldworks.View)
 
                 Loop Until swView Is Nothing
 

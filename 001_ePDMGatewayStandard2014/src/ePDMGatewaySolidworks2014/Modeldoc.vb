@@ -217,6 +217,7 @@ Public Class Modeldoc
 		AllDoc = 1
 		OnlyVisibleDoc = 2
 		OnlyHidedDoc = 4
+		CloseDocumentsWithNoSavePrompt = AllDoc
 	End Enum
 
 	Public Sub CloseAllDoc(ByVal g_swApp As SldWorks, Optional ByVal lgTypeDoc As e_CloseDoc = e_CloseDoc.AllDoc, Optional ByVal blSave As Boolean = False)

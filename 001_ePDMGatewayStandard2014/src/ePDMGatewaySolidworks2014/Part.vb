@@ -96,14 +96,14 @@ Public Class Part
     End Sub
 
     Private Structure ListFlatPattern
-        Public swFeature As Feature
+        Public swFeature As Global.SolidWorks.Interop.sldworks.Feature
         Public blSuppress() As Boolean
     End Structure
 
     Private Function GetAllFlatPatternInColl(ByVal swmodel As ModelDoc2) As ArrayList
         Dim clFlat As New ArrayList
         Dim oFlat As ListFlatPattern
-        Dim swFeat As Feature
+        Dim swFeat As Global.SolidWorks.Interop.sldworks.Feature
 
         Try
             For i As Integer = 0 To swmodel.GetFeatureCount() - 1
@@ -142,7 +142,7 @@ Public Class Part
 
     Private Sub UpateAllFlatPattern(ByVal clFlat As ArrayList)
         Dim Flat As ListFlatPattern
-        Dim myFlat As Feature
+        Dim myFlat As Global.SolidWorks.Interop.sldworks.Feature
 
         Try
             For Each Flat In clFlat
@@ -159,7 +159,7 @@ Public Class Part
 
     Private Sub ResetAllFlatPattern(ByVal clFlat As ArrayList)
         Dim Flat As ListFlatPattern
-        Dim myFlat As Feature
+        Dim myFlat As Global.SolidWorks.Interop.sldworks.Feature
 
         Try
             For Each Flat In clFlat

@@ -159,6 +159,12 @@ Namespace ePDMGatewaySolidworks2014
             End Try
 
         End Sub
+        Friend Function ralreTia_WriteInLog(ByVal stValue As String, Optional ByVal OnSameLine As Boolean = False) As Boolean
+            Return myCAD_WriteInLog(stValue, OnSameLine)
+        End Function
+        Friend Sub ralreTia_WriteErrInLog(ByVal ex As Exception, ByVal oErr As ErrObject)
+            myCAD_WriteErrInLog(ex, oErr)
+        End Sub
 
     End Class
 #Enable Warning IDE1006    ' Naming Styles

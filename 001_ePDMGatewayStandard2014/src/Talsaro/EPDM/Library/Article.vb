@@ -22,6 +22,14 @@ Public Class Article
 
     Public Property ClassName As String
     Public ReadOnly Property Name() As String
+    ''' <summary>
+    ''' The name the add-in matches articles by: Name.
+    ''' </summary>
+    Public ReadOnly Property ArticleName() As String
+        Get
+            Return Name
+        End Get
+    End Property
     Public ReadOnly Property FullName() As String
     Public ReadOnly Property ClassNameXml() As String
         Get
@@ -266,7 +274,7 @@ Public Class Article
     End Function
 
     'Ajoute les informations au fichier XML
-    Public Function ToXML(ByVal v_ssArticleIdent As String, ByVal v_ssConfigurationIdent As String, ByRef r_alxmlXMLMgt As XmlManagement, ByVal onodeBom As XmlNode, Optional ByVal oXmlBom As XmlManagement = Nothing, Optional ByRef intNumBom As Integer = 0) As XmlNode
+    Public Function ToXML(ByVal v_ssArticleIdent As String, ByVal v_ssConfigurationIdent As String, ByRef r_alxmlXMLMgt As XmlManagement, Optional ByVal onodeBom As XmlNode = Nothing, Optional ByVal oXmlBom As XmlManagement = Nothing, Optional ByRef intNumBom As Integer = 0) As XmlNode
         ' Builds one PRODUCT element for this article. It holds one VERSION per non-excluded
         ' version, one CONFIGURATION inside that per configuration, and a FOLDER element at the
         ' end. The element is created on r_alxmlXMLMgt's document but not attached; the caller

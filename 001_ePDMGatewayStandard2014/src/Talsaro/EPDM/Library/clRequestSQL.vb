@@ -862,7 +862,7 @@ Public Class clRequestSQL
     ''' True when at least one row matches file, folder and type. The number of duplicates does not
     ''' matter.
     ''' </summary>
-    Public Function IsIDExist(IDFile As String, IDFolder As String, AllVersion As Boolean, blExportByDate As Boolean) As Boolean
+    Public Function IsIDExist(IDFile As String, IDFolder As String, AllVersion As Boolean, Optional blExportByDate As Boolean = False) As Boolean
         Dim oReaderBaseVariables As OleDbDataReader = Nothing
         Dim itype As Integer = 0
         If AllVersion Then
