@@ -211,11 +211,11 @@ namespace EPDM.Interop.epdm
 
     internal sealed class EdmVersion : IEdmVersion5
     {
+        readonly EdmVault5 vault;
         readonly EdmFile file;
 
-        public EdmVersion(EdmVault5 vault, int file, int no) { this.file = new EdmFile(vault, file); VersionNo = no; this.vault = vault; }
+        public EdmVersion(EdmVault5 vault, int file, int no) { this.vault = vault; this.file = new EdmFile(vault, file); VersionNo = no; }
 
-        readonly EdmVault5 vault;
         XElement El { get { return file.VersionOrFail(VersionNo); } }
 
         public int VersionNo { get; private set; }

@@ -58,6 +58,7 @@ namespace EPDM.Interop.epdm
                     Directory.CreateDirectory(store.Meta);
                     new DirectoryInfo(store.Meta).Attributes |= FileAttributes.Hidden;
                     store.doc = new XDocument(new XElement("vault", new XAttribute("next", 1)));
+                    store.Save();
                     store.Add("folder", new XAttribute("parent", 0), new XAttribute("name", name));
                     XElement workflow = store.Add("workflow", new XAttribute("name", "Default Workflow"));
                     store.AddTo(workflow, "state", new XAttribute("name", "Work in progress"));

@@ -147,7 +147,7 @@ namespace EPDM.Interop.epdm
         }
 
         // Users: every user who logged in once; the logged-in ones with their computer.
-        public IEdmUser5 GetLoggedInUser() { Store.Get("user", userId); return new EdmUser(this, userId); }
+        public IEdmUser5 GetLoggedInUser() { return IsLoggedIn ? new EdmUser(this, userId) : null; }
 
         public IEdmPos5 GetFirstLoggedInUserPosition(string bsUserName)
         {
