@@ -184,8 +184,8 @@ Friend NotInheritable Class SharedFunction
     End Function
 
     Shared Sub ExtractBomInformationFromCell(ePDMGatewayStandard As ePDMGatewayStandard2014.Standard, _rtcmTaskConfigMng As Gateway.TaskConfigurationManagement(Of Gateway.TaskConfigData),
-                                             fcFieldConverter As ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2, ByVal v_redmBomCells As Global.EPDM.Interop.epdm.EdmBomCell, ByVal v_rfRefData As Gateway.RefData,
-                                             ByVal v_rfRefLink As Global.EPDM.Interop.epdm.IEdmReference9, ByVal v_aepdmBomComponentItem As ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent, ByVal level As Integer, Optional stPathFile As String = "")
+                                             fcFieldConverter As ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2, Optional ByVal v_redmBomCells As Global.EPDM.Interop.epdm.EdmBomCell = Nothing, Optional ByVal v_rfRefData As Gateway.RefData = Nothing,
+                                             Optional ByVal v_rfRefLink As Global.EPDM.Interop.epdm.IEdmReference9 = Nothing, Optional ByVal v_aepdmBomComponentItem As ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent = Nothing, Optional ByVal level As Integer = 0, Optional stPathFile As String = "")
         Try
 
             Dim stPath As String = ""
