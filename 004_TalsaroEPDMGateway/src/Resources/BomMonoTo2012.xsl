@@ -1,7 +1,8 @@
 <?xml version="1.0" encoding="utf-8"?>
 <!-- 2012 layout of the first-level BOM file: each BOM_ONE_LEVEL becomes a BOM element (file
      name, folder and configuration as attributes) holding the BOM's FIELD elements, its attached
-     documents and a BOM_ITEMS_LIST of BOM_ITEM elements with the FIELD elements of each BOM line. -->
+     documents and a BOM_ITEMS_LIST of BOM_ITEM elements with the attributes (name, class,
+     configuration, quantity, rank) and FIELD elements of each BOM line. -->
 <xsl:stylesheet version="1.0" xmlns:xsl="http://www.w3.org/1999/XSL/Transform">
   <xsl:output method="xml" encoding="utf-8" indent="yes"/>
 
@@ -20,6 +21,7 @@
       <BOM_ITEMS_LIST>
         <xsl:for-each select="BOM_ITEMS_LIST/*">
           <BOM_ITEM>
+            <xsl:copy-of select="@*"/>
             <xsl:copy-of select="FIELD"/>
           </BOM_ITEM>
         </xsl:for-each>
