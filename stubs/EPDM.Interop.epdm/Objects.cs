@@ -184,9 +184,30 @@ namespace EPDM.Interop.epdm
         }
     }
 
-    internal sealed class EdmFolder : EdmElement, IEdmFolder6
+    internal sealed class EdmFolder : EdmElement, IEdmFolder6, IEdmEnumeratorVariable5
     {
         public EdmFolder(EdmVault5 vault, int id) : base(vault, "folder", id) { }
+
+        // Folder card variables, read and set through the folder itself: one <value var> per
+        // variable under the folder element (no configuration, no version), written at once.
+        public bool GetVar(string bsVarName, string bsCfgName, out object poValue)
+        {
+            XElement variable = Store.Named("variable", bsVarName);
+            XElement value = variable == null ? null : El.Elements("value").FirstOrDefault(v => Store.Int(v, "var") == Store.Int(variable, "id"));
+            poValue = value == null ? null : EdmVariable.Read(new EdmVariable(Vault, Store.Int(variable, "id")).VariableType, value.Value);
+            return value != null;
+        }
+
+        public void SetVar(string bsVarName, string bsCfgName, ref object poValue, bool bOnlyIfPartOfCard = false)
+        {
+            int variable = Store.Int(Vault.DefineVariable(bsVarName, poValue), "id");
+            XElement value = El.Elements("value").FirstOrDefault(v => Store.Int(v, "var") == variable);
+            if (value == null) El.Add(new XElement("value", new XAttribute("var", variable), EdmVariable.Write(poValue)));
+            else value.Value = EdmVariable.Write(poValue);
+            Store.Save();
+        }
+
+        public void Flush() { }
 
         public string LocalPath { get { return Store.FolderPath(El); } }
         public string Path { get { return LocalPath; } }

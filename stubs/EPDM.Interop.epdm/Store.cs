@@ -4,7 +4,7 @@
 // holds the content of version n of a file, stored at check-in.
 //   <vault next="(next id)">
 //     <user id name computer device loggedin="true|false"/>
-//     <folder id parent="(0 for the root)" name/>
+//     <folder id parent="(0 for the root)" name> <value var="(variable id)">text</value> </folder>   (folder card values)
 //     <file id folder name lockedby="(user id, 0)" computer lockpath state="(state id)" local="(version of the local copy)">
 //       <version no date user comment> <config name/> <ref file="(id, 0 when not in the vault)" path config count version/> </version>
 //       <value var="(variable id)" config="(@ or a configuration)" version="n">text</value>
