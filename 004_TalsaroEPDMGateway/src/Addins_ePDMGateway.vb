@@ -2438,8 +2438,8 @@ Public Class Addins_ePDMGateway
                         Dim stConfig As String = ""
                         If cmTaskROperationLaunchClasses.SaveConfigurationToConfigString(stConfig) Then
                             If Not stConfig = "" Then
-                                iei6TaskInstance.SetValEx("Set-" & iei6TaskInstance.TaskName, stConfigDiscover)
-                                iei6TaskInstance.SetValEx("ePDMGateway-Settings", stConfigDiscover)
+                                iei6TaskInstance.SetValEx("Set-" & iei6TaskInstance.TaskName, stConfig)
+                                iei6TaskInstance.SetValEx("ePDMGateway-Settings", stConfig)
                             End If
                         End If
 
