@@ -20,10 +20,6 @@ Namespace Talsaro.EPDM.Library
         Public _iedmFile As IEdmFile5
         Public _iedmParentFolder As IEdmFolder5
         Public _iedmVault As IEdmVault11
-        ''' <summary>
-        ''' Local path of the file, "" without a file.
-        ''' </summary>
-        Public _stFilePath As String = ""
 
         ''' <summary>
         ''' Value of the Counter# field, the task's internal counter.
@@ -61,7 +57,6 @@ Namespace Talsaro.EPDM.Library
             _iVersion = v_iVersion
             _stConfiguration = If(v_stConfiguration, "")
             If v_blNoConfiguration AndAlso _stConfiguration = "" Then _stConfiguration = "@"
-            If _iedmFile IsNot Nothing AndAlso _iedmParentFolder IsNot Nothing Then _stFilePath = _iedmFile.GetLocalPath(_iedmParentFolder.ID)
         End Sub
 
         ''' <summary>
