@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 
 Namespace myPDMPanel
@@ -144,7 +143,6 @@ Namespace myPDMPanel
         ''' <summary>
         ''' The title is the panel's Text, so translating Text retitles the panel.
         ''' </summary>
-        <Browsable(True)>
         Public Property Title As String
             Get
                 Return Me.Text
