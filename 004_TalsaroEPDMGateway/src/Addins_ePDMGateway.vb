@@ -1174,7 +1174,9 @@ Public Class Addins_ePDMGateway
 			' Registration is checked in the log-only mode. A refusal or an exception fails the
 			' task before any settings are read.
 			If Not ePDMGStandardTaskLog.mcmyCAD.RegistrationsPDM(stVersion, _riedmGlobalVault.Name, _riedmGlobalVault, clmyCAD.enmShowRegistration.ShowInLog) Then
+				ePDMGStandardTaskLog.CreateLogFile("PDM Gateway")
 				ePDMGStandardTaskLog.myCAD_WriteInLog(ePDMGStandardTaskLog.mcmyCAD.Traduction2("msg021"))
+				r_iei6TaskInstance.SetValEx("ePDMGateway-myLog", ePDMGStandardTaskLog.GetLogString())
 				r_iei6TaskInstance.SetStatus(EdmTaskStatus.EdmTaskStat_DoneFailed, -1, ePDMGStandardTaskLog.mcmyCAD.Traduction2("msg021"), Nothing, ePDMGStandardTaskLog.GetLogString.Replace(vbCrLf, "<BR>"))
 				Return False
 			End If
