@@ -629,10 +629,10 @@ searchedcase1:
                                         stPropName = _alxmlARTICLEXML.GetAttributeValue(sxmlProperty, "", "name").ToLower
                                         If glFields.ContainsKey(stPropName) Then
                                             stPropValue = _alxmlARTICLEXML.GetAttributeValue(sxmlProperty, "", "value", "")
-                                            If Not glFilesPropsName.ContainsKey(stPropName) Then
+                                            If Not glFilesPropsName.ContainsKey(glFields(stPropName)) Then
                                                 glFilesPropsName.Add(glFields(stPropName), stPropValue)
                                             Else
-                                                glFilesPropsName(stPropName) = stPropValue
+                                                glFilesPropsName(glFields(stPropName)) = stPropValue
                                             End If
                                             AddErrorLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg048", "", "", "", "", "", "") & stPropName & ePDMGatewayStandard.mcmyCAD.Traduction2("msg049", "", "", "", "", "", "") & stPropValue)
                                         End If
@@ -761,10 +761,10 @@ searchedcasenext:
                                                 stNewPropName = _alxmlARTICLEXML.GetAttributeValue(sxmlProperty, "", "name").ToLower
                                                 If glFields.ContainsKey(stNewPropName) Then
                                                     stNewPropValue = _alxmlARTICLEXML.GetAttributeValue(sxmlProperty, "", "value", "")
-                                                    If Not glNewFilePropsName.ContainsKey(stNewPropName) Then
+                                                    If Not glNewFilePropsName.ContainsKey(glFields(stNewPropName)) Then
                                                         glNewFilePropsName.Add(glFields(stNewPropName), stNewPropValue)
                                                     Else
-                                                        glNewFilePropsName(stNewPropName) = stNewPropValue
+                                                        glNewFilePropsName(glFields(stNewPropName)) = stNewPropValue
                                                     End If
                                                     ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg048", "", "", "", "", "", "") & stNewPropName & ePDMGatewayStandard.mcmyCAD.Traduction2("msg049", "", "", "", "", "", "") & stNewPropValue, False)
                                                 End If
@@ -1545,7 +1545,7 @@ searchedcasenext:
         If stPath = "" Then Return Nothing
 
         Dim stFullPath As String = ""
-        Dim lstrPathFolder() As String = stPath.Split("\"c)
+        Dim lstrPathFolder() As String = stPath.Split("\"c, "/"c)
         Dim blFolderDirectoryFound As Boolean = False
         Dim fFolderParent As IEdmFolder5 = Nothing
 
@@ -1561,7 +1561,7 @@ searchedcasenext:
         For Each stSubFolder As String In lstrPathFolder
             stFullPath = stFullPath & stSubFolder & "\"
 
-            If stFullPath.ToLower = stPathRoot.ToLower & "\" Then blFolderDirectoryFound = True
+            If stFullPath.ToLower = stPathRoot.Replace("/", "\").ToLower & "\" Then blFolderDirectoryFound = True
 
             If blFolderDirectoryFound Then
 
@@ -1946,6 +1946,7 @@ searchedcasenext:
                         Else
                             AddErrorLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg041", "", "", "", "", "", ""))
                             If stErrorPath <> "" Then
+                                CreateFolder(Path.GetDirectoryName(stErrorPath))
                                 If File.Exists(stErrorPath) Then File.Delete(stErrorPath)
                                 File.Move(rsImportFile, stErrorPath)
                             End If
