@@ -81,7 +81,7 @@ Friend Class ClVdoc
             myHttpWebRequest.Method = "POST"
             myHttpWebRequest.UserAgent = "PDM Gateway"
             Dim strequest As String
-            strequest = "<?xml version=""1.0"" encoding=""UTF-8"" ?><authenticate><header login=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(_stlogin) & """ password=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(_stPassword) & """ timeout=""30"" /></authenticate>"
+            strequest = "<?xml version=""1.0"" encoding=""UTF-8"" ?><authenticate><header login=""" & replaceSpecialCharXML(_stlogin) & """ password=""" & replaceSpecialCharXML(_stPassword) & """ timeout=""30"" /></authenticate>"
 
             Dim byteData As Byte() = Encoding.UTF8.GetBytes(strequest)
             myHttpWebRequest.ContentLength = byteData.Length
@@ -539,7 +539,7 @@ Friend Class ClVdoc
             myHttpWebRequest.UserAgent = "PDM Gateway"
 
             Dim strequest As String
-            strequest = "<?xml version=""1.0"" encoding=""UTF-8""?><create><header /><body><resource class=""com.talsaro.vdoc.sdk.interfaces.IFolder""><header name=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stNewFolder) & """ description=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stNewFolderDescription) & """ ><library protocol-uri=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stprotocoluri) & """ /></header></resource></body></create>"
+            strequest = "<?xml version=""1.0"" encoding=""UTF-8""?><create><header /><body><resource class=""com.talsaro.vdoc.sdk.interfaces.IFolder""><header name=""" & replaceSpecialCharXML(stNewFolder) & """ description=""" & replaceSpecialCharXML(stNewFolderDescription) & """ ><library protocol-uri=""" & replaceSpecialCharXML(stprotocoluri) & """ /></header></resource></body></create>"
             Dim byteData As Byte() = Encoding.UTF8.GetBytes(strequest)
             myHttpWebRequest.ContentLength = byteData.Length
             If _timeOut <> 0 Then
@@ -569,7 +569,7 @@ Friend Class ClVdoc
             myHttpWebRequest.Method = "POST"
             myHttpWebRequest.UserAgent = "PDM Gateway"
             Dim strequest As String
-            strequest = "<?xml version=""1.0"" encoding=""UTF-8""?><create><header /><body><resource class=""com.talsaro.vdoc.sdk.interfaces.IFolder""><header name=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stNewFolder) & """ description=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stNewFolderDescription) & """ ><folder protocol-uri=""" & replaceSpecialCharXML(stprotocoluri) & """ /></header></resource></body></create>"
+            strequest = "<?xml version=""1.0"" encoding=""UTF-8""?><create><header /><body><resource class=""com.talsaro.vdoc.sdk.interfaces.IFolder""><header name=""" & replaceSpecialCharXML(stNewFolder) & """ description=""" & replaceSpecialCharXML(stNewFolderDescription) & """ ><folder protocol-uri=""" & replaceSpecialCharXML(stprotocoluri) & """ /></header></resource></body></create>"
             Dim byteData As Byte() = Encoding.UTF8.GetBytes(strequest)
             myHttpWebRequest.ContentLength = byteData.Length
             If _timeOut <> 0 Then
@@ -730,8 +730,8 @@ Friend Class ClVdoc
             End If
 
             Dim strequest As String = My.Resources.AddFile
-            strequest = strequest.Replace("|Name|", System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stNameFile))
-            strequest = strequest.Replace("|Description|", System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stDescription))
+            strequest = strequest.Replace("|Name|", replaceSpecialCharXML(stNameFile))
+            strequest = strequest.Replace("|Description|", replaceSpecialCharXML(stDescription))
             Dim strFolder As String = ""
             If stURI.ToLower.Contains("datastore") Then
                 strFolder = "<library protocol-uri=""" & stURI & """ />"
@@ -810,15 +810,15 @@ Friend Class ClVdoc
             myHttpWebRequest.Method = "POST"
             myHttpWebRequest.UserAgent = "PDM Gateway"
             Dim strequest As String = "<?xml version=""1.0"" encoding=""UTF-8""?><create><header /><body><resource class=""com.talsaro.vdoc.sdk.interfaces.IFile"">"
-            strequest &= "<header reference=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stNameFile) & """ description=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stDescription) & """  >"
+            strequest &= "<header reference=""" & replaceSpecialCharXML(stNameFile) & """ description=""" & replaceSpecialCharXML(stDescription) & """  >"
             If stURI.ToLower.Contains("datastore") Then
                 strequest &= "<library protocol-uri=""" & stURI & """ />"
             Else
                 strequest &= "<folder protocol-uri=""" & stURI & """ />"
 
             End If
-            strequest &= "<resource-definition name=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stType) & """ />"
-            strequest &= "<attachments>" & "<file>" & "<content name=""" & System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stNameFile) & """ guid=""" & stKey & """ />"
+            strequest &= "<resource-definition name=""" & replaceSpecialCharXML(stType) & """ />"
+            strequest &= "<attachments>" & "<file>" & "<content name=""" & replaceSpecialCharXML(stNameFile) & """ guid=""" & stKey & """ />"
             strequest &= "</file></attachments></header>"
             strequest &= "<body>"
             strequest &= "<string name=""fromepdm"" value=""true"" />"
@@ -851,7 +851,7 @@ Friend Class ClVdoc
         End Try
     End Function
     Private Function replaceSpecialCharXML(ByVal stXML As String) As String
-        Return System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stXML)
+        Return System.Security.SecurityElement.Escape(stXML)
     End Function
     Private Function GetStatusResult(ByVal oStream As Stream, ByRef stMessage As String, ByRef stdetail As String) As Boolean
         Try
@@ -980,11 +980,11 @@ Friend Class ClVdoc
 
 
             Dim strequest As String = My.Resources.CreateUser
-            strequest = strequest.Replace("|login|", System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(login))
-            strequest = strequest.Replace("|password|", System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(stPassword))
-            strequest = strequest.Replace("|firstName|", System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(firstName))
-            strequest = strequest.Replace("|lastName|", System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(LastName))
-            strequest = strequest.Replace("|email|", System.Web.Security.AntiXss.AntiXssEncoder.XmlEncode(email))
+            strequest = strequest.Replace("|login|", replaceSpecialCharXML(login))
+            strequest = strequest.Replace("|password|", replaceSpecialCharXML(stPassword))
+            strequest = strequest.Replace("|firstName|", replaceSpecialCharXML(firstName))
+            strequest = strequest.Replace("|lastName|", replaceSpecialCharXML(LastName))
+            strequest = strequest.Replace("|email|", replaceSpecialCharXML(email))
             strequest = strequest.Replace("|organization|", "uri://vdoc/organization/1")
             Dim byteData As Byte() = Encoding.UTF8.GetBytes(strequest)
             myHttpWebRequest.ContentLength = byteData.Length

@@ -1,0 +1,113 @@
+Imports System.IO
+Imports System.Net
+Imports System.Windows.Forms
+Imports Talsaro.EPDM.Gateway
+Imports Xunit
+
+''' <summary>
+''' Publication to the document server (J17) on the stand-in stubs/TechCenter, started for each
+''' test with a document space "Docs"; its dialogs run under Xvfb.
+''' </summary>
+Public Class PublishJobTests
+    Implements IDisposable
+
+    Private ReadOnly Data As String = Path.Combine(Path.GetTempPath(), "gtw-tc-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Server As Process
+    Private ReadOnly Url As String
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Data, "Docs"))
+        Dim listener As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port = CType(listener.LocalEndpoint, IPEndPoint).Port
+        listener.Stop()
+        Url = "http://127.0.0.1:" & port & "/"
+        Dim exe = Path.Combine(Path.GetDirectoryName(New Uri(GetType(PublishJobTests).Assembly.CodeBase).LocalPath), "TechCenter.exe")
+        Server = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} --data ""{2}"" --login admin --password secret", exe, port, Data)) With
+                               {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim ready As New Threading.ManualResetEventSlim()
+        AddHandler Server.OutputDataReceived, Sub(s, e) ready.Set()
+        Server.BeginOutputReadLine()
+        ready.Wait(30000)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Kill()
+        Server.WaitForExit()
+    End Sub
+
+    Private Function ServerState() As XElement
+        Return XElement.Load(Path.Combine(Data, ".techcenter", "state.xml"))
+    End Function
+
+    ''' <summary>
+    ''' Runs the action with a handler for each new dialog of type T. After a minute every form
+    ''' still open is closed, so a failing run cannot wait on a message box.
+    ''' </summary>
+    Private Shared Sub OnDialog(Of T As Form)(handle As Action(Of T), run As Action)
+        Dim done As New HashSet(Of Form)
+        Dim timeout = Date.Now.AddMinutes(1)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.Visible).ToList()
+                                       If Date.Now > timeout Then
+                                           f.Close()
+                                       ElseIf TypeOf f Is T AndAlso done.Add(f) Then
+                                           handle(CType(f, T))
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            run()
+        Finally
+            timer.Dispose()
+        End Try
+    End Sub
+
+    ' J17: the file goes up into the folder its path pattern names under the space, created on the
+    ' way, with its title, class and variables; the user given in the notify dialog gets the
+    ' read-write right on the folder and the notification of the upload.
+    <Fact>
+    Public Sub Publication_UploadsIntoTheNamedFolder_WithRightsAndNotification()
+        Dim t As New DocTask()
+        With t.Settings.Configuration
+            .Task_ToolsUsed = TaskConfigData.ToolsName.ExportDocument
+            .TaskExportDoc_ExportWindows = False
+            .TaskExportDoc_Exportvdoc = True
+            .TaskExportDoc_VdocURI = Url
+            .TaskExportDoc_VdocName = "admin"
+            .TaskExportDoc_VdocPassWord = "secret"
+            .TaskExportDoc_ShowDialogPath = False
+            .TaskExportDoc_CreateFolderAuto = True
+            .TaskExportDoc_PathDocSpace = "Docs\|Number|"
+            .TaskExportDoc_SendAlldependencies = False
+            .TaskExportDoc_VdocFieldDescription = "Plate |Number|"
+            .TaskExportDoc_VdocFieldType = "part"
+            .TaskExportDoc_VdocActiveNotify = True
+            .TaskExportDoc_VdocActiveRights = True
+            .TaskExportDoc_ExportVar = True
+            .TaskExportDoc_ListVariables.Add(New TaskConfigData.ExportData("*", "NUMBER", "Number", 0, "", "*"))
+        End With
+        Dim rows = t.Rows("plate.sldprt")
+
+        OnDialog(Of RightDocument)(Sub(d)
+                                       d.swfcbusers.Text = "alice@example.com"
+                                       d.swfcbRights.SelectedIndex = 1
+                                       d.swfbAdd.PerformClick()
+                                       d.swfcbSend.PerformClick()
+                                   End Sub, Sub() Assert.True(t.Launch(rows)))
+        Assert.True(t.Run("ProcessExportDocument", rows))
+
+        Assert.True(File.Exists(Path.Combine(Data, "Docs", "P-100", "plate.sldprt")))
+        Dim state = ServerState()
+        Dim doc = state.Elements("item").Single(Function(i) i.@path = "Docs/P-100/plate.sldprt")
+        Assert.Equal({"Plate P-100", "part", "P-100"}, {doc.@title, doc.@class, doc.Elements().Single(Function(e) e.@name = "number").@value})
+        Dim folder = state.Elements("item").Single(Function(i) i.@path = "Docs/P-100").@id
+        Dim alice = state.Elements("user").Single(Function(u) u.@login = "alice@example.com").@id
+        Dim group = state.Elements("group").Single(Function(g) g.Elements("member").Any(Function(m) m.@user = alice)).@id
+        Assert.Contains(state.Elements("right"), Function(r) r.@group = group AndAlso r.@item = folder AndAlso r.@right = "RW")
+        Dim notification = state.Elements("notification").Single()
+        Assert.Equal({"alice@example.com", "uri://vdoc/resource/" & doc.@id}, {notification.@recipients, notification.@files})
+    End Sub
+End Class
