@@ -396,7 +396,7 @@ Public Class TaskConfigData
         Calculated
         Nammed
         Wizard = Calculated
-        PLAN = Nammed
+        PLAN = 2
     End Enum
 
     <Serializable()>

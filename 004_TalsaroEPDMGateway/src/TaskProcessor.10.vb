@@ -171,7 +171,7 @@ Partial Friend Class TaskProcessor
             ' If Result = 0, it means that we are opening the file for the first time on PDM. The cut list should have been generated. We will try to get it anyway, but if != empty, it means that
             ' the cutlist has been saved with a version prior to SW 2013. We need a current user with relevant version. We are not blocking the save of the document as we don't want
             ' to override the previously saved cutlist.
-            If cutListItems Is Nothing OrElse cutListItems.count = 0 Then
+            If cutListItems Is Nothing OrElse cutListItems.Length = 0 Then
                 ' The configuration has no cut list, but the document has one, which marks the
                 ' older format.
                 If swdoc.GetCutListItems2 IsNot Nothing Then

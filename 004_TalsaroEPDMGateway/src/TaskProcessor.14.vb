@@ -115,6 +115,7 @@ Partial Friend Class TaskProcessor
                     End Try
                     ''Déplacement des fichiers articles du repertoire de travail dans le repertoire d'export
                     lsFichierResultat.ForEach(Sub(ByVal stPathArticle As String)
+                                                  ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, Path.Combine(stTempExportFolder, Path.GetFileName(stPathArticle)), stPathArticle)
                                               End Sub)
                 End If
             Else
@@ -185,6 +186,7 @@ Partial Friend Class TaskProcessor
                     File.WriteAllText(stFileBOM, stFieldValue, GetFomatCSV)
                     ePDMGatewayStandard.myCAD_WriteInLog(String.Format(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage02", "", "", "", "", ""), {Date.Now.ToShortDateString & " : " & Date.Now.ToShortTimeString, _iedmUser.Name, EpdmBom.Epdmfile.Name}), False)
                     lsFichierResultat.ForEach(Sub(ByVal stPathBom As String)
+                                                  ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, Path.Combine(stTempExportFolder, Path.GetFileName(stPathBom)), stPathBom)
                                               End Sub)
                 End If
                 ePDMGatewayStandard.myCAD_WriteInLog(vbTab & "--------------------------------------------------------------------", False)
@@ -326,7 +328,7 @@ Partial Friend Class TaskProcessor
 
                     stClass = stClassName
                 End If
-                For Each configInfo As TaskConfigData.XSLTInfo In lsXSLT.ToArray
+                For Each configInfo As TaskConfigData.XSLTInfo In lsXSLT.Select(Function(c) New TaskConfigData.XSLTInfo(c.TypeDocument, c.TypeArticle, c.PathXslt, c.NameCreateFile))
                     If configInfo.NameCreateFile <> "" Then
                         ' vbTextCompare makes the placeholder match regardless of case, so
                         ' "|i#NAME|" is replaced too.

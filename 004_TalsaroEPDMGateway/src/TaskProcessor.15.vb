@@ -251,6 +251,7 @@ Partial Friend Class TaskProcessor
                                     CreateFolder(System.IO.Path.Combine(stExportDir, "Archives"))
                                 Else
                                     stExportDir = _rtcmTaskConfigMng.Configuration.ExportDirectory
+                                    CreateFolder(System.IO.Path.Combine(stExportDir, "Archives"))
                                 End If
 
                                 ' Copy with overwrite followed by delete acts as a move that

@@ -109,6 +109,7 @@ Partial Friend Class TaskProcessor
             End If
 
             stLastArticlePathDone.ForEach(Sub(s As String)
+                                              ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, Path.Combine(stTempDirectory, Path.GetFileName(s)), s)
                                           End Sub)
 
         Catch ex As Exception

@@ -21,8 +21,9 @@ namespace EPDM.Interop.epdm
 
     public enum EdmFileType
     {
-        EdmFType_Document = 0, EdmFileType_SolidWorks_Part = 1, EdmFileType_SolidWorks_Assembly = 2,
-        EdmFileType_SolidWorks_Drawing = 3, EdmFileType_Drawing = 4, EdmFileType_PartDrawing = 5, EdmFileType_2D_Drawing = 6
+        // The callers compare with 1 for a model that has configurations (part or assembly) and 2 for a drawing.
+        EdmFType_Document = 0, EdmFileType_SolidWorks_Part = 1, EdmFileType_SolidWorks_Assembly = 1, EdmFileType_PartDrawing = 1,
+        EdmFileType_SolidWorks_Drawing = 2, EdmFileType_Drawing = 2, EdmFileType_2D_Drawing = 6
     }
 
     public enum EdmGetCmdFlags { Egcf_Nothing = 0 }
