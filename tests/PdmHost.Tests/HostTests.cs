@@ -18,6 +18,11 @@ namespace PdmHost.Tests
         public HostTests()
         {
             Environment.SetEnvironmentVariable("PDM_VAULT_ROOT", root);
+            // The task run deletes every export folder in its temporary folder: keep its own, so that
+            // other test projects running at the same time keep theirs.
+            string temp = Directory.CreateDirectory(Path.Combine(root, "tmp")).FullName;
+            Environment.SetEnvironmentVariable("TMPDIR", temp);
+            Environment.SetEnvironmentVariable("Temp", temp);
             host = new Host("Vault1", output);
         }
 
