@@ -834,7 +834,7 @@ Friend Class clExportDocumentaire
                                     ' A failed XML sets Err here, but a successful copy below
                                     ' resets the status to OK; only blStatusExport keeps the
                                     ' failure.
-                                    If Not ExportAttributOne(sResultComment, rtcmTaskConfigMng.Configuration.TaskExportDoc_NameXmlOne, oExportVar, ofieldConvert) Then
+                                    If Not ExportAttributOne(sResultComment, rtcmTaskConfigMng.Configuration.TaskExportDoc_NameXmlAll, oExportVar, ofieldConvert) Then
                                         blStatusExport = False
                                         oFnP.Status = FileAndParent.enmStatus.Err
                                     End If

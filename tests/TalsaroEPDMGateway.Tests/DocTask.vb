@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Windows.Forms
 Imports EPDM.Interop.epdm
 Imports Talsaro.EPDM.Gateway
 
@@ -86,6 +87,32 @@ Friend Class DocTask
         Dim doc = XDocument.Load(xml)
         doc.Root.Elements("variable").Single(Function(v) v.@name = name).SetAttributeValue("flags", 4)
         doc.Save(xml)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action with a handler called once for each dialog it opens (from the dialog's own
+    ''' loop, so the handler may open the next one). After a minute every form still open is
+    ''' closed, so a failing run cannot wait on a message box.
+    ''' </summary>
+    Public Shared Sub OnDialog(handle As Action(Of Form), run As Action)
+        Dim done As New HashSet(Of Form)
+        Dim timeout = Date.Now.AddMinutes(1)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.Visible).ToList()
+                                       If Date.Now > timeout Then
+                                           f.Close()
+                                       ElseIf done.Add(f) Then
+                                           f.BeginInvoke(New Action(Sub() handle(f)))
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            run()
+        Finally
+            timer.Dispose()
+        End Try
     End Sub
 
     Public Function Var(name As String, variable As String) As String

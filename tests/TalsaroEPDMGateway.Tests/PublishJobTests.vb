@@ -40,29 +40,41 @@ Public Class PublishJobTests
         Return XElement.Load(Path.Combine(Data, ".techcenter", "state.xml"))
     End Function
 
-    ''' <summary>
-    ''' Runs the action with a handler for each new dialog of type T. After a minute every form
-    ''' still open is closed, so a failing run cannot wait on a message box.
-    ''' </summary>
-    Private Shared Sub OnDialog(Of T As Form)(handle As Action(Of T), run As Action)
-        Dim done As New HashSet(Of Form)
-        Dim timeout = Date.Now.AddMinutes(1)
-        Dim timer As New Timer With {.Interval = 200}
-        AddHandler timer.Tick, Sub()
-                                   For Each f In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.Visible).ToList()
-                                       If Date.Now > timeout Then
-                                           f.Close()
-                                       ElseIf TypeOf f Is T AndAlso done.Add(f) Then
-                                           handle(CType(f, T))
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        Try
-            run()
-        Finally
-            timer.Dispose()
-        End Try
+    Private Function Settings(t As DocTask) As TaskConfigData
+        With t.Settings.Configuration
+            .Task_ToolsUsed = TaskConfigData.ToolsName.ExportDocument
+            .TaskExportDoc_ExportWindows = False
+            .TaskExportDoc_Exportvdoc = True
+            .TaskExportDoc_VdocURI = Url
+            .TaskExportDoc_VdocName = "admin"
+            .TaskExportDoc_VdocPassWord = "secret"
+            .TaskExportDoc_SendAlldependencies = False
+        End With
+        Return t.Settings.Configuration
+    End Function
+
+    ' J17 launch, folder dialog: it lists the spaces and their folders from the server, and a
+    ' folder added under a space is created there on Apply and becomes the target.
+    <Fact>
+    Public Sub FolderDialog_ListsAndCreatesFolders()
+        Directory.CreateDirectory(Path.Combine(Data, "Docs", "Archive"))
+        Dim t As New DocTask()
+        Settings(t).TaskExportDoc_ShowDialogPath = True
+        Dim listed As String() = Nothing
+
+        DocTask.OnDialog(Sub(f)
+                             Dim d = TryCast(f, swffExportvDoc)
+                             If d Is Nothing Then Return
+                             Dim docs = d.swftvInfo.Nodes(0).Nodes("Docs")
+                             listed = docs.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
+                             d.swftvInfo.SelectedNode = docs.Nodes.Add("New", "New", 5, 5)
+                             d.swfbApply.PerformClick()
+                         End Sub, Sub() Assert.True(t.Launch(t.Rows("plate.sldprt"))))
+
+        Assert.Equal({"Archive"}, listed)
+        Assert.True(Directory.Exists(Path.Combine(Data, "Docs", "New")))
+        Dim folder = ServerState().Elements("item").Single(Function(i) i.@path = "Docs/New")
+        Assert.Equal("uri://vdoc/folder/" & folder.@id, t.Instance.GetValEx("SelectFolderID"))
     End Sub
 
     ' J17: the file goes up into the folder its path pattern names under the space, created on the
@@ -71,17 +83,10 @@ Public Class PublishJobTests
     <Fact>
     Public Sub Publication_UploadsIntoTheNamedFolder_WithRightsAndNotification()
         Dim t As New DocTask()
-        With t.Settings.Configuration
-            .Task_ToolsUsed = TaskConfigData.ToolsName.ExportDocument
-            .TaskExportDoc_ExportWindows = False
-            .TaskExportDoc_Exportvdoc = True
-            .TaskExportDoc_VdocURI = Url
-            .TaskExportDoc_VdocName = "admin"
-            .TaskExportDoc_VdocPassWord = "secret"
+        With Settings(t)
             .TaskExportDoc_ShowDialogPath = False
             .TaskExportDoc_CreateFolderAuto = True
             .TaskExportDoc_PathDocSpace = "Docs\|Number|"
-            .TaskExportDoc_SendAlldependencies = False
             .TaskExportDoc_VdocFieldDescription = "Plate |Number|"
             .TaskExportDoc_VdocFieldType = "part"
             .TaskExportDoc_VdocActiveNotify = True
@@ -91,12 +96,14 @@ Public Class PublishJobTests
         End With
         Dim rows = t.Rows("plate.sldprt")
 
-        OnDialog(Of RightDocument)(Sub(d)
-                                       d.swfcbusers.Text = "alice@example.com"
-                                       d.swfcbRights.SelectedIndex = 1
-                                       d.swfbAdd.PerformClick()
-                                       d.swfcbSend.PerformClick()
-                                   End Sub, Sub() Assert.True(t.Launch(rows)))
+        DocTask.OnDialog(Sub(f)
+                             Dim d = TryCast(f, RightDocument)
+                             If d Is Nothing Then Return
+                             d.swfcbusers.Text = "alice@example.com"
+                             d.swfcbRights.SelectedIndex = 1
+                             d.swfbAdd.PerformClick()
+                             d.swfcbSend.PerformClick()
+                         End Sub, Sub() Assert.True(t.Launch(rows)))
         Assert.True(t.Run("ProcessExportDocument", rows))
 
         Assert.True(File.Exists(Path.Combine(Data, "Docs", "P-100", "plate.sldprt")))
