@@ -21,7 +21,7 @@ Friend Class DocTask
 
     Sub New()
         Environment.SetEnvironmentVariable("PDM_VAULT_ROOT", Root)
-        Vault.LoginAuto("Doc", 0)
+        Vault.LoginAuto("Doc" & Guid.NewGuid().ToString("N"), 0)
         Folder = Vault.RootFolder.AddFolder(0, "Projects").AddFolder(0, "P1")
         Add("plate.sldprt", "<part><configuration name='Default'/></part>", "P-100")
         Add("notes.txt", "notes", "N-1")
@@ -90,8 +90,8 @@ Friend Class DocTask
     End Sub
 
     ''' <summary>
-    ''' Runs the action with a handler called once for each dialog it opens (from the dialog's own
-    ''' loop, so the handler may open the next one). After a minute every form still open is
+    ''' Runs the action with a handler called once for each dialog it opens on this thread (from
+    ''' the dialog's own loop, so the handler may open the next one). After a minute every form still open is
     ''' closed, so a failing run cannot wait on a message box.
     ''' </summary>
     Public Shared Sub OnDialog(handle As Action(Of Form), run As Action)
@@ -99,7 +99,7 @@ Friend Class DocTask
         Dim timeout = Date.Now.AddMinutes(1)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
-                                   For Each f In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.Visible).ToList()
+                                   For Each f In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.Visible AndAlso Not x.InvokeRequired).ToList()
                                        If Date.Now > timeout Then
                                            f.Close()
                                        ElseIf done.Add(f) Then
