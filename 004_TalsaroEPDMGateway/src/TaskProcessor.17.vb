@@ -311,7 +311,9 @@ Partial Friend Class TaskProcessor
             If blAddConfig Then
                 Dim ofc As New FieldConverter2(aepdmBOMComponent._Bom.Epdmfile, aepdmBOMComponent._Bom.EpdmParentFolder, aepdmBOMComponent._Bom.Configuration, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, Date.MinValue, -1, False)
                 ' Configurations are always attached to Version(0), whichever versions were added.
-                oArticle.Version(0).AddConfiguration(aepdmBOMComponent._Bom.Configuration, oProcessArticle.GetExtractArticle(ofc, aepdmBOMComponent._Bom.Epdmfile.Name, "")).FileConverter = ofc
+                Dim stNameClassConfig As String = ""
+                oArticle.Version(0).AddConfiguration(aepdmBOMComponent._Bom.Configuration, oProcessArticle.GetExtractArticle(ofc, aepdmBOMComponent._Bom.Epdmfile.Name, stNameClassConfig)).FileConverter = ofc
+                If oArticle.ClassName = "" Then oArticle.ClassName = stNameClassConfig
             End If
         Catch ex As Exception
             ePDMGatewayStandard.myCAD_WriteInLog("Error in AddArticleFromBomComponent", False)
@@ -349,7 +351,9 @@ Partial Friend Class TaskProcessor
         End If
         If blAddConfig Then
             Dim ofc As New FieldConverter2(aepdmBOM.Epdmfile, aepdmBOM.EpdmParentFolder, aepdmBOM.Configuration, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, Date.MinValue, -1, False)
-            oArticle.Version(0).AddConfiguration(aepdmBOM.Configuration, oProcessArticle.GetExtractArticle(ofc, aepdmBOM.Epdmfile.Name, "")).FileConverter = ofc
+            Dim stNameClassConfig As String = ""
+            oArticle.Version(0).AddConfiguration(aepdmBOM.Configuration, oProcessArticle.GetExtractArticle(ofc, aepdmBOM.Epdmfile.Name, stNameClassConfig)).FileConverter = ofc
+            If oArticle.ClassName = "" Then oArticle.ClassName = stNameClassConfig
         End If
     End Sub
 

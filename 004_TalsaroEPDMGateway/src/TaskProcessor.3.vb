@@ -179,10 +179,10 @@ Partial Friend Class TaskProcessor
                 ePDMGatewayStandard.myCAD_WriteInLog(vbTab & ePDMGatewayStandard.mcmyCAD.Traduction2("msg103") & stTableName, False)
 
                 If lstInfoTab.Find(Function(it) it.Name = stTableName) Is Nothing Then
-                    ' In AllTable mode only the first table name met is exported. Any later table
+                    ' In FirstTable mode only the first table name met is exported. Any later table
                     ' with a different name is skipped, while a repeated name still adds its rows
                     ' without a new blank line.
-                    If _rtcmTaskConfigMng.Configuration.TypeExportSWTableBOM = TaskConfigData.eTypeExportSWTableBOM.AllTable AndAlso lstInfoTab.Count <> 0 Then
+                    If _rtcmTaskConfigMng.Configuration.TypeExportSWTableBOM = TaskConfigData.eTypeExportSWTableBOM.FirstTable AndAlso lstInfoTab.Count <> 0 Then
                         Continue For
                     End If
                     lstInfoTab.Add(New InfoTable With {.Name = stTableName, .XML = Nothing})
@@ -415,7 +415,7 @@ Partial Friend Class TaskProcessor
                 fntFindTable = lstInfoTab.Find(Function(it) it.Name = stTableName)
 
                 If fntFindTable Is Nothing Then
-                    If _rtcmTaskConfigMng.Configuration.TypeExportSWTableBOM = TaskConfigData.eTypeExportSWTableBOM.AllTable AndAlso lstInfoTab.Count <> 0 Then
+                    If _rtcmTaskConfigMng.Configuration.TypeExportSWTableBOM = TaskConfigData.eTypeExportSWTableBOM.FirstTable AndAlso lstInfoTab.Count <> 0 Then
                         Continue For
                     End If
                     nodeBomSW = AddHeaderBOMSW(Path.GetFileName(stTableType), fcFieldConverter, sxmlArticleRootNode, sxmlBOMRootNode, stTableName)
@@ -457,6 +457,7 @@ Partial Friend Class TaskProcessor
 
                     If intRowCount = inLoopEnd Then
                         ' Types of information in header row
+                        lstColumn.Clear()
                         For inCol As Integer = 0 To swTable.GetColumnCount - 1
 
                             ' Cell types include normal, merged, and blocked cells but are not returned

@@ -90,7 +90,8 @@ Public Class ExportJobTests
                       "PIECE;hinge;001;H-400;", "LIEN;hinge;bolt;;2;B-200;2;"}, c.Lines("BOM-frame.csv"))
     End Sub
 
-    ' J6: the BOM table of the drawing, read through the document reader, to CSV and to XML.
+    ' J6: the BOM tables of the drawing, read through the document reader, to CSV and to XML: the
+    ' first table (FirstTable) or every table (AllTable), each row under its own table's columns.
     <Fact>
     Public Sub SolidWorksBomTable_FromTheDrawing_ToCsvAndXml()
         Dim v As New ExportVault()
@@ -101,9 +102,16 @@ Public Class ExportJobTests
 
         v.Settings.Configuration.ExportMode = TaskConfigData.eExportMode.XML
         Assert.True(v.Export("frame.slddrw"))
-        Dim table = v.Xml("BOM-frame.xml").Root.Element("BOM_SW")
+        Dim table = v.Xml("BOM-frame.xml").Root.Elements("BOM_SW").Single()
         Assert.Equal("BOM1", table.@name)
         Assert.Equal({"P-100", "H-400"}, table.Descendants("FIELD").Where(Function(f) f.@name = "PART").Select(Function(f) f.@value))
+
+        v.Settings.Configuration.TypeExportSWTableBOM = TaskConfigData.eTypeExportSWTableBOM.AllTable
+        Assert.True(v.Export("frame.slddrw"))
+        Dim tables = v.Xml("BOM-frame.xml").Root.Elements("BOM_SW").ToArray()
+        Assert.Equal({"BOM1", "BOM2"}, tables.Select(Function(t) t.@name))
+        Assert.Equal({"ITEM", "PART", "QTY"}, tables(0).Descendants("BOM_ITEM").First().Elements("FIELD").Select(Function(f) f.@name))
+        Assert.Equal({"POS=A", "REF=B-200", "NAME=Bolt", "COUNT=4"}, tables(1).Descendants("BOM_ITEM").Single().Elements("FIELD").Select(Function(f) f.@name & "=" & f.@value))
     End Sub
 
     ' J7: what runs without the CAD program: the drawing's PDF and the models' 3D PDFs copied to
@@ -145,7 +153,8 @@ Public Class ExportJobTests
         Assert.Equal("500", item.Elements("FIELD").Single(Function(f) f.@name = "LEN").@value)
     End Sub
 
-    ' J9: the user's XSLT on the articles of one class, and on the BOM file under its own name.
+    ' J9: the user's XSLT on the articles of one class, and on the BOM file under its own name; with
+    ' all the BOM's articles exported, those met only in the BOM get their class too.
     <Fact>
     Public Sub UserXslt_PerArticleClass_AndOnTheBomFile()
         Dim v As New ExportVault()
@@ -166,6 +175,13 @@ Public Class ExportJobTests
 
         Assert.Equal({"WRAP", "PRODUCT"}, v.Xml("ART-frame.xml").Root.Element("PRODUCTS").Elements().Select(Function(e) e.Name.LocalName))
         Assert.Equal("WRAP", v.Xml("ERP-BOM-frame.xml").Root.Name.LocalName)
+
+        v.Settings.Configuration.ExportAllArticles = True
+        v.Settings.Configuration.ListXSLT(0) = New TaskConfigData.XSLTInfo(TaskConfigData.TypeXSLT.Article, "Part", xsl, "")
+        Assert.True(v.Export("frame.sldasm"))
+        Dim products = v.Xml("ART-frame.xml").Root.Element("PRODUCTS")
+        Assert.Equal({"PRODUCT", "WRAP", "WRAP", "WRAP"}, products.Elements().Select(Function(e) e.Name.LocalName))
+        Assert.Equal({"Assembly", "Part", "Part", "Part"}, products.Descendants("PRODUCT").Select(Function(p) p.@Class))
     End Sub
 
     ' J10: the ERP's answer file read back after the export; the variable it maps is set through

@@ -4,7 +4,7 @@ Imports Talsaro.EPDM.Gateway
 
 ''' <summary>
 ''' A stand-in vault for the export task: frame.sldasm (plate x1, hinge.sldasm x2 holding bolt x2),
-''' its drawing frame.slddrw with a BOM table, and weld.sldprt with a cut list, each with Number and
+''' its drawing frame.slddrw with two BOM tables (BOM2 with other columns), and weld.sldprt with a cut list, each with Number and
 ''' Description in configuration Default. Settings start as the setup pages store them.
 ''' </summary>
 Friend Class ExportVault
@@ -27,7 +27,8 @@ Friend Class ExportVault
             "<component path='hinge.sldasm' configuration='Default' quantity='2'/></assembly>", "F-300", "Frame")
         Add("frame.slddrw", "<drawing><sheet name='S1'><view model='frame.sldasm' configuration='Default'/><table name='BOM1'>" &
             "<column>ITEM</column><column>PART</column><column>QTY</column><row><cell>1</cell><cell>P-100</cell><cell>1</cell></row>" &
-            "<row><cell>2</cell><cell>H-400</cell><cell>2</cell></row></table></sheet></drawing>", "F-300", "Frame drawing")
+            "<row><cell>2</cell><cell>H-400</cell><cell>2</cell></row></table><table name='BOM2'><column>POS</column><column>REF</column>" &
+            "<column>NAME</column><column>COUNT</column><row><cell>A</cell><cell>B-200</cell><cell>Bolt</cell><cell>4</cell></row></table></sheet></drawing>", "F-300", "Frame drawing")
         Add("weld.sldprt", "<part><configuration name='Default'><cutitem name='Tube' quantity='3'><property name='LENGTH'>500</property>" &
             "</cutitem></configuration></part>", "W-500", "Welded")
         With Settings.Configuration

@@ -22,14 +22,6 @@ Public Class Article
 
     Public Property ClassName As String
     Public ReadOnly Property Name() As String
-    ''' <summary>
-    ''' The name the add-in matches articles by: Name.
-    ''' </summary>
-    Public ReadOnly Property ArticleName() As String
-        Get
-            Return Name
-        End Get
-    End Property
     Public ReadOnly Property FullName() As String
     Public ReadOnly Property ClassNameXml() As String
         Get
