@@ -49,7 +49,10 @@ Public Class UserControlTitle
     ''' rdStandard follows the language of the banner last used.
     ''' </summary>
     Private Sub SetStandard()
-        If rdStandard Is Nothing OrElse rdStandard.inLanguage <> mcLanguage Then rdStandard = New ePDMGatewayStandard2014.Standard("FARO2013", mcLanguage)
+        If rdStandard Is Nothing OrElse rdStandard.inLanguage <> mcLanguage Then
+            rdStandard = New ePDMGatewayStandard2014.Standard("FARO2013", mcLanguage)
+            rdStandard.mcmyCAD.LoadXml("NLSRdWpfTitle.xml")
+        End If
     End Sub
 
     Private Sub swcHelp_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles swcHelp.Click
