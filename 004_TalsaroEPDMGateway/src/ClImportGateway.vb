@@ -591,7 +591,7 @@ Public Class ClImportGateway
                                             Continue While
                                         End If
                                     ElseIf oArticleIdentifier.FileNameWithoutExtention <> "" Then
-                                        If Path.GetFileName(iedmSearchResult.Name) <> oArticleIdentifier.FileNameWithoutExtention Then
+                                        If Path.GetFileNameWithoutExtension(iedmSearchResult.Name) <> oArticleIdentifier.FileNameWithoutExtention Then
                                             iedmSearchResult = iedmSearch5.GetNextResult ' test parce que cas de la variable à AA à trouver avec un rech avec des % (on examine car n'est pas celui qui differe que par la case.
                                             Continue While
                                         End If
@@ -2102,7 +2102,7 @@ searchedcasenext:
                                 Continue While
                             End If
                         ElseIf oArticleIdentifier.FileNameWithoutExtention <> "" Then
-                            If Path.GetFileName(iedmSearchResult.Name) <> oArticleIdentifier.FileNameWithoutExtention Then
+                            If Path.GetFileNameWithoutExtension(iedmSearchResult.Name) <> oArticleIdentifier.FileNameWithoutExtention Then
                                 iedmSearchResult = iedmSearch5.GetNextResult 'cas des articles pas identique en case mais qui semblent identique avec les %
                                 Continue While
                             End If

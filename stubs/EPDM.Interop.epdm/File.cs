@@ -178,17 +178,26 @@ namespace EPDM.Interop.epdm
         // file is checked out belong to the version the check-in will make.
         internal int WorkVersion { get { return IsLocked ? CurrentVersion + 1 : CurrentVersion; } }
 
+        // A file whose type has no configurations (neither a model nor a drawing) takes "" (the API's
+        // name) and "@" (GetConfigurations' name) for the same values.
+        bool SameConfiguration(string stored, string asked)
+        {
+            if (Store.Same(stored, asked)) return true;
+            bool none = FileType != EdmFileType.EdmFileType_SolidWorks_Part && FileType != EdmFileType.EdmFileType_SolidWorks_Drawing;
+            return none && (stored == "" || stored == "@") && (asked == "" || asked == "@");
+        }
+
         internal XElement Value(int variable, string configuration, int version)
         {
             if (version <= 0) version = WorkVersion;
-            return El.Elements("value").Where(v => Store.Int(v, "var") == variable && Store.Same(Store.Str(v, "config"), configuration) && Store.Int(v, "version") <= version)
+            return El.Elements("value").Where(v => Store.Int(v, "var") == variable && SameConfiguration(Store.Str(v, "config"), configuration) && Store.Int(v, "version") <= version)
                 .OrderBy(v => Store.Int(v, "version")).LastOrDefault();
         }
 
         internal void SetValue(int variable, string configuration, string text)
         {
             int version = WorkVersion;
-            XElement value = El.Elements("value").FirstOrDefault(v => Store.Int(v, "var") == variable && Store.Same(Store.Str(v, "config"), configuration) && Store.Int(v, "version") == version);
+            XElement value = El.Elements("value").FirstOrDefault(v => Store.Int(v, "var") == variable && SameConfiguration(Store.Str(v, "config"), configuration) && Store.Int(v, "version") == version);
             if (value == null) El.Add(new XElement("value", new XAttribute("var", variable), new XAttribute("config", configuration), new XAttribute("version", version), text));
             else value.Value = text;
         }

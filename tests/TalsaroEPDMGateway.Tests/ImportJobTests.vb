@@ -66,28 +66,34 @@ Public Class ImportJobTests
             {New ePDMGatewayStandard2014.Standard("FARO2013", 0), manager, "", New EdmTaskInstance(Vault, "Import")}))
     End Function
 
-    ' J13, XML: the file named by its name, its name without extension, an attribute or its PDM id
-    ' gets the mapped variable in all configurations, the one named or those the attribute matched,
-    ' checked out and in through the API; the ERP file goes to Archives.
+    ' J13, XML: the file named by its name, its name without extension (also case-sensitive), an
+    ' attribute or its PDM id gets the mapped variable in all configurations, the one named or those
+    ' the attribute matched, checked out and in through the API; the ERP file goes to Archives.
+    ' With "This configuration" a text file, which has no configurations, gets its value as "@".
     <Theory>
-    <InlineData(Search.FileNameWithExtention, "plate.sldprt", Configs.All, "Plate 10", "Plate 10")>
-    <InlineData(Search.FileNameWithoutExtention, "plate", Configs.This, "old", "Plate 10")>
-    <InlineData(Search.Attribut, "P-2", Configs.ResultSearch, "old", "Plate 10")>
-    <InlineData(Search.IDPDM, "id", Configs.All, "Plate 10", "Plate 10")>
-    Public Sub ErpXml_SetsTheMappedVariableOfTheNamedFile(search As Search, ident As String, configs As Configs, inDefault As String, inLong As String)
+    <InlineData(Search.FileNameWithExtention, "plate.sldprt", Configs.All, "Plate 10", "Plate 10", False)>
+    <InlineData(Search.FileNameWithoutExtention, "plate", Configs.This, "old", "Plate 10", False)>
+    <InlineData(Search.FileNameWithoutExtention, "plate", Configs.This, "old", "Plate 10", True)>
+    <InlineData(Search.Attribut, "P-2", Configs.ResultSearch, "old", "Plate 10", False)>
+    <InlineData(Search.IDPDM, "id", Configs.All, "Plate 10", "Plate 10", False)>
+    Public Sub ErpXml_SetsTheMappedVariableOfTheNamedFile(search As Search, ident As String, configs As Configs, inDefault As String, inLong As String, caseSensitive As Boolean)
         Dim plate = AddFile("plate.sldprt", "<part><configuration name=""Default""/><configuration name=""Long""/></part>",
                             "Description", "Default", "old", "Description", "Long", "old", "PartNo", "Default", "P-1", "PartNo", "Long", "P-2")
+        Dim spec = AddFile("spec.txt", "v1", "Description", "@", "old")
         If ident = "id" Then ident = plate.ID.ToString()
-        File.WriteAllText(Path.Combine(Erp, "a.xml"), Products("Import_Attributs",
-            "<FIND name=""Name"" value=""" & ident & """/><FIND name=""CONFIG"" value=""Long""/><FIELD name=""designation"" value=""Plate 10""/>"))
+        Dim items As New List(Of String) From {"<FIND name=""Name"" value=""" & ident & """/><FIND name=""CONFIG"" value=""Long""/><FIELD name=""designation"" value=""Plate 10""/>"}
+        If configs = Configs.This Then items.Add("<FIND name=""Name"" value=""spec""/><FIELD name=""designation"" value=""Spec 2""/>")
+        File.WriteAllText(Path.Combine(Erp, "a.xml"), Products("Import_Attributs", items.ToArray()))
         Dim cfg = Settings(TaskConfigData.eExportMode.XML)
         cfg.TaskImport_TypeSearch = search
         cfg.TaskImport_SearchAttribut = "PartNo"
         cfg.TaskImport_OptionsConfiguration = configs
+        cfg.TaskImport_SearchCaseSensitive = caseSensitive
 
         Assert.True(Run(cfg))
 
         Assert.Equal({inDefault, inLong}, {Var(plate, "Description", "Default"), Var(plate, "Description", "Long")})
+        Assert.Equal(If(configs = Configs.This, "Spec 2", "old"), Var(spec, "Description", "@"))
         Assert.Equal(2, plate.CurrentVersion)
         Assert.False(plate.IsLocked)
         Assert.True(File.Exists(Path.Combine(Import, "Archives", "a.xml")))
