@@ -1070,9 +1070,9 @@ Friend Class clExportDocumentaire
                             If value = "" Or value = "@" Then ofieldConvert = ofieldConvert2
                             Dim colConfAttrib As List(Of ePDMGatewayStandard2014.Talsaro.EPDM.Library.Attribut)
                             If rtcmTaskConfigMng.Configuration.TaskExportDoc_ExportAllVar Then
-                                colConfAttrib = GetAllExtractAttribut(ofieldConvert, oFnP.EpdmFile.Name, sResultComment)
+                                colConfAttrib = GetAllExtractAttribut(ofieldConvert2, oFnP.EpdmFile.Name, sResultComment)
                             Else
-                                colConfAttrib = GetExtractAttribut(ofieldConvert, oFnP.EpdmFile.Name, sResultComment)
+                                colConfAttrib = GetExtractAttribut(ofieldConvert2, oFnP.EpdmFile.Name, sResultComment)
                             End If
                             ' Configurations whose extraction returned Nothing are left out of the
                             ' XML.
@@ -1138,9 +1138,8 @@ Friend Class clExportDocumentaire
             ' subfolders.
             lstTempXmlFile.ForEach(Function(m1) ApplyXSLAndCopyFile(m1, Tools.AddOnlyKnownExtension(Path.Combine(stWindFolderPath, Path.GetFileName(m1)), ".xml", rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension)))
 
-            ' lstTempXmlFile must hold at least one file; an empty list throws here and the run
-            ' returns False. A failing StartExe marks every file as Err.
-            If Not SharedFunction.StartExe(rtcmTaskConfigMng, myStandard, Path.GetDirectoryName(lstTempXmlFile(0)), "", False) Then
+            ' A failing StartExe marks every file as Err.
+            If Not SharedFunction.StartExe(rtcmTaskConfigMng, myStandard, stTempExportFolder, "", False) Then
                 For Each oFnP As FileAndParent In lsFilesAndFolder
                     oFnP.Status = FileAndParent.enmStatus.Err
                 Next

@@ -58,7 +58,7 @@ Public Class DocExportJobTests
     End Sub
 
     ' J16: the vault folder tree is mirrored under the sync folder, with the variables of each
-    ' configuration in the XML at its root.
+    ' configuration in the XML at its root; without variables it is mirrored alone.
     <Fact>
     Public Sub SyncExport_MirrorsTheVaultTree()
         Dim t = WindowsTask()
@@ -67,6 +67,9 @@ Public Class DocExportJobTests
             .TaskExportDoc_WindFolderSync = t.Out
             .TaskExportDoc_NameXmlOne = "sync"
         End With
+        Dim vars = t.Folder.GetFile("plate.sldprt").GetEnumeratorVariable("")
+        vars.SetVar("Number", "Default", CObj("P-100-D"))
+        vars.Flush()
         Dim rows = t.Rows("Projects")
 
         Assert.True(t.Launch(rows))
@@ -76,6 +79,13 @@ Public Class DocExportJobTests
         Dim plate = XDocument.Load(Path.Combine(t.Out, "sync-000.xml")).Descendants("PRODUCT").Single(Function(p) p.@name = "plate.sldprt")
         Assert.Equal("/Projects/P1", plate.@path.Replace("\", "/"))
         Assert.Equal("P-100", plate.Element("CONFIGURATION").Element("FIELD").@value)
+        Assert.Equal("P-100-D", plate.Elements("CONFIGURATION").Single(Function(c) c.@Name = "Default").Element("FIELD").@value)
+
+        Directory.Delete(t.Out, True)
+        t.Settings.Configuration.TaskExportDoc_ExportVar = False
+        Assert.True(t.Launch(rows))
+        Assert.True(t.Run("ProcessExportDocument", rows))
+        Assert.Equal({"Projects/P1/notes.txt", "Projects/P1/plate.sldprt"}, t.Written())
     End Sub
 
     ' J18: the server's action 1 exports nothing and deletes the selected files from the vault.
