@@ -1601,6 +1601,7 @@ Public Class Addins_ePDMGateway
                 cmExportDoc.stLanguage = riedmtiTaskInstance.GetValEx("Notification_Language")
                 cmExportDoc.stMailList = riedmtiTaskInstance.GetValEx("Notification_MailList")
                 cmExportDoc.stMessage = riedmtiTaskInstance.GetValEx("Notification_Message")
+                cmExportDoc.stSubject = riedmtiTaskInstance.GetValEx("Notification_Subject")
                 cmExportDoc.stAutoNotify = riedmtiTaskInstance.GetValEx("Notification_AutoNotify")
                 ' Without a stored folder ID the analysis runs here, and its result is written
                 ' back to the task instance.
@@ -2374,6 +2375,7 @@ Public Class Addins_ePDMGateway
                             iei6TaskInstance.SetValEx("Notification_Language", cmExportDoc.stLanguage)
                             iei6TaskInstance.SetValEx("Notification_MailList", cmExportDoc.stMailList)
                             iei6TaskInstance.SetValEx("Notification_Message", cmExportDoc.stMessage)
+                            iei6TaskInstance.SetValEx("Notification_Subject", cmExportDoc.stSubject)
                             iei6TaskInstance.SetValEx("Notification_AutoNotify", cmExportDoc.stAutoNotify)
                             iei6TaskInstance.SetValEx("Notification_logs", esPDMGStandardTaskLaunch.GetLogString())
                             cmExportDoc.Dispose()

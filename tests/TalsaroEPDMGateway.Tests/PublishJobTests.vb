@@ -54,7 +54,9 @@ Public Class PublishJobTests
     End Function
 
     ' J17 launch, folder dialog: it lists the spaces and their folders from the server, and a
-    ' folder added under a space is created there on Apply and becomes the target.
+    ' folder added under a space is created there on Apply and becomes the target. Chosen again
+    ' with notification on, the user and subject given in its notify dialog reach the run, which
+    ' publishes into it and notifies with that subject.
     <Fact>
     Public Sub FolderDialog_ListsAndCreatesFolders()
         Directory.CreateDirectory(Path.Combine(Data, "Docs", "Archive"))
@@ -75,6 +77,30 @@ Public Class PublishJobTests
         Assert.True(Directory.Exists(Path.Combine(Data, "Docs", "New")))
         Dim folder = ServerState().Elements("item").Single(Function(i) i.@path = "Docs/New")
         Assert.Equal("uri://vdoc/folder/" & folder.@id, t.Instance.GetValEx("SelectFolderID"))
+
+        With t.Settings.Configuration
+            .TaskExportDoc_VdocActiveNotify = True
+            .TaskExportDoc_VdocActiveRights = True
+        End With
+        Dim rows = t.Rows("plate.sldprt")
+        DocTask.OnDialog(Sub(f)
+                             Dim d = TryCast(f, swffExportvDoc)
+                             If d IsNot Nothing Then
+                                 d.swftvInfo.SelectedNode = d.swftvInfo.Nodes(0).Nodes("Docs").Nodes("New")
+                                 d.swfbApply.PerformClick()
+                             End If
+                             Dim r = TryCast(f, RightDocument)
+                             If r Is Nothing Then Return
+                             r.swfcbusers.Text = "alice@example.com"
+                             r.swfbAdd.PerformClick()
+                             r.swfbObject.Text = "Plate ready"
+                             r.swfcbSend.PerformClick()
+                         End Sub, Sub() Assert.True(t.Launch(rows)))
+        Assert.True(t.Run("ProcessExportDocument", rows))
+
+        Assert.True(File.Exists(Path.Combine(Data, "Docs", "New", "plate.sldprt")))
+        Dim notification = ServerState().Elements("notification").Single()
+        Assert.Equal({"alice@example.com", "Plate ready"}, {notification.@recipients, notification.@subject})
     End Sub
 
     ' J17: the file goes up into the folder its path pattern names under the space, created on the
