@@ -2255,6 +2255,7 @@ Public Class Addins_ePDMGateway
                                 Dim MthodParams As Object() = New Object() {poCmd, ppoData}
                                 MthodInfo.Invoke(mInstance, MthodParams)
                             Else
+                                AddAssemblyResolve()
                                 esPDMGStandardTaskLaunch.myCAD_WriteInLog(System.IO.Path.Combine(raledExternallDll.GetPathDll, "PDMGateway_Dynamics.exe") & ": do not exist")
                             End If
                         Catch ex As Exception
