@@ -86,9 +86,9 @@ namespace Talsaro.EPDM.GetFile
         {
             get
             {
-                // The list is never null after construction, so this branch does not run and the
-                // list stays empty.
-                if (_SearchAttriubute == null)
+                // The list is created empty in the constructor, so an empty list means "not loaded
+                // yet" and triggers a reload.
+                if (_SearchAttriubute == null || _SearchAttriubute.Count == 0)
                 {
                     var node = GetEPDMNode();
                     foreach (XmlNode oXmlNode in FindNode(node, "SearchVariable/Variable"))
