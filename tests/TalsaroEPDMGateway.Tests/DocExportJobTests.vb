@@ -3,7 +3,7 @@ Imports Talsaro.EPDM.Gateway
 Imports Xunit
 
 ''' <summary>
-''' The document-export task to Windows folders (J15, J16) and the server's action 1 (J18):
+''' The document-export task to Windows folders and the server's action 1:
 ''' launch on the client, then the run from ProcessExportDocument on, behind the licence check.
 ''' </summary>
 Public Class DocExportJobTests
@@ -22,7 +22,7 @@ Public Class DocExportJobTests
         Return t
     End Function
 
-    ' J15: the files kept by the extension filter are copied under the folder the pattern names,
+    ' The files kept by the extension filter are copied under the folder the pattern names,
     ' with one XML for all of them (class, variables, through the XSLT); the status variable is
     ' set, or the vault file is deleted when asked.
     <Theory>
@@ -57,7 +57,7 @@ Public Class DocExportJobTests
         If Not deleteFile Then Assert.Equal("yes", t.Var("plate.sldprt", "Exported"))
     End Sub
 
-    ' J16: the vault folder tree is mirrored under the sync folder, with the variables of each
+    ' The vault folder tree is mirrored under the sync folder, with the variables of each
     ' configuration in the XML at its root; without variables it is mirrored alone.
     <Fact>
     Public Sub SyncExport_MirrorsTheVaultTree()
@@ -88,7 +88,7 @@ Public Class DocExportJobTests
         Assert.Equal({"Projects/P1/notes.txt", "Projects/P1/plate.sldprt"}, t.Written())
     End Sub
 
-    ' J18: the server's action 1 exports nothing and deletes the selected files from the vault.
+    ' The server's action 1 exports nothing and deletes the selected files from the vault.
     <Fact>
     Public Sub ServerAction1_DeletesTheSelectedFiles()
         Dim t As New DocTask()

@@ -6,7 +6,7 @@ Imports Talsaro.EPDM.Gateway
 Imports Xunit
 
 ''' <summary>
-''' The export task's jobs (J5-J11, J20), run from TaskProcessor on, behind the licence check of
+''' The export task's jobs, run from TaskProcessor on, behind the licence check of
 ''' TaskRun, on a stand-in vault made for each test.
 ''' </summary>
 Public Class ExportJobTests
@@ -22,7 +22,7 @@ Public Class ExportJobTests
         Return doc.Descendants("PRODUCT").Select(Function(p) p.@name & "=" & p.Descendants("FIELD").First(Function(f) f.@name = "Number").@value).ToArray()
     End Function
 
-    ' J5: one article file holding every article, one first-level BOM file named by its pattern.
+    ' One article file holding every article, one first-level BOM file named by its pattern.
     <Fact>
     Public Sub Export_Xml2015_FirstLevel()
         Dim v As New ExportVault()
@@ -36,7 +36,7 @@ Public Class ExportJobTests
         Assert.Equal({"bolt.sldprt:2"}, Lines(boms("hinge.sldasm")))
     End Sub
 
-    ' J5: multi-level BOM (sub-assembly lines nested, ranked) and one file per article.
+    ' Multi-level BOM (sub-assembly lines nested, ranked) and one file per article.
     <Fact>
     Public Sub Export_MultiLevel_OneFilePerArticle()
         Dim v As New ExportVault()
@@ -54,7 +54,7 @@ Public Class ExportJobTests
         Assert.Equal({"bolt.sldprt:2"}, Lines(hinge))
     End Sub
 
-    ' J5: the 2012 layout through the embedded XSL sheets.
+    ' The 2012 layout through the embedded XSL sheets.
     <Fact>
     Public Sub Export_Layout2012()
         Dim v As New ExportVault()
@@ -71,7 +71,7 @@ Public Class ExportJobTests
         Assert.Equal({"P-100|1", "H-400|2"}, frame.Descendants("BOM_ITEM").Select(Function(i) i.Elements("FIELD").First(Function(f) f.@name = "Number").@value & "|" & i.Elements("FIELD").First(Function(f) f.@name = "QTY").@value))
     End Sub
 
-    ' J5: generic CSV (through the embedded XSL) and the Clipper CSV of a multi-level BOM.
+    ' Generic CSV (through the embedded XSL) and the Clipper CSV of a multi-level BOM.
     <Fact>
     Public Sub Export_GenericCsv_And_ClipperCsv()
         Dim v As New ExportVault()
@@ -90,7 +90,7 @@ Public Class ExportJobTests
                       "PIECE;hinge;001;H-400;", "LIEN;hinge;bolt;;2;B-200;2;"}, c.Lines("BOM-frame.csv"))
     End Sub
 
-    ' J6: the BOM tables of the drawing, read through the document reader, to CSV and to XML: the
+    ' The BOM tables of the drawing, read through the document reader, to CSV and to XML: the
     ' first table (FirstTable) or every table (AllTable), each row under its own table's columns.
     <Fact>
     Public Sub SolidWorksBomTable_FromTheDrawing_ToCsvAndXml()
@@ -114,7 +114,7 @@ Public Class ExportJobTests
         Assert.Equal({"POS=A", "REF=B-200", "NAME=Bolt", "COUNT=4"}, tables(1).Descendants("BOM_ITEM").Single().Elements("FIELD").Select(Function(f) f.@name & "=" & f.@value))
     End Sub
 
-    ' J7: what runs without the CAD program: the drawing's PDF and the models' 3D PDFs copied to
+    ' What runs without the CAD program: the drawing's PDF and the models' 3D PDFs copied to
     ' the PDF folders.
     <Fact>
     Public Sub ExistingPdfs_CopiedToThePdfFolders()
@@ -138,7 +138,7 @@ Public Class ExportJobTests
         Assert.Equal("3D", File.ReadAllText(Path.Combine(v.Out, "PDF3D", "plate.pdf")))
     End Sub
 
-    ' J8: the cut list of a weldment part, read through the document reader, as its BOM lines.
+    ' The cut list of a weldment part, read through the document reader, as its BOM lines.
     <Fact>
     Public Sub CutList_BecomesTheLinesOfTheWeldment()
         Dim v As New ExportVault()
@@ -153,7 +153,7 @@ Public Class ExportJobTests
         Assert.Equal("500", item.Elements("FIELD").Single(Function(f) f.@name = "LEN").@value)
     End Sub
 
-    ' J9: the user's XSLT on the articles of one class, and on the BOM file under its own name; with
+    ' The user's XSLT on the articles of one class, and on the BOM file under its own name; with
     ' all the BOM's articles exported, those met only in the BOM get their class too.
     <Fact>
     Public Sub UserXslt_PerArticleClass_AndOnTheBomFile()
@@ -184,7 +184,7 @@ Public Class ExportJobTests
         Assert.Equal({"Assembly", "Part", "Part", "Part"}, products.Descendants("PRODUCT").Select(Function(p) p.@Class))
     End Sub
 
-    ' J10: the ERP's answer file read back after the export; the variable it maps is set through
+    ' The ERP's answer file read back after the export; the variable it maps is set through
     ' the API and the answer is archived.
     <Fact>
     Public Sub ErpAnswerFile_UpdatesTheVaultVariable()
@@ -208,7 +208,7 @@ Public Class ExportJobTests
         Assert.True(File.Exists(Path.Combine(v.Out, "Archives", "ANS-frame.xml")))
     End Sub
 
-    ' J11: the external program after each generated file, or once at the end, its exit code
+    ' The external program after each generated file, or once at the end, its exit code
     ' compared with the configured success code.
     <Fact>
     Public Sub ExternalProgram_PerFileOrOnceAtEnd()
@@ -231,7 +231,7 @@ Public Class ExportJobTests
         Assert.Single(File.ReadAllLines(calls))
     End Sub
 
-    ' J20: the export fed from a publication list; the handled entry and the one that no longer
+    ' The export fed from a publication list; the handled entry and the one that no longer
     ' resolves leave the list.
     <Fact>
     Public Sub PublicationList_FeedsTheExport_AndIsEmptiedAfter()

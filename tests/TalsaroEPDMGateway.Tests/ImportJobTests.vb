@@ -8,7 +8,7 @@ Imports Search = Talsaro.EPDM.Gateway.TaskConfigData.eTypeSearch
 Imports Configs = Talsaro.EPDM.Gateway.TaskConfigData.eTypeOptionsConfiguration
 
 ''' <summary>
-''' The import task (J13 ERP files, J14 folder sync), run from processImportExecution on, behind
+''' The import task (ERP files, folder sync), run from processImportExecution on, behind
 ''' the licence check of TaskRun, on a vault and an import folder made for each test.
 ''' </summary>
 Public Class ImportJobTests
@@ -66,7 +66,7 @@ Public Class ImportJobTests
             {New ePDMGatewayStandard2014.Standard("FARO2013", 0), manager, "", New EdmTaskInstance(Vault, "Import")}))
     End Function
 
-    ' J13, XML: the file named by its name, its name without extension (also case-sensitive), an
+    ' XML: the file named by its name, its name without extension (also case-sensitive), an
     ' attribute or its PDM id gets the mapped variable in all configurations, the one named or those
     ' the attribute matched, checked out and in through the API; the ERP file goes to Archives.
     ' With "This configuration" a text file, which has no configurations, gets its value as "@".
@@ -99,7 +99,7 @@ Public Class ImportJobTests
         Assert.True(File.Exists(Path.Combine(Import, "Archives", "a.xml")))
         Assert.Empty(Directory.GetFiles(Erp))
     End Sub
-    ' J13, CSV: the header line, the action, the column names (Name first), then one line per file,
+    ' CSV: the header line, the action, the column names (Name first), then one line per file,
     ' split on the task's separator.
     <Fact>
     Public Sub ErpCsv_SetsTheMappedVariable()
@@ -112,7 +112,7 @@ Public Class ImportJobTests
         Assert.True(File.Exists(Path.Combine(Import, "Archives", "a.csv")))
     End Sub
 
-    ' J13, Import_Perimes: the named file moves to the task's workflow state.
+    ' Import_Perimes: the named file moves to the task's workflow state.
     <Fact>
     Public Sub ErpXmlPerimes_ChangesTheState()
         Dim bolt = AddFile("bolt.txt", "v1")
@@ -130,7 +130,7 @@ Public Class ImportJobTests
         Assert.Equal("Obsolete", bolt.CurrentState.Name)
     End Sub
 
-    ' J13: a file the vault lacks is made from the template of its TYPE in the target folder, with
+    ' A file the vault lacks is made from the template of its TYPE in the target folder, with
     ' its variables, and checked in.
     <Fact>
     Public Sub ErpXml_CreatesAMissingArticleFromItsTemplate()
@@ -151,7 +151,7 @@ Public Class ImportJobTests
         Assert.False(created.IsLocked)
     End Sub
 
-    ' J13: with NoMoveErrorFile a file naming nothing in the vault stays in ERP; the good one is archived.
+    ' With NoMoveErrorFile a file naming nothing in the vault stays in ERP; the good one is archived.
     <Fact>
     Public Sub ErpXml_KeepsTheFileInErrorWhenAsked()
         AddFile("bolt.txt", "v1", "Description", "@", "old")
@@ -166,7 +166,7 @@ Public Class ImportJobTests
         Assert.Equal({Path.Combine(Erp, "b.xml")}, Directory.GetFiles(Erp))
     End Sub
 
-    ' J14: each subfolder of the import folder lists files in its manifests: a new one is added in
+    ' Each subfolder of the import folder lists files in its manifests: a new one is added in
     ' the folders it names (created), an existing one is checked out and overwritten; both get their
     ' variables and are checked in; the progress file is written and the subfolder is archived.
     <Fact>

@@ -6,9 +6,9 @@ Imports Xunit
 Imports FileList = ePDMGatewayStandard2014.Talsaro.Library.TaskListFilesAndFolders.FileList
 
 ''' <summary>
-''' The list task (J19): the launch records the versions of the selection, the run adds them to
+''' The list task: the launch records the versions of the selection, the run adds them to
 ''' a publication list in the vault dictionary PDM_Gateway_List; the list viewer (menu command
-''' 7700, J2) shows and deletes them.
+''' 7700) shows and deletes them.
 ''' </summary>
 Public Class ListJobTests
 
@@ -35,7 +35,7 @@ Public Class ListJobTests
         f.UnlockFile(0, "new version")
     End Sub
 
-    ' J19: each selected file enters the list with the version the launch saw, its folder, path
+    ' Each selected file enters the list with the version the launch saw, its folder, path
     ' and the user, though a newer version was checked in before the run.
     <Fact>
     Public Sub AddToList_RecordsTheVersionsSeenAtLaunch()
@@ -54,7 +54,7 @@ Public Class ListJobTests
         Assert.Equal(2, Entries(t).Count)
     End Sub
 
-    ' J2/J19: with the context menu on in the general options, command 7700 opens the viewer on
+    ' With the context menu on in the general options, command 7700 opens the viewer on
     ' the list; the selected entry is deleted from it after confirmation.
     <Fact>
     Public Sub ListViewer_ShowsAndDeletesTheEntries()

@@ -5,7 +5,7 @@ Imports Talsaro.EPDM.Gateway
 Imports Xunit
 
 ''' <summary>
-''' Publication to the document server (J17) on the stand-in stubs/TechCenter, started for each
+''' Publication to the document server on the stand-in stubs/TechCenter, started for each
 ''' test with a document space "Docs"; its dialogs run under Xvfb.
 ''' </summary>
 Public Class PublishJobTests
@@ -53,7 +53,7 @@ Public Class PublishJobTests
         Return t.Settings.Configuration
     End Function
 
-    ' J17 launch, folder dialog: it lists the spaces and their folders from the server, and a
+    ' The launch, folder dialog: it lists the spaces and their folders from the server, and a
     ' folder added under a space is created there on Apply and becomes the target. Chosen again
     ' with notification on, the user and subject given in its notify dialog reach the run, which
     ' publishes into it and notifies with that subject.
@@ -103,7 +103,7 @@ Public Class PublishJobTests
         Assert.Equal({"alice@example.com", "Plate ready"}, {notification.@recipients, notification.@subject})
     End Sub
 
-    ' J17: the file goes up into the folder its path pattern names under the space, created on the
+    ' The file goes up into the folder its path pattern names under the space, created on the
     ' way, with its title, class and variables; the user given in the notify dialog gets the
     ' read-write right on the folder and the notification of the upload.
     <Fact>
