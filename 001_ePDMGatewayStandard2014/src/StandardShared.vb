@@ -33,9 +33,11 @@ Public MustInherit Class StandardShared
 
     Public Function myCAD_WriteInLog(_pLogPassed As StreamWriter, stValue As String, Optional OnSameLine As Boolean = False) As Boolean
         Try
+            Dim blCreated As Boolean = False
             If _pLogPassed Is Nothing Then
                 Dim callingAsm As System.Reflection.Assembly = System.Reflection.Assembly.GetCallingAssembly()
                 _pLogPassed = CreateLogFile("LogAuto-PDM.Gateway", "", 5, True, False)
+                blCreated = True
             End If
             If OnSameLine Then
                 _pLogPassed.Write(stValue)
@@ -43,6 +45,7 @@ Public MustInherit Class StandardShared
                 _pLogPassed.WriteLine(stValue)
             End If
             _pLogPassed.Flush()
+            If blCreated Then _pLogPassed.Close()
             Return True
         Catch ex As Exception
             Return False
@@ -70,8 +73,6 @@ Public MustInherit Class StandardShared
     Public Function CreateLogFile(stnameTools As String, stPath As String, IntDay As Integer, Optional blSepcificLog As Boolean = False, Optional blappend As Boolean = False) As StreamWriter
         Try
 
-            DeleteLogFile(stPath, IntDay)
-
             Dim stFileNameLog As String
             Dim stNameAux As String
             stNameAux = My.Computer.Name & " - " & stnameTools
@@ -87,6 +88,7 @@ Public MustInherit Class StandardShared
                 If Directory.Exists(stPathLog) = False Then Directory.CreateDirectory(stPathLog)
             End If
             If IO.Directory.Exists(stPathLog) = False Then IO.Directory.CreateDirectory(stPathLog)
+            DeleteLogFile(stPathLog, IntDay)
             stFileFullNameLog = Path.Combine(stPathLog, stFileNameLog)
             If blSepcificLog = False Then stLogGatewayCreated = stFileFullNameLog
 
@@ -116,6 +118,7 @@ Public MustInherit Class StandardShared
         Try
             pLogFile.Close()
             pLogFile.Dispose()
+            pLogFile = Nothing
             Dim stName As String = Path.GetFileName(stLogGatewayCreated)
             Dim sdestFolder As String = Path.GetDirectoryName(stLogGatewayCreated)
             File.Move(stLogGatewayCreated, Path.Combine(sdestFolder, ("Error - " & stName)))
@@ -146,7 +149,7 @@ Public MustInherit Class StandardShared
             ' Get the files  array .
             For Each stLogFiles As String In saLogFileNames
                 sDateFile = File.GetCreationTime(stLogFiles) ' Get the file creation time (access and write time not always correct)
-                If (sDateMaintenant.ToOADate() - sDateFile.ToOADate()) > 5 Then File.Delete(stLogFiles)
+                If (sDateMaintenant.ToOADate() - sDateFile.ToOADate()) > intNbDay Then File.Delete(stLogFiles)
             Next
         Catch ex As Exception
 
