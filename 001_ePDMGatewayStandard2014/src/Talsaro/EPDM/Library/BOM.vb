@@ -294,6 +294,7 @@ Namespace Talsaro.EPDM.Library
             ' or on disk are dropped. On error the entries found so far are returned, and if the
             ' drawing search itself fails the list is empty.
             Dim glPDF As New List(Of AttachedFile)
+            Dim swDocPDF As SwDMDocument13 = Nothing
             Try
                 For Each PDraw As Drawing In Me.GetDrawings(Me.Epdmfile, Me.EpdmParentFolder, stconfig)
                     ' The converter is built on the drawing file and its folder, so the 2D name
@@ -305,7 +306,7 @@ Namespace Talsaro.EPDM.Library
 
                     Dim warning As SwDmDocumentOpenError
 
-                    Dim swDocPDF As SwDMDocument13 = pswDataManager.GetDocument(IO.Path.Combine(PDraw.DrawingEpdmParentFolder.LocalPath, PDraw.DrawingEpdmFile.Name), SwDmDocumentType.swDmDocumentDrawing, True, warning)
+                    swDocPDF = pswDataManager.GetDocument(IO.Path.Combine(PDraw.DrawingEpdmParentFolder.LocalPath, PDraw.DrawingEpdmFile.Name), SwDmDocumentType.swDmDocumentDrawing, True, warning)
 
                     ' A drawing that cannot be opened ends the whole search. The catch below then
                     ' returns the PDFs found for the earlier drawings.
@@ -330,10 +331,11 @@ Namespace Talsaro.EPDM.Library
 
                         Dim strPathFil As String = IO.Path.Combine(PDFFolder, PDFName)
 
-                        ' A folder that contains the vault root path, compared without case, is
-                        ' checked through the vault. Any other folder is checked on disk. A lookup
-                        ' error counts as not found, so that PDF is silently left out.
-                        If PDFFolder.ToUpper.Contains(Me._riedmVault.RootFolderPath.ToUpper) Then 'PDF  in Vault 
+                        ' A folder that contains the vault root path followed by "\", compared
+                        ' without case, is checked through the vault. Any other folder is checked
+                        ' on disk. A lookup error counts as not found, so that PDF is silently left
+                        ' out.
+                        If (PDFFolder.ToUpper & "\").Contains(Me._riedmVault.RootFolderPath.ToUpper & "\") Then 'PDF  in Vault 
 
                             Try
                                 If Me._riedmVault.GetFileFromPath(strPathFil, Nothing) IsNot Nothing Then
@@ -361,10 +363,11 @@ Namespace Talsaro.EPDM.Library
                             PDFName = Regex.Replace(Me._PDFinfo.PDFName2D, "[|]{1}([^|]*)[|]{1}", AddressOf objFieldConverter.matchEvaluatorFunction) & "-" & (index + 1).ToString("0#") & ".pdf"
                             PDFFolder = Regex.Replace(Me._PDFinfo.PDFFolder2D, "[|]{1}([^|]*)[|]{1}", AddressOf objFieldConverter.matchEvaluatorFunction)
                             newAttachedFile = New AttachedFile(PDFName, PDFFolder, PDFVariables)
+                            newAttachedFile.SourceFormat = "2D"
 
                             Dim strPathFil As String = IO.Path.Combine(PDFFolder, PDFName)
 
-                            If PDFFolder.ToUpper.Contains(Me._riedmVault.RootFolderPath.ToUpper) Then 'PDF  in Vault 
+                            If (PDFFolder.ToUpper & "\").Contains(Me._riedmVault.RootFolderPath.ToUpper & "\") Then 'PDF  in Vault 
 
                                 Try
                                     If Me._riedmVault.GetFileFromPath(strPathFil, Nothing) IsNot Nothing Then
@@ -387,9 +390,11 @@ Namespace Talsaro.EPDM.Library
                         Next
                     End If
                     swDocPDF.CloseDoc()
+                    swDocPDF = Nothing
                 Next
                 Return glPDF
             Catch ex As Exception
+                If swDocPDF IsNot Nothing Then swDocPDF.CloseDoc()
                 Me._ePDMGatewayStandard.myCAD_WriteInLog("Error in GetPDFs", False)
                 Me._ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
                 Return glPDF
@@ -420,7 +425,7 @@ Namespace Talsaro.EPDM.Library
 
                 Dim strPathFil As String = IO.Path.Combine(PDFFolder, PDFName)
 
-                If PDFFolder.ToUpper.Contains(Me._riedmVault.RootFolderPath.ToUpper) Then 'PDF  in Vault 
+                If (PDFFolder.ToUpper & "\").Contains(Me._riedmVault.RootFolderPath.ToUpper & "\") Then 'PDF  in Vault 
 
                     Try
                         If Me._riedmVault.GetFileFromPath(strPathFil, Nothing) IsNot Nothing Then
