@@ -165,6 +165,11 @@ Public Class PDMFile
             sSql = sSql & Configuration.ToString & ",'" & VarValue.Replace("'", "''") & "',"
             sSql = sSql & "null,null,null,'" & VarValue.Replace("'", "''") & "',0)"
          End If
+         sqlReader.Close()
+         sqlReader = Nothing
+         oCmd.Parameters.Clear()
+         oCmd.CommandText = sSql
+         oCmd.ExecuteNonQuery()
          Return True
       Catch ex As Exception
          ePDMGatewayStandard.myCAD_WriteInLog("Error in SetVariableValue", False)
