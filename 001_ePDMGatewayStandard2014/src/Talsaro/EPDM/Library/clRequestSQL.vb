@@ -516,6 +516,7 @@ Public Class clRequestSQL
             Dim stream As Stream = System.Reflection.Assembly.GetCallingAssembly.GetManifestResourceStream("AllRefDrawFirstLevelSimple.sql")
             Dim reader As New StreamReader(stream)
             Dim st As String = reader.ReadToEnd()
+            reader.Dispose()
             ' The placeholder is replaced as plain text, so the resource must contain
             ' "[DocumentID]" wherever the file id goes.
             st = st.Replace("[DocumentID]", stDocID.IDFile)
@@ -576,6 +577,7 @@ Public Class clRequestSQL
             Dim stream As Stream = System.Reflection.Assembly.GetCallingAssembly.GetManifestResourceStream("AllRefFirstLevelSimple.sql")
             Dim reader As New StreamReader(stream)
             Dim st As String = reader.ReadToEnd()
+            reader.Dispose()
             st = st.Replace("[DocumentID]", stDocID.IDFile)
             Dim command As New OleDbCommand(st, p_SQLConnection)
             Try
@@ -704,6 +706,7 @@ Public Class clRequestSQL
         Catch ex As Exception
             Call ePDMGatewayStandard.myCAD_WriteInLog("Error in DeleteAllItemsTable", False)
             Call ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
+            RollbackTransaction(trans)
 
         End Try
 
@@ -742,6 +745,7 @@ Public Class clRequestSQL
         Catch ex As Exception
             Call ePDMGatewayStandard.myCAD_WriteInLog("Error in DeleteItemsDraw", False)
             Call ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
+            RollbackTransaction(trans)
 
         End Try
 
@@ -751,12 +755,13 @@ Public Class clRequestSQL
     ''' Drops the whole table. The next AddID or AddIDDraw recreates it through CreateTableID.
     ''' </summary>
     Public Sub DeleteTable(Optional stName As String = "GTWArticle")
+        Dim trans As OleDbTransaction = Nothing
         Try
             If p_SQLConnection Is Nothing Then
                 CreateConnection()
             End If
 
-            Dim trans As OleDbTransaction = p_SQLConnection.BeginTransaction()
+            trans = p_SQLConnection.BeginTransaction()
 
             Dim strSQL As String = "DROP TABLE " & stName
 
@@ -770,9 +775,19 @@ Public Class clRequestSQL
         Catch ex As Exception
             Call ePDMGatewayStandard.myCAD_WriteInLog("Error in DeleteTable", False)
             Call ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
+            RollbackTransaction(trans)
 
         End Try
 
+    End Sub
+    Private Sub RollbackTransaction(trans As OleDbTransaction)
+        If trans Is Nothing Then Return
+        Try
+            trans.Rollback()
+        Catch ex As Exception
+
+        End Try
+        trans.Dispose()
     End Sub
     Public Sub CreateTableID(Optional stName As String = "GTWArticle")
         Dim trans As OleDbTransaction
@@ -805,6 +820,7 @@ Public Class clRequestSQL
         Catch ex As Exception
             Call ePDMGatewayStandard.myCAD_WriteInLog("Error in CreateTableID", False)
             Call ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
+            RollbackTransaction(trans)
 
         End Try
 
@@ -854,6 +870,7 @@ Public Class clRequestSQL
         Catch ex As Exception
             Call ePDMGatewayStandard.myCAD_WriteInLog("Error in AddID", False)
             Call ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
+            RollbackTransaction(trans)
 
         End Try
 
@@ -1060,6 +1077,7 @@ Public Class clRequestSQL
         Catch ex As Exception
             Call ePDMGatewayStandard.myCAD_WriteInLog("Error in AddIDDraw", False)
             Call ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
+            RollbackTransaction(trans)
 
         End Try
 
