@@ -26,6 +26,7 @@ Namespace Talsaro.Library
         ' CLASS CONSTANTS
         '--------------------------------------------------------------------------------
         Private Const m_csi32VALUE_MAX_LENGTH As Integer = 2048
+        Private Shared ReadOnly m_csi32READ_BUFFER_LENGTH As Integer = System.Text.Encoding.Default.GetMaxByteCount(m_csi32VALUE_MAX_LENGTH) + 1
         Private Const cssINIExtension As String = "INI"
 
         '---------------------------------------------------------------------------
@@ -187,8 +188,8 @@ Namespace Talsaro.Library
             Dim sslpBuffer As New System.Text.StringBuilder()
 
             ' The existence flag is not required here, so a path set through FileName that does
-            ' not exist yet lets the API create the file. The flag stays False afterwards, so
-            ' reads on this instance keep failing until FileName or AssignFilename is set again.
+            ' not exist yet lets the API create the file. The flag is set after a successful
+            ' write, so reads on this instance then reach the file.
             If (ssFileName Is Nothing OrElse ssFileName.Length <= 0) Then
                 Throw New System.MemberAccessException("Invalide ssFileName")
             End If
@@ -219,6 +220,7 @@ Namespace Talsaro.Library
                         String.Format("WritePrivateProfileString Failed For File={0},Section={1},Key={2},Value={3}", _
                                       ssFileName, v_ssSectionName, v_ssKeyName, v_ssValue))
             End If
+            m_sbIsFileExist = True
         End Sub
 
         '------------------------------------------------------------------------------
@@ -272,14 +274,14 @@ Namespace Talsaro.Library
                         si32Retval = 0
                         ' The result is the bytes before the first zero. A key that is present
                         ' with an empty value gives a zero at index 0 and returns "".
-                        For si32Index = 0 To m_csi32VALUE_MAX_LENGTH - 1
+                        For si32Index = 0 To m_csi32READ_BUFFER_LENGTH - 1
                             If (sz8TmpValue(si32Index) = 0) Then
                                 ssValue = System.Text.Encoding.Default.GetString(sz8TmpValue, si32Retval, si32Index - si32Retval)
                                 ssReturn = ssValue
                                 Exit For
                             End If
                         Next si32Index
-                        If si32Index > m_csi32VALUE_MAX_LENGTH - 1 Then
+                        If si32Index > m_csi32READ_BUFFER_LENGTH - 1 Then
                             'Not found
                             ssReturn = v_ssDefaultValue
                         End If
@@ -332,7 +334,7 @@ Namespace Talsaro.Library
 
             ssValue = ""
             si32Retval = 0
-            For si32Index = 0 To m_csi32VALUE_MAX_LENGTH - 1
+            For si32Index = 0 To m_csi32READ_BUFFER_LENGTH - 1
                 If (sz8TmpValue(si32Index) = 0) Then
                     ssValue = System.Text.Encoding.Default.GetString(sz8TmpValue, si32Retval, si32Index - si32Retval)
                     ssReturn = ssValue
@@ -340,7 +342,7 @@ Namespace Talsaro.Library
                 End If
             Next si32Index
 
-            If si32Index > m_csi32VALUE_MAX_LENGTH - 1 Then
+            If si32Index > m_csi32READ_BUFFER_LENGTH - 1 Then
                 Throw New System.ApplicationException( _
                     String.Format("GetPrivateProfileString Failed For File={0},Section={1},Key={2}", _
                                   ssFileName, v_ssSectionName, v_ssKeyName))
@@ -364,16 +366,16 @@ Namespace Talsaro.Library
         '				  					
         'RETURNS		: buffer read
         Private Function ReadBuffer(ByVal v_ssSectionName As String, ByVal v_ssKeyName As String, ByVal v_ssDefaultValue As String) As Byte()
-            ' This buffer is sized in bytes of the ANSI code page, not in characters. The API
-            ' writes at most 2047 of them plus a terminator.
-            Dim sayBuffer As Byte() = New Byte(m_csi32VALUE_MAX_LENGTH - 1) {}
+            ' This buffer is sized in bytes of the ANSI code page, not in characters. It holds
+            ' m_csi32VALUE_MAX_LENGTH characters of that code page plus a terminator.
+            Dim sayBuffer As Byte() = New Byte(m_csi32READ_BUFFER_LENGTH - 1) {}
             Dim si32Index As Integer = 0
             Dim sipBuffer As IntPtr
             Dim si32Length As Integer = 0
 
             'Init BUffer
             'If not done, GetPrivateProfileString corrupts INI file
-            For si32Index = 0 To m_csi32VALUE_MAX_LENGTH - 1
+            For si32Index = 0 To m_csi32READ_BUFFER_LENGTH - 1
                 sayBuffer(si32Index) = CByte(0)
             Next si32Index
 
@@ -386,7 +388,7 @@ Namespace Talsaro.Library
             Try
                 si32Length = GetPrivateProfileString(v_ssSectionName, v_ssKeyName, v_ssDefaultValue, _
                                                      sipBuffer, _
-                                                     m_csi32VALUE_MAX_LENGTH, _
+                                                     m_csi32READ_BUFFER_LENGTH, _
                                                      ssFileName)
                 ' Only the returned count is copied back, and that count excludes the terminating
                 ' null. The bytes after it keep the zeros of the array, so the callers' scan for a
