@@ -94,5 +94,9 @@ Public Class LibraryJobTests
 
         Assert.Equal("ITEM", oResult.Name)
         Assert.Equal("A100", oResult.Attributes("code").Value)
+
+        ' A node inside the document is transformed alone, not its whole document.
+        oXml.oXml.DocumentElement.AppendChild(oProduct)
+        Assert.Equal("A100", oXml.ApplyXLSTtoNode(stXsl, oProduct).Attributes("code").Value)
     End Sub
 End Class

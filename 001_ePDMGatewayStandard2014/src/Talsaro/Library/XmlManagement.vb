@@ -165,6 +165,8 @@ Namespace Talsaro.Library
             m_oxdDocument = New XmlDocument
             m_oxdDocument.LoadXml(v_sXml)
 
+            m_sDefaultNamespace = ""
+
 
             m_oxnmNamespace = New XmlNamespaceManager(m_oxdDocument.NameTable)
             If Not m_oxdDocument.DocumentElement Is Nothing AndAlso Not m_oxdDocument.DocumentElement.Attributes Is Nothing AndAlso m_oxdDocument.DocumentElement.Attributes.Count > 0 Then
@@ -531,7 +533,7 @@ Namespace Talsaro.Library
             If (loxnParentNode Is Nothing) Then
                 Throw New ApplicationException(String.Format("FindNode Failed With XPath {0}", v_sXPath))
             End If
-            Dim loxnNodeToAdd As XmlNode = m_oxdDocument.ImportNode(v_oxnNode, False)
+            Dim loxnNodeToAdd As XmlNode = m_oxdDocument.ImportNode(v_oxnNode, True)
             Return loxnParentNode.AppendChild(loxnNodeToAdd)
         End Function
 
@@ -616,7 +618,7 @@ Namespace Talsaro.Library
                 loStringBuilder.Append("'")
             End If
             If Not v_ident Then
-                loStringBuilder.Append(" indent='yes'")
+                m_oxdDocument.PreserveWhitespace = True
             End If
 
             lProcessingInstruction = loStringBuilder.ToString
@@ -706,7 +708,7 @@ Namespace Talsaro.Library
                 If (IO.File.Exists(XLSTFilePath)) Then
 
                     'convert the XmlNode To an XmlReader.
-                    Dim reader As XmlReader = sxmlArticleNode.CreateNavigator().SelectSingleNode("/").ReadSubtree()
+                    Dim reader As XmlReader = sxmlArticleNode.CreateNavigator().ReadSubtree()
                     'position the reader on the first child
                     reader.MoveToContent()
 
@@ -717,12 +719,9 @@ Namespace Talsaro.Library
                     xmlNodeTransform.Load(XLSTFilePath, xmlSetting, New XmlUrlResolver())
 
                     Dim xmlTransformerOutput As New StringWriterWithEncoding(System.Text.Encoding.UTF8)
-                    Try
-                        xmlNodeTransform.Transform(reader, XmlWriter.Create(xmlTransformerOutput, xmlNodeTransform.OutputSettings))
-                    Catch ex As Exception
-                        ' If attribute contains like xmlns:ns="http://www.w3.org/2001/XMLSchema-instance", xlst will not find it
-                        ' But no exception
-                    End Try
+                    ' If attribute contains like xmlns:ns="http://www.w3.org/2001/XMLSchema-instance", xlst will not find it,
+                    ' but raises no exception.
+                    xmlNodeTransform.Transform(reader, XmlWriter.Create(xmlTransformerOutput, xmlNodeTransform.OutputSettings))
 
                     Dim xmlDocResult As New XmlDocument()
                     xmlDocResult.LoadXml(xmlTransformerOutput.ToString())
@@ -753,10 +752,13 @@ Namespace Talsaro.Library
 
                 Dim stOutput As String = System.IO.Path.GetTempFileName
 
-                xmlNodeTransform.Transform(stDoc, stOutput)
+                Try
+                    xmlNodeTransform.Transform(stDoc, stOutput)
 
-                System.IO.File.Copy(stOutput, stDoc, True)
-                System.IO.File.Delete(stOutput)
+                    System.IO.File.Copy(stOutput, stDoc, True)
+                Finally
+                    System.IO.File.Delete(stOutput)
+                End Try
 
             Catch ex As Exception
                 Throw ex
