@@ -145,6 +145,7 @@ Partial Public Class clIO
 
             cSpecialFolder.Emun = Environment.SpecialFolder.StartMenu
             cSpecialFolder.stName = "%StartMenu%"
+            mSpecialFolders.Add(cSpecialFolder)
             cSpecialFolder.Emun = Environment.SpecialFolder.Startup
             cSpecialFolder.stName = "%Startup%"
             mSpecialFolders.Add(cSpecialFolder)
@@ -253,6 +254,7 @@ Partial Public Class clIO
 
             cSpecialFolder.Emun = Environment.SpecialFolder.StartMenu
             cSpecialFolder.stName = "%StartMenu%"
+            mSpecialFolders.Add(cSpecialFolder)
             cSpecialFolder.Emun = Environment.SpecialFolder.Startup
             cSpecialFolder.stName = "%Startup%"
             mSpecialFolders.Add(cSpecialFolder)
