@@ -360,10 +360,11 @@ Public Class clPDM
 
         Try
             Dim VaultPath As String = edmVault.RootFolderPath.ToLower
-            ' A path counts as inside the vault when it contains the root path, ignoring case.
+            ' A path counts as inside the vault when it contains the root path followed by "\",
+            ' ignoring case.
             ' Outside paths are created on disk; inside paths go through the vault API, so the
             ' folders are added to the vault as well.
-            If stPath.ToLower.Contains(edmVault.RootFolderPath.ToLower) = False Then
+            If (stPath.ToLower & "\").Contains(VaultPath & "\") = False Then
 
                 If Directory.Exists(stPath) Then
                     Return True
@@ -417,7 +418,7 @@ Public Class clPDM
                     Dim ArPath() As String = stPath.Split("\")
                     Dim isVaultPath As Boolean = False
                     Dim vfolder As IEdmFolder5 = Nothing
-                    vfolder = edmVault.GetFolderFromPath(CheminParcouru)
+                    vfolder = edmVault.GetFolderFromPath(stPath)
                     If vfolder IsNot Nothing Then
                         Return True
                     End If
@@ -485,6 +486,8 @@ Public Class clPDM
             Else
                 myCAD_WriteInLog("subKey " & edmVault.Name & "does not exist")
             End If
+            If subkey IsNot Nothing Then subkey.Close()
+            If rk IsNot Nothing Then rk.Close()
 
             ' For any value still missing, falls back to the per-user vault key. Values already
             ' read from LocalMachine are kept.
@@ -496,6 +499,8 @@ Public Class clPDM
                 subkey = rk.OpenSubKey(edmVault.Name)
                 If String.IsNullOrEmpty(DbServer) Then DbServer = CType(subkey.GetValue("DbServer"), String)
                 If String.IsNullOrEmpty(DbName) Then DbName = CType(subkey.GetValue("DbName"), String)
+                subkey.Close()
+                rk.Close()
                 myCAD_WriteInLog("DbServer " & DbServer & "    -> DbName " & DbName)
                 ' Empty strings pass this check; only Nothing returns False.
                 If DbServer Is Nothing Or DbName Is Nothing Then

@@ -34,6 +34,13 @@ Public Class ExportJobTests
         Dim boms = v.Xml("BOM-F-300.xml").Descendants("BOM_ONE_LEVEL").ToDictionary(Function(b) b.@name)
         Assert.Equal({"plate.sldprt:1", "hinge.sldasm:2"}, Lines(boms("frame.sldasm")))
         Assert.Equal({"bolt.sldprt:2"}, Lines(boms("hinge.sldasm")))
+
+        ' A folder beside the vault root, named with the root's name as its start, is outside
+        ' the vault.
+        v.Settings.Configuration.ExportDirectory = v.Vault.RootFolderPath & "-out"
+        Assert.True(v.Export("frame.sldasm"))
+        Dim articles = XDocument.Load(Path.Combine(v.Vault.RootFolderPath & "-out", "EPDM", "ART-frame.xml"))
+        Assert.Equal({"frame.sldasm=F-300", "plate.sldprt=P-100", "hinge.sldasm=H-400", "bolt.sldprt=B-200"}, Numbers(articles))
     End Sub
 
     ' Multi-level BOM (sub-assembly lines nested, ranked) and one file per article.
