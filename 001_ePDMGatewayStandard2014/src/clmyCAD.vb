@@ -177,6 +177,7 @@ Public Class clmyCAD
             Dim MyResponse As Net.HttpWebResponse = MyRequest.GetResponse
 
             If MyResponse.StatusCode = Net.HttpStatusCode.OK Then
+                MyResponse.Close()
                 Return True
             Else
                 MyRequest.Abort()
@@ -259,14 +260,15 @@ Public Class clmyCAD
                 If RssStream.IsCompleted = False Then Throw New Net.WebException("002 : Lecture du xml impossible: " & _Uri)
 
                 Using RssStream
-                    Dim local_Reader = New IO.StreamReader(RssStream.Result)
-                    Dim local_xml As New System.Xml.XmlTextReader(local_Reader)
-                    ' No resolver, so DTDs and external entities named in the document are not
-                    ' fetched.
-                    local_xml.XmlResolver = Nothing
-                    XML.Load(local_xml)
-                    ' Saved so the next call within a day uses the cache.
-                    XML.Save(xmlFile)
+                    Using local_Reader As New IO.StreamReader(RssStream.Result)
+                        Dim local_xml As New System.Xml.XmlTextReader(local_Reader)
+                        ' No resolver, so DTDs and external entities named in the document are not
+                        ' fetched.
+                        local_xml.XmlResolver = Nothing
+                        XML.Load(local_xml)
+                        ' Saved so the next call within a day uses the cache.
+                        XML.Save(xmlFile)
+                    End Using
                 End Using
             End Try
             Return XML
@@ -590,7 +592,9 @@ Public Class clmyCAD
         Try
 
             ' Any failure, including a non-200 answer, returns False without a message.
-            Return CType(CType(System.Net.WebRequest.Create(stUrl), System.Net.HttpWebRequest).GetResponse(), System.Net.HttpWebResponse).StatusCode = Net.HttpStatusCode.OK
+            Using oResponse As System.Net.HttpWebResponse = CType(CType(System.Net.WebRequest.Create(stUrl), System.Net.HttpWebRequest).GetResponse(), System.Net.HttpWebResponse)
+                Return oResponse.StatusCode = Net.HttpStatusCode.OK
+            End Using
         Catch ex As System.Net.WebException
             'Erreur non remontés. pas de message
             Return False
@@ -735,6 +739,7 @@ Public Class clmyCAD
                 MyRequest.Abort()
                 Throw New System.Net.WebException("001 : Pas de connexion internet")
             End If
+            MyResponse.Close()
 
             Dim urlsite As String = GetXmlFromFTP()
             Dim XMLDocument As System.Xml.XmlDocument = FromUri(urlsite, LClient)
@@ -982,11 +987,13 @@ Public Class clmyCAD
         ' The message is built first so it can head the log lines of a failed attempt.
         Dim stMsg As String = Traduction2("msg182", IO.Path.GetFileName(stTempPath), stDestPath, "", "", "", "")
         Dim iNbTest As Integer
+        Dim blCopyOK As Boolean = False
         ' A missing temp file ends the method with False and no log line. A destination containing
-        ' the vault root goes through CopyFileToVault. Any other path is copied on disk.
+        ' the vault root followed by "\" goes through CopyFileToVault. Any other path is copied on
+        ' disk.
         If IO.File.Exists(stTempPath) Then
             'Verifie if the destination is in the Vault
-            If stDestPath.ToLower.Contains(ovault.RootFolderPath.ToLower) Then
+            If (stDestPath.ToLower & "\").Contains(ovault.RootFolderPath.ToLower & "\") Then
                 'The fiel is already in the vault in the good directory
                 If CopyFileToVault(ovault, stDestPath, stTempPath) Then
                     my_Standard.myCAD_WriteInLog(vbTab & vbTab & stMsg & ": " & Traduction2("msg187", "", "", "", "", "", ""), False)
@@ -1017,6 +1024,7 @@ Public Class clmyCAD
                     'Copy is KO
                     If iNb = 0 Then Throw New ApplicationException(vbTab & vbTab & Traduction2("msg183", "", "", "", "", "", ""))
                     'Copy is OK
+                    blCopyOK = True
                     Exit Do
 
                 Catch objException As Exception
@@ -1039,7 +1047,7 @@ Public Class clmyCAD
                 End Try
             Loop Until iNbTest = 0
             'Copy KO in 3 tentatives
-            If iNbTest = 0 Then
+            If iNbTest = 0 AndAlso Not blCopyOK Then
                 If stMsg <> "" Then
                     my_Standard.myCAD_WriteInLog(vbTab & vbTab & stMsg, False)
                     stMsg = ""
@@ -1147,8 +1155,9 @@ Public Class clmyCAD
     Public Function CheckAndCreateFolder(ByVal stPath As String, ByVal edmVault As EPDM.Interop.epdm.IEdmVault11) As Boolean
         Try
             Dim stRacine As String = edmVault.RootFolderPath.ToLower
-            ' The root is searched anywhere in the lowercased path, not only at its start.
-            If stPath.ToLower.Contains(edmVault.RootFolderPath.ToLower) = False Then
+            ' The root followed by "\" is searched anywhere in the lowercased path, not only at
+            ' its start.
+            If (stPath.ToLower & "\").Contains(stRacine & "\") = False Then
                 'Path outside of the vault
                 If IO.Directory.Exists(stPath) Then
                     Return True
@@ -2787,6 +2796,11 @@ Translate:
                     For Each oColumnHeader In olstView.Columns
                         CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & olstView.Name & "." & oColumnHeader.Index.ToString & ".Text", oColumnHeader.Text)
                     Next
+                    Dim iGroup As Integer = 0
+                    For Each oGroup As System.Windows.Forms.ListViewGroup In olstView.Groups
+                        CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & olstView.Name & ".Groups." & iGroup & ".Header", oGroup.Header)
+                        iGroup += 1
+                    Next
                     If olstView.ContextMenuStrip IsNot Nothing Then
                         oControlParent = olstView.ContextMenuStrip
                         GoTo ContextMenuStrip
@@ -2811,8 +2825,8 @@ ContextMenuStrip:
                             CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & oContextMenuStrip.Name & "." & oToolStripMenuItem.Name & ".Text", oToolStripMenuItem.Text)
                             If oToolStripMenuItem.ToolTipText <> "" Then
                                 CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & oContextMenuStrip.Name & "." & oToolStripMenuItem.Name & ".ToolTipText", oToolStripMenuItem.ToolTipText)
-                                RecurciveMenuStrip(oToolStripMenuItem, xmlTranslations, stFormName & "." & oContextMenuStrip.Name)
                             End If
+                            RecurciveMenuStrip(oToolStripMenuItem, xmlTranslations, stFormName & "." & oContextMenuStrip.Name)
                         End If
                     Next
                 Case "MenuStrip"
@@ -2892,6 +2906,11 @@ Translate:
                     For Each oColumnHeader In olstView.Columns
                         CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & olstView.Name & "." & oColumnHeader.Index.ToString & ".Text", oColumnHeader.Text)
                     Next
+                    Dim iGroup As Integer = 0
+                    For Each oGroup As System.Windows.Forms.ListViewGroup In olstView.Groups
+                        CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & olstView.Name & ".Groups." & iGroup & ".Header", oGroup.Header)
+                        iGroup += 1
+                    Next
                     If olstView.ContextMenuStrip IsNot Nothing Then
                         oControlParent = olstView.ContextMenuStrip
                         GoTo ContextMenuStrip
@@ -2916,8 +2935,8 @@ ContextMenuStrip:
                             CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & oContextMenuStrip.Name & "." & oToolStripMenuItem.Name & ".Text", oToolStripMenuItem.Text)
                             If oToolStripMenuItem.ToolTipText <> "" Then
                                 CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & oContextMenuStrip.Name & "." & oToolStripMenuItem.Name & ".ToolTipText", oToolStripMenuItem.ToolTipText)
-                                RecurciveMenuStrip(oToolStripMenuItem, xmlTranslations, stFormName & "." & oContextMenuStrip.Name)
                             End If
+                            RecurciveMenuStrip(oToolStripMenuItem, xmlTranslations, stFormName & "." & oContextMenuStrip.Name)
                         End If
                     Next
                 Case "MenuStrip"
@@ -2962,7 +2981,7 @@ ContextMenuStrip:
                 If SubItem.GetType.Name = "ToolStripMenuItem" Then
                     SubToolStripMenuItem = SubItem
                     CreateNLSNode(xmlDoc, xmlRootNode, stFormName2 & "." & SubToolStripMenuItem.Name & ".Text", SubToolStripMenuItem.Text)
-                    If oToolStripMenuItem.ToolTipText <> "" Then
+                    If SubToolStripMenuItem.ToolTipText <> "" Then
                         CreateNLSNode(xmlDoc, xmlRootNode, stFormName2 & "." & SubToolStripMenuItem.Name & ".ToolTipText", SubToolStripMenuItem.ToolTipText)
                     End If
                     'See first submenu
