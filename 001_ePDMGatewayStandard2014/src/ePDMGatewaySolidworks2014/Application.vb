@@ -344,7 +344,8 @@ Public Class Application
                         End If
                         Return False
                     End If
-                ElseIf lgTypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeASSEMBLY Then
+                End If
+                If lgTypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeASSEMBLY Then
                     If mdle.GetType() = swDocumentTypes_e.swDocASSEMBLY Then
                         MsgBox(Traduction("msg004"), MsgBoxStyle.Exclamation)
                         If pLogFile IsNot Nothing Then
@@ -352,7 +353,8 @@ Public Class Application
                         End If
                         Return False
                     End If
-                ElseIf lgTypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeDRAWING Then
+                End If
+                If lgTypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeDRAWING Then
                     If mdle.GetType() = swDocumentTypes_e.swDocDRAWING Then
                         MsgBox(Traduction("msg005"), MsgBoxStyle.Exclamation)
                         If pLogFile IsNot Nothing Then
@@ -397,6 +399,7 @@ Public Class Application
             strGuid = "{4C2C7BFD-C078-455C-B48C-4FBF1C395894}" 'Workgroup PDM guid - Demat_Gateway_Solidworks class
             reg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\SolidWorks\AddIns\" & strGuid, False)
             Dim stLoadAtStartup As String = reg.GetValue("", String.Empty)
+            reg.Close()
             ' Only the exact text "0" stops the load. A missing or empty value continues to the
             ' load step.
             If stLoadAtStartup = "0" Then
@@ -404,6 +407,7 @@ Public Class Application
             End If
             reg = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("CLSID\" & strGuid & "\InprocServer32", False)
             stPath = reg.GetValue("CodeBase", String.Empty)
+            reg.Close()
             stPath = Replace(stPath, "file:" & "/" & "/" & "/", "")
             If swApp.LoadAddIn(stPath) = 0 Then
                 'successful load
@@ -558,7 +562,8 @@ Public Class Application
                         End If
                         Return Nothing
                     End If
-                ElseIf _TypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeASSEMBLY Then
+                End If
+                If _TypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeASSEMBLY Then
                     If mdle.GetType() = swDocumentTypes_e.swDocASSEMBLY Then
                         MsgBox(Traduction("msg004"), MsgBoxStyle.Exclamation)
                         If pLogFile IsNot Nothing Then
@@ -566,7 +571,8 @@ Public Class Application
                         End If
                         Return Nothing
                     End If
-                ElseIf _TypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeDRAWING Then
+                End If
+                If _TypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeDRAWING Then
                     If mdle.GetType() = swDocumentTypes_e.swDocDRAWING Then
                         MsgBox(Traduction("msg005"), MsgBoxStyle.Exclamation)
                         If pLogFile IsNot Nothing Then
@@ -745,7 +751,8 @@ GoVersionMini:
                         End If
                         Return Nothing
                     End If
-                ElseIf _TypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeASSEMBLY Then
+                End If
+                If _TypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeASSEMBLY Then
                     If mdle.GetType() = swDocumentTypes_e.swDocASSEMBLY Then
                         MsgBox(Traduction("msg004"), MsgBoxStyle.Exclamation)
                         If pLogFile IsNot Nothing Then
@@ -753,7 +760,8 @@ GoVersionMini:
                         End If
                         Return Nothing
                     End If
-                ElseIf _TypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeDRAWING Then
+                End If
+                If _TypeDoc <> swDocTemplateTypes_e.swDocTemplateTypeDRAWING Then
                     If mdle.GetType() = swDocumentTypes_e.swDocDRAWING Then
                         MsgBox(Traduction("msg005"), MsgBoxStyle.Exclamation)
                         If pLogFile IsNot Nothing Then
@@ -793,7 +801,7 @@ GoVersionMini:
                 sw = CType(CreateObject("SldWorks.Application"), SldWorks)
             Else
                 Dim oProcess As New Process
-                oProcess.StartInfo.FileName = lstPIDOpen(0).StartInfo.FileName
+                oProcess.StartInfo.FileName = lstPIDOpen(0).MainModule.FileName
                 oProcess.Start()
             End If
             Return sw
@@ -891,7 +899,7 @@ GoVersionMini:
                 Case 30
                     stMajorVer = "SolidWorks 2022"
             End Select
-            stValue = Mid(stRevNum, siPos1 + 1, Len(stRevNum) - siPos2)
+            stValue = Mid(stRevNum, siPos1 + 1, siPos2 - siPos1 - 1)
             stMinorVer = stValue
             stValue = Right(stRevNum, Len(stRevNum) - siPos2)
             stRelCandVer = stValue
@@ -916,58 +924,58 @@ GoVersionMini:
                 Do
                     Select Case inFileLoadError
                         Case Is >= 131072
-                            stErrors = Traduction("msg011") & vbCrLf
+                            stErrors = stErrors & Traduction("msg011") & vbCrLf
                             inFileLoadError = inFileLoadError - 131072
                         Case Is >= 65536
-                            stErrors = Traduction("msg012") & vbCrLf
+                            stErrors = stErrors & Traduction("msg012") & vbCrLf
                             inFileLoadError = inFileLoadError - 65536
                         Case Is >= 32768
-                            stErrors = Traduction("msg013") & vbCrLf
+                            stErrors = stErrors & Traduction("msg013") & vbCrLf
                             inFileLoadError = inFileLoadError - 32768
                         Case Is >= 16384
-                            stErrors = Traduction("msg014") & vbCrLf
+                            stErrors = stErrors & Traduction("msg014") & vbCrLf
                             inFileLoadError = inFileLoadError - 16384
                         Case Is >= 8192
-                            stErrors = Traduction("msg015") & vbCrLf
+                            stErrors = stErrors & Traduction("msg015") & vbCrLf
                             inFileLoadError = inFileLoadError - 8192
                         Case Is >= 4096
-                            stErrors = Traduction("msg016") & vbCrLf
+                            stErrors = stErrors & Traduction("msg016") & vbCrLf
                             inFileLoadError = inFileLoadError - 4096
                         Case Is >= 2048
-                            stErrors = Traduction("msg017") & vbCrLf
+                            stErrors = stErrors & Traduction("msg017") & vbCrLf
                             inFileLoadError = inFileLoadError - 2048
                         Case Is >= 1024
-                            stErrors = Traduction("msg018") & vbCrLf
+                            stErrors = stErrors & Traduction("msg018") & vbCrLf
                             inFileLoadError = inFileLoadError - 1024
                         Case Is >= 512
-                            stErrors = Traduction("msg019") & vbCrLf
+                            stErrors = stErrors & Traduction("msg019") & vbCrLf
                             inFileLoadError = inFileLoadError - 512
                         Case Is >= 256
-                            stErrors = Traduction("msg020") & vbCrLf
+                            stErrors = stErrors & Traduction("msg020") & vbCrLf
                             inFileLoadError = inFileLoadError - 256
                         Case Is >= 128
-                            stErrors = Traduction("msg021") & vbCrLf
+                            stErrors = stErrors & Traduction("msg021") & vbCrLf
                             inFileLoadError = inFileLoadError - 128
                         Case Is >= 64
-                            stErrors = Traduction("msg022") & vbCrLf
+                            stErrors = stErrors & Traduction("msg022") & vbCrLf
                             inFileLoadError = inFileLoadError - 64
                         Case Is >= 32
-                            stErrors = Traduction("msg023") & vbCrLf
+                            stErrors = stErrors & Traduction("msg023") & vbCrLf
                             inFileLoadError = inFileLoadError - 32
                         Case Is >= 16
-                            stErrors = Traduction("msg024") & vbCrLf
+                            stErrors = stErrors & Traduction("msg024") & vbCrLf
                             inFileLoadError = inFileLoadError - 16
                         Case Is >= 8
-                            stErrors = Traduction("msg025") & vbCrLf
+                            stErrors = stErrors & Traduction("msg025") & vbCrLf
                             inFileLoadError = inFileLoadError - 8
                         Case Is >= 4
-                            stErrors = Traduction("msg026") & vbCrLf
+                            stErrors = stErrors & Traduction("msg026") & vbCrLf
                             inFileLoadError = inFileLoadError - 4
                         Case Is >= 2
-                            stErrors = Traduction("msg027") & vbCrLf
+                            stErrors = stErrors & Traduction("msg027") & vbCrLf
                             inFileLoadError = inFileLoadError - 2
                         Case Is >= 1
-                            stErrors = Traduction("msg028") & vbCrLf
+                            stErrors = stErrors & Traduction("msg028") & vbCrLf
                             inFileLoadError = inFileLoadError - 1
                     End Select
 
@@ -980,7 +988,7 @@ GoVersionMini:
 
             End If
             If Len(stErrors) > 0 Then
-                stErrors = Left(stErrors, Len(stErrors) - 1)
+                stErrors = Left(stErrors, Len(stErrors) - 2)
             End If
             Return stErrors
         Catch ex As Exception
@@ -1002,52 +1010,52 @@ GoVersionMini:
                 Do
                     Select Case inFileWarningError
                         Case Is >= 32768
-                            stWarnings = Traduction("msg029") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg029") & vbCrLf
                             inFileWarningError = inFileWarningError - 32768
                         Case Is >= 16384
-                            stWarnings = Traduction("msg030") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg030") & vbCrLf
                             inFileWarningError = inFileWarningError - 16384
                         Case Is >= 8192
-                            stWarnings = Traduction("msg031") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg031") & vbCrLf
                             inFileWarningError = inFileWarningError - 8192
                         Case Is >= 4096
-                            stWarnings = Traduction("msg032") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg032") & vbCrLf
                             inFileWarningError = inFileWarningError - 4096
                         Case Is >= 2048
-                            stWarnings = Traduction("msg033") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg033") & vbCrLf
                             inFileWarningError = inFileWarningError - 2048
                         Case Is >= 1024
-                            stWarnings = Traduction("msg034") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg034") & vbCrLf
                             inFileWarningError = inFileWarningError - 1024
                         Case Is >= 512
-                            stWarnings = Traduction("msg035") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg035") & vbCrLf
                             inFileWarningError = inFileWarningError - 512
                         Case Is >= 256
-                            stWarnings = Traduction("msg036") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg036") & vbCrLf
                             inFileWarningError = inFileWarningError - 256
                         Case Is >= 128
-                            stWarnings = Traduction("msg037") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg037") & vbCrLf
                             inFileWarningError = inFileWarningError - 128
                         Case Is >= 64
-                            stWarnings = Traduction("msg038") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg038") & vbCrLf
                             inFileWarningError = inFileWarningError - 64
                         Case Is >= 32
-                            stWarnings = Traduction("msg039") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg039") & vbCrLf
                             inFileWarningError = inFileWarningError - 32
                         Case Is >= 16
-                            stWarnings = Traduction("msg040") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg040") & vbCrLf
                             inFileWarningError = inFileWarningError - 16
                         Case Is >= 8
-                            stWarnings = Traduction("msg041") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg041") & vbCrLf
                             inFileWarningError = inFileWarningError - 8
                         Case Is >= 4
-                            stWarnings = Traduction("msg042") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg042") & vbCrLf
                             inFileWarningError = inFileWarningError - 4
                         Case Is >= 2
-                            stWarnings = Traduction("msg043") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg043") & vbCrLf
                             inFileWarningError = inFileWarningError - 2
                         Case Is >= 1
-                            stWarnings = Traduction("msg044") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg044") & vbCrLf
                             inFileWarningError = inFileWarningError - 1
                     End Select
 
@@ -1058,7 +1066,7 @@ GoVersionMini:
 
 
             If Len(stWarnings) > 0 Then
-                stWarnings = Left(stWarnings, Len(stWarnings) - 1)
+                stWarnings = Left(stWarnings, Len(stWarnings) - 2)
             End If
             Return stWarnings
         Catch ex As Exception
@@ -1080,31 +1088,31 @@ GoVersionMini:
                 Do
                     Select Case inFileSaveWarning
                         Case Is >= 256
-                            stWarnings = Traduction("msg045") & vbCrLf
-                            inFileSaveWarning = inFileSaveWarning - 128
+                            stWarnings = stWarnings & Traduction("msg045") & vbCrLf
+                            inFileSaveWarning = inFileSaveWarning - 256
                         Case Is >= 128
-                            stWarnings = Traduction("msg046") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg046") & vbCrLf
                             inFileSaveWarning = inFileSaveWarning - 128
                         Case Is >= 64
-                            stWarnings = Traduction("msg047") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg047") & vbCrLf
                             inFileSaveWarning = inFileSaveWarning - 64
                         Case Is >= 32
-                            stWarnings = Traduction("msg048") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg048") & vbCrLf
                             inFileSaveWarning = inFileSaveWarning - 32
                         Case Is >= 16
-                            stWarnings = Traduction("msg049") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg049") & vbCrLf
                             inFileSaveWarning = inFileSaveWarning - 16
                         Case Is >= 8
-                            stWarnings = Traduction("msg050") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg050") & vbCrLf
                             inFileSaveWarning = inFileSaveWarning - 8
                         Case Is >= 4
-                            stWarnings = Traduction("msg051") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg051") & vbCrLf
                             inFileSaveWarning = inFileSaveWarning - 4
                         Case Is >= 2
-                            stWarnings = Traduction("msg052") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg052") & vbCrLf
                             inFileSaveWarning = inFileSaveWarning - 2
                         Case Is >= 1
-                            stWarnings = Traduction("msg053") & vbCrLf
+                            stWarnings = stWarnings & Traduction("msg053") & vbCrLf
                             inFileSaveWarning = inFileSaveWarning - 1
                     End Select
 
@@ -1115,7 +1123,7 @@ GoVersionMini:
 
 
             If Len(stWarnings) > 0 Then
-                stWarnings = Left(stWarnings, Len(stWarnings) - 1)
+                stWarnings = Left(stWarnings, Len(stWarnings) - 2)
             End If
             Return stWarnings
         Catch ex As Exception
@@ -1136,40 +1144,40 @@ GoVersionMini:
                 Do
                     Select Case inFileSaveError
                         Case Is >= 2048
-                            stErrors = Traduction("msg054") & vbCrLf
+                            stErrors = stErrors & Traduction("msg054") & vbCrLf
                             inFileSaveError = inFileSaveError - 2048
                         Case Is >= 1024
-                            stErrors = Traduction("msg055") & vbCrLf
+                            stErrors = stErrors & Traduction("msg055") & vbCrLf
                             inFileSaveError = inFileSaveError - 1024
                         Case Is >= 512
-                            stErrors = Traduction("msg056") & vbCrLf
+                            stErrors = stErrors & Traduction("msg056") & vbCrLf
                             inFileSaveError = inFileSaveError - 512
                         Case Is >= 256
-                            stErrors = Traduction("msg057") & vbCrLf
+                            stErrors = stErrors & Traduction("msg057") & vbCrLf
                             inFileSaveError = inFileSaveError - 256
                         Case Is >= 128
-                            stErrors = Traduction("msg058") & vbCrLf
+                            stErrors = stErrors & Traduction("msg058") & vbCrLf
                             inFileSaveError = inFileSaveError - 128
                         Case Is >= 64
-                            stErrors = Traduction("msg059") & vbCrLf
+                            stErrors = stErrors & Traduction("msg059") & vbCrLf
                             inFileSaveError = inFileSaveError - 64
                         Case Is >= 32
-                            stErrors = Traduction("msg060") & vbCrLf
+                            stErrors = stErrors & Traduction("msg060") & vbCrLf
                             inFileSaveError = inFileSaveError - 32
                         Case Is >= 16
-                            stErrors = Traduction("msg061") & vbCrLf
+                            stErrors = stErrors & Traduction("msg061") & vbCrLf
                             inFileSaveError = inFileSaveError - 16
                         Case Is >= 8
-                            stErrors = Traduction("msg062") & vbCrLf
+                            stErrors = stErrors & Traduction("msg062") & vbCrLf
                             inFileSaveError = inFileSaveError - 8
                         Case Is >= 4
-                            stErrors = Traduction("msg063") & vbCrLf
+                            stErrors = stErrors & Traduction("msg063") & vbCrLf
                             inFileSaveError = inFileSaveError - 4
                         Case Is >= 2
-                            stErrors = Traduction("msg064") & vbCrLf
+                            stErrors = stErrors & Traduction("msg064") & vbCrLf
                             inFileSaveError = inFileSaveError - 2
                         Case Is >= 1
-                            stErrors = Traduction("msg065") & vbCrLf
+                            stErrors = stErrors & Traduction("msg065") & vbCrLf
                             inFileSaveError = inFileSaveError - 1
                     End Select
 
@@ -1178,7 +1186,7 @@ GoVersionMini:
                 Loop Until cnt = 1 Or inFileSaveError = 0
             End If
             If Len(stErrors) > 0 Then
-                stErrors = Left(stErrors, Len(stErrors) - 1)
+                stErrors = Left(stErrors, Len(stErrors) - 2)
             End If
             Return stErrors
         Catch ex As Exception
@@ -1639,7 +1647,7 @@ GoVersionMini:
             swfbCombo.Items.Clear()
 
             If File.Exists(t) Then
-                Using sr As New StreamReader(t, System.Text.Encoding.UTF7)
+                Using sr As New StreamReader(t, System.Text.Encoding.UTF8)
                     Dim line As String
                     Do
                         line = sr.ReadLine
@@ -1675,7 +1683,7 @@ GoVersionMini:
             If blAddTolist = False Then swfbCombo.Items.Clear()
 
             If File.Exists(t) Then
-                Using sr As New StreamReader(t, System.Text.Encoding.UTF7)
+                Using sr As New StreamReader(t, System.Text.Encoding.UTF8)
                     Dim line As String
                     Do
                         line = sr.ReadLine
