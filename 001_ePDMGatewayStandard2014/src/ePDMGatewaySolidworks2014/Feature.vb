@@ -69,7 +69,7 @@ Public Class Feature
 
             Dim swFeature As Global.SolidWorks.Interop.sldworks.Feature
 
-            For i = 0 To swDocLoc.GetFeatureCount - 4
+            For i = 0 To swDocLoc.GetFeatureCount - 1
 
                 swFeature = swDocLoc.FeatureByPositionReverse(i)
                 If swFeature.Name = stName Then
