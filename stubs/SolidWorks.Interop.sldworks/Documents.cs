@@ -39,6 +39,8 @@ namespace SolidWorks.Interop.sldworks
 
         public string GetPathName() { return file.PathName; }
 
+        public string GetTitle() { return Path.GetFileName(file.PathName); }
+
         public bool Visible { get; set; }
 
         public ModelDoc2 GetNext() { return app.NextDocument(this); }

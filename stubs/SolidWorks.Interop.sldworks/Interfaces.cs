@@ -75,6 +75,7 @@ namespace SolidWorks.Interop.sldworks
         // The document type (swDocumentTypes_e) as an Integer, as the callers compare it.
         int GetType();
         string GetPathName();
+        string GetTitle();
         bool Visible { get; set; }
         ModelDoc2 GetNext();
         ModelDocExtension Extension { get; }

@@ -247,7 +247,7 @@ Public Class Modeldoc
 				' Documents with no path have never been saved, so they are closed without saving.
 				' The save is silent so no dialog is shown.
 				If stPathName <> "" And blSave Then swDocLoc.Save3(CInt(swSaveAsOptions_e.swSaveAsOptions_Silent), Nothing, Nothing)
-				g_swApp.CloseDoc(stPathName)
+				If stPathName <> "" Then g_swApp.CloseDoc(stPathName) Else g_swApp.CloseDoc(swDocLoc.GetTitle)
 			Next
 		Catch ex As Exception
 			myCAD_WriteErrInLog(ex, Err)
