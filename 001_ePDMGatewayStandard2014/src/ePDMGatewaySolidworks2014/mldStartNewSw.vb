@@ -51,14 +51,22 @@ Namespace ePDMGatewaySolidworks2014
                 ' Nothing is returned.
                 If rk IsNot Nothing Then
                     'get the CLSID
+                    Dim rkParent As RegistryKey = rk
                     rk = rk.OpenSubKey("CLSID")
+                    rkParent.Close()
                     CLSID = CType(rk.GetValue(""), String)
+                    rk.Close()
                     'get the path to the local server
                     rk = Registry.ClassesRoot.OpenSubKey("CLSID")
+                    rkParent = rk
                     rk = rk.OpenSubKey(CLSID)
+                    rkParent.Close()
+                    rkParent = rk
                     rk = rk.OpenSubKey("LocalServer32")
+                    rkParent.Close()
                     ' The default value of LocalServer32 is the command that is launched.
                     sPath = CType(rk.GetValue(""), String)
+                    rk.Close()
                     Console.WriteLine(sPath)
                 End If
 
