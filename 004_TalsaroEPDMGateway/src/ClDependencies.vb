@@ -12,6 +12,8 @@ Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 ''' </summary>
 Friend Class ClDependencies
     Private blSubFile As Boolean
+    ' Shared ID list of the tree being built, read by ExtractDrawings.
+    Private oListTreeIDs As List(Of Integer)
     Private EpdmGatewayStandard As ePDMGatewayStandard2014.Standard
     Sub New(ByVal _EpdmGatewayStandard As ePDMGatewayStandard2014.Standard)
         EpdmGatewayStandard = _EpdmGatewayStandard
@@ -278,6 +280,7 @@ Friend Class ClDependencies
                         ' In migration mode, the drawings that reference this file are listed
                         ' under it as checked nodes.
                         If blMigration2015 = True Then
+                            oListTreeIDs = olist
                             ExtractDrawings(fileD.File, fileD.Folder, onodereference)
                         End If
                     End If
@@ -512,7 +515,8 @@ Friend Class ClDependencies
                 oParentFileRef = oParentRef.GetNextParent(epos)
                 ' Only drawings are added here. Parts and assemblies among the parents are
                 ' skipped.
-                If System.IO.Path.GetExtension(oParentFileRef.FoundPath).ToLower = ".slddrw" Then
+                If System.IO.Path.GetExtension(oParentFileRef.FoundPath).ToLower = ".slddrw" AndAlso oListTreeIDs.Contains(oParentFileRef.FileID) = False Then
+                    oListTreeIDs.Add(oParentFileRef.FileID)
                     Dim oFileInfo As New FileAndParent(oParentFileRef.File, oParentFileRef.Folder)
                     Dim strFileName As String
                     If oParentFileRef.File.IsLocked = True Then
