@@ -13,7 +13,7 @@ Friend Class ClEqual
         Else
             ' Each local path is resolved against that item's own parent folder ID.
             Return x.Epdmfile.GetLocalPath(x.EpdmParentFolder.ID) = y.Epdmfile.GetLocalPath(y.EpdmParentFolder.ID) AndAlso
-                   x.Version Is y.Version
+                   x.Version.Select(Function(v) v.Version.VersionNo).SequenceEqual(y.Version.Select(Function(v) v.Version.VersionNo))
         End If
 
     End Function
