@@ -154,12 +154,15 @@ Friend Class ClExportXml
                         If Not NewBOM() Then
                             GenerateXMLFileMigration = False
                         End If
-                        If Not NewFolder() Then
+                        If Not _rtcmTaskConfigMng.Configuration.FolderFileName = "" AndAlso Not NewFolder() Then
                             GenerateXMLFileMigration = False
                         End If
                         ' This copies only the files saved by the three calls above. The temp
                         ' folder is kept for the documents that were just opened.
-                        ExportAllXMLInFinalFolder(True)
+                        If Not ExportAllXMLInFinalFolder(True) Then
+                            GenerateXMLFileMigration = False
+                            Exit Function
+                        End If
                         If Not StartMigrationStartExe(_rssExportDirectory, blrestart) Then
                             GenerateXMLFileMigration = False
                             Exit Function
@@ -172,10 +175,13 @@ Friend Class ClExportXml
                         If Not NewArt() Then
                             GenerateXMLFileMigration = False
                         End If
-                        If Not NewFolder() Then
+                        If Not _rtcmTaskConfigMng.Configuration.FolderFileName = "" AndAlso Not NewFolder() Then
                             GenerateXMLFileMigration = False
                         End If
-                        ExportAllXMLInFinalFolder(True)
+                        If Not ExportAllXMLInFinalFolder(True) Then
+                            GenerateXMLFileMigration = False
+                            Exit Function
+                        End If
                         If Not StartMigrationStartExe(_rssExportDirectory, blrestart) Then
                             GenerateXMLFileMigration = False
                             Exit Function
@@ -366,6 +372,7 @@ Friend Class ClExportXml
 
     Public Function ExportAllXMLInFinalFolder(blInProgress As Boolean) As Boolean
         Dim _stDoc As String
+        Dim blCopyOk As Boolean = True
         Try
             ExportAllXMLInFinalFolder = True
 
@@ -440,26 +447,28 @@ Friend Class ClExportXml
                                           ' its temp file must therefore always share the same
                                           ' file name. NewArt, NewBOM, NewFolder and the final
                                           ' save build both from the same base name and number.
-                                          Return ApplyXSLTAndCopyFile(AddOnlyKnownExtension(Path.Combine(stTempExportFolder, Path.GetFileName(m1)), ".xml"), m1, TaskConfigData.TypeXSLT.ArticleGlobal, TypeXSLT2012.None)
+                                          If Not CopyPendingFile(AddOnlyKnownExtension(Path.Combine(stTempExportFolder, Path.GetFileName(m1)), ".xml"), m1, TaskConfigData.TypeXSLT.ArticleGlobal) Then blCopyOk = False
+                                          Return blCopyOk
                                       End Function)
 
             'apply BOM XSLT if exist 
             For Each m As String In stFileTempBOM
-                ' BOM copies stop at the first file reported as failed; the Finally block still
-                ' clears all lists.
-                If Not ApplyXSLTAndCopyFile(AddOnlyKnownExtension(Path.Combine(stTempExportFolder, Path.GetFileName(m)), ".xml"), m, TaskConfigData.TypeXSLT.BOM, TypeXSLT2012.None) Then
+                ' A failed BOM copy is reported and the remaining files are still copied; the
+                ' Finally block clears all lists.
+                If Not CopyPendingFile(AddOnlyKnownExtension(Path.Combine(stTempExportFolder, Path.GetFileName(m)), ".xml"), m, TaskConfigData.TypeXSLT.BOM) Then
                     ExportAllXMLInFinalFolder = False
-                    Exit Function
                 End If
             Next
 
 
             If Not stFileTempFolder Is Nothing Then
                 stFileTempFolder.ForEach(Function(m1)
-                                             Return ApplyXSLTAndCopyFile(ePDMGatewayStandard2014.Talsaro.EPDM.Library.Tools.AddOnlyKnownExtension(Path.Combine(stTempExportFolder, Path.GetFileName(m1)), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension), m1, TaskConfigData.TypeXSLT.DossierGlobal, TypeXSLT2012.None)
+                                             If Not CopyPendingFile(ePDMGatewayStandard2014.Talsaro.EPDM.Library.Tools.AddOnlyKnownExtension(Path.Combine(stTempExportFolder, Path.GetFileName(m1)), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension), m1, TaskConfigData.TypeXSLT.DossierGlobal) Then blCopyOk = False
+                                             Return blCopyOk
                                          End Function)
             End If
 
+            If Not blCopyOk Then ExportAllXMLInFinalFolder = False
             Return ExportAllXMLInFinalFolder
         Catch ex As Exception
             ePDMGatewayStandard.myCAD_WriteInLog("Erreur dans ExportAllXMLInFinalFolder", False)
@@ -482,7 +491,7 @@ Friend Class ClExportXml
             If _rtcmTaskConfigMng.Configuration.MigrationStartExe = True Then
                 Try
                     If File.Exists(_rtcmTaskConfigMng.Configuration.MigrationStartExePath) Then
-                        Dim myProcess As New System.Diagnostics.Process()
+                        Using myProcess As New System.Diagnostics.Process()
                         ' "$Folder" becomes the quoted export path so a path with spaces stays one
                         ' argument: "-in $Folder" gives -in "D:\Out Dir". The match is
                         ' case-sensitive.
@@ -493,6 +502,7 @@ Friend Class ClExportXml
                         ' batch. If the executable does not exist, nothing is started and the
                         ' method still returns True.
                         myProcess.Start()
+                        End Using
                     End If
                 Catch ex As Exception
                     ' When Err.Number is 7 the log reports a memory error, and blrestart tells the
@@ -623,9 +633,11 @@ Friend Class ClExportXml
                         ' stTempExportFolder here holds the document path, so the file lands in
                         ' the temp folder and is removed with it.
                         stTempFilexslt = Path.Combine(Path.GetDirectoryName(stTempExportFolder), "ArticlesNodeTo2012.xsl")
-                        Dim srFolder As New StreamWriter(stTempFilexslt, False)
                         Dim ssFolder As New StreamReader(streamXslt)
-                        srFolder.Write(ssFolder.ReadToEnd)
+                        Dim stContenuXsl As String = ssFolder.ReadToEnd
+                        ssFolder.Close()
+                        Dim srFolder As New StreamWriter(stTempFilexslt, False)
+                        srFolder.Write(stContenuXsl)
                         srFolder.Flush()
                         srFolder.Close()
                         xmlNode = xmlMng.ApplyXLSTtoNode(stTempFilexslt, xmlNode)
@@ -647,9 +659,11 @@ Friend Class ClExportXml
 
                     Dim streamXslt As Stream = System.Reflection.[Assembly].GetCallingAssembly.GetManifestResourceStream(stNameFilexslt)
                     stTempFilexslt = Path.Combine(Path.GetDirectoryName(stTempExportFolder), stNameFilexslt)
-                    Dim srFolder As New StreamWriter(stTempFilexslt, False)
                     Dim ssFolder As New StreamReader(streamXslt)
-                    srFolder.Write(ssFolder.ReadToEnd)
+                    Dim stContenuXsl As String = ssFolder.ReadToEnd
+                    ssFolder.Close()
+                    Dim srFolder As New StreamWriter(stTempFilexslt, False)
+                    srFolder.Write(stContenuXsl)
                     srFolder.Flush()
                     srFolder.Close()
 
@@ -854,6 +868,15 @@ Friend Class ClExportXml
 
 
         Return True
+    End Function
+
+    Private Function CopyPendingFile(stTempPathXml As String, stDestPathXml As String, otype As TaskConfigData.TypeXSLT) As Boolean
+        Try
+            Return ApplyXSLTAndCopyFile(stTempPathXml, stDestPathXml, otype, TypeXSLT2012.None)
+        Catch ex As Exception
+            ePDMGatewayStandard.myCAD_WriteInLog(ex.Message, False)
+            Return False
+        End Try
     End Function
 
     Private Sub DeleteTempFolder(stTempExportFolder As String)
