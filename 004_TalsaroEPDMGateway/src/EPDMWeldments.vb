@@ -65,6 +65,10 @@ Friend Class EPDMWeldments
             OleConnection = Nothing
             Return retVal > 0
         Catch ex As System.Exception
+            If m_connection IsNot Nothing Then
+                m_connection.Close()
+                m_connection = Nothing
+            End If
             ' Any failure, including m_ieFile being unset when version is 0, reports True, so
             ' callers treat the file as having references.
             Return True
@@ -101,6 +105,10 @@ Friend Class EPDMWeldments
                 epdmFolder = Nothing
                 Return Nothing
             End Try
+            If ieFile Is Nothing Then
+                epdmFolder = Nothing
+                Return Nothing
+            End If
 
             Dim ieUser As IEdmUser6 = CType(CType(m_vault, IEdmUserMgr7).GetLoggedInUser(), IEdmUser6)
 
