@@ -122,6 +122,7 @@ Public Class ImageCombo
             Dim T As Size = New Size(m_Imagelist.ImageSize)
             Dim P As Rectangle = New Rectangle
             P = e.Bounds
+            Dim B As SolidBrush = New SolidBrush(e.ForeColor)
 
             Try
                 ' Late-bound cast: each entry must be a ComboImageItem. If it is not, the
@@ -135,20 +136,21 @@ Public Class ImageCombo
                     m_Imagelist.Draw(e.Graphics, P.Left + m_SpaceImageBorder, P.Top, S.IndexImage)
                     ' Text x = left + image width + border + gap, e.g. 0 + 16 + 2 + 4 = 22. The 3
                     ' pixel top offset lowers the text within the row.
-                    e.Graphics.DrawString(S.Texte, e.Font, New SolidBrush(e.ForeColor), P.Left + T.Width + m_SpaceImageBorder + m_SpaceImageText, P.Top + 3)
+                    e.Graphics.DrawString(S.Texte, e.Font, B, P.Left + T.Width + m_SpaceImageBorder + m_SpaceImageText, P.Top + 3)
                 Else
-                    e.Graphics.DrawString(S.Texte, e.Font, New SolidBrush(e.ForeColor), P.Left + m_SpaceImageText, P.Top + 3)
+                    e.Graphics.DrawString(S.Texte, e.Font, B, P.Left + m_SpaceImageText, P.Top + 3)
                 End If
 
             Catch ex As Exception
                 If Not (S.IndexImage = -1) Then
                     m_Imagelist.Draw(e.Graphics, P.Left + m_SpaceImageBorder, P.Top, S.IndexImage)
-                    e.Graphics.DrawString(S.Texte, e.Font, New SolidBrush(e.ForeColor), P.Left + T.Width + m_SpaceImageBorder + m_SpaceImageText, P.Top + 3)
+                    e.Graphics.DrawString(S.Texte, e.Font, B, P.Left + T.Width + m_SpaceImageBorder + m_SpaceImageText, P.Top + 3)
                 Else
-                    e.Graphics.DrawString(S.Texte, e.Font, New SolidBrush(e.ForeColor), P.Left + m_SpaceImageText, P.Top + 3)
+                    e.Graphics.DrawString(S.Texte, e.Font, B, P.Left + m_SpaceImageText, P.Top + 3)
                 End If
+            Finally
+                B.Dispose()
             End Try
-            MyBase.OnDrawItem(e)
         End If
     End Sub
 
