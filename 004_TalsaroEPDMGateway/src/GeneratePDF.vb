@@ -226,6 +226,7 @@ Friend Class GeneratePDF
                     '    ' User must press reset in the Task Manager to restart the 
                     '    ' task, so exit with message indicating that the user cancelled it.
                     Call myPDMStandard.myCAD_WriteInLog(myPDMStandard.mcmyCAD.Traduction2("msg231"), False)
+                    Call Release()
                     Return False
 
                 End If
@@ -240,6 +241,7 @@ Friend Class GeneratePDF
             Return True
         Catch E As Exception
             Call myPDMStandard.myCAD_WriteInLog("Erreur in ConvertAllFiles: " & vbCrLf & E.Message, False)
+            Call Release()
             Return False
         End Try
 
@@ -332,6 +334,7 @@ Friend Class GeneratePDF
             End If
         Catch E As Exception
         End Try
+        If infoKey IsNot Nothing Then infoKey.Close()
 #End Region
 
         ' The returned process is kept in oProcessSW so that Release can kill it even if ExitApp
@@ -371,6 +374,7 @@ Friend Class GeneratePDF
             End If
         Catch E As Exception
         End Try
+        If infoKey IsNot Nothing Then infoKey.Close()
 #End Region
 
         ' Preferences are restored and ExitApp is called only on a normal release. When killing,
@@ -399,7 +403,10 @@ Friend Class GeneratePDF
         ' also ended, but only when a process handle is held.
         Try
             If Not oProcessSW Is Nothing Then
-                oProcessSW.Kill()
+                Try
+                    oProcessSW.Kill()
+                Catch exKill As Exception
+                End Try
                 KillProcessByName("sldexitapp")
                 KillProcessByName("vsjitdebugger")
                 KillProcessByName("DW20")
@@ -656,7 +663,10 @@ Friend Class GeneratePDF
                         If iedmFolderPDF Is Nothing Then
                             iedmFolderPDF = _riedmOnCmdVault.GetFolderFromPath(sDirPdfComputedPath)
                             If iedmFolderPDF Is Nothing Then
-                                CObj(_riedmOnCmdVault).createf = sDirPdfComputedPath.ToLower.Contains(_riedmOnCmdVault.RootFolderPath.ToLower)
+                                Dim iedmParentPDF As IEdmFolder5 = _riedmOnCmdVault.GetFolderFromPath(IO.Path.GetDirectoryName(sDirPdfComputedPath))
+                                If iedmParentPDF IsNot Nothing Then
+                                    iedmFolderPDF = iedmParentPDF.AddFolder(_redmCmd.mlParentWnd, IO.Path.GetFileName(sDirPdfComputedPath))
+                                End If
                             End If
                         End If
 
@@ -1058,8 +1068,8 @@ Friend Class GeneratePDF
 
         Dim swSaveAsVersion As SolidWorks.Interop.swconst.swSaveAsVersion_e
         Dim swSaveAsOptions As SolidWorks.Interop.swconst.swSaveAsOptions_e
-        Dim swErrors As SolidWorks.Interop.swconst.swFileSaveError_e
-        Dim swWarnings As SolidWorks.Interop.swconst.swFileSaveWarning_e
+        Dim swErrors As Integer
+        Dim swWarnings As Integer
 
 
         Dim namePath As String
@@ -1179,7 +1189,7 @@ Friend Class GeneratePDF
                             If swSWExtension.SaveAs(tmpSheetPath,
                                        SolidWorks.Interop.swconst.swSaveAsVersion_e.swSaveAsCurrentVersion,
                                        SolidWorks.Interop.swconst.swSaveAsOptions_e.swSaveAsOptions_Silent,
-                                       swExportPDFData, CInt(swErrors), CInt(swWarnings)) Then
+                                       swExportPDFData, swErrors, swWarnings) Then
                                 stInfoGateway &= Format(myPDMStandard.mcmyCAD.Traduction2("DocPublication.msg066"), r_ssToFormat) & namePath & vbCrLf
                                 Dim og As GeneratedFile = New GeneratedFile(tmpSheetPath, tmpFinalptPdfPath)
                                 gl.Add(og)
@@ -1193,7 +1203,7 @@ Friend Class GeneratePDF
                         If swSWExtension.SaveAs(namePath,
                                     SolidWorks.Interop.swconst.swSaveAsVersion_e.swSaveAsCurrentVersion,
                                     SolidWorks.Interop.swconst.swSaveAsOptions_e.swSaveAsOptions_Silent,
-                                    swExportPDFData, CInt(swErrors), CInt(swWarnings)) Then
+                                    swExportPDFData, swErrors, swWarnings) Then
                             stInfoGateway &= Format(myPDMStandard.mcmyCAD.Traduction2("DocPublication.msg066"), r_ssToFormat) & namePath & vbCrLf
                             Dim og As GeneratedFile = New GeneratedFile(namePath, v_sFinalPdfPath)
                             gl.Add(og)
@@ -1209,7 +1219,7 @@ Friend Class GeneratePDF
                     swExportPDFData.SetSheets(SolidWorks.Interop.swconst.swExportDataSheetsToExport_e.swExportData_ExportAllSheets, Nothing)
 
                     If swSWExtension.SaveAs(namePath, swSaveAsVersion, swSaveAsOptions,
-                                swExportPDFData, CInt(swErrors), CInt(swWarnings)) Then
+                                swExportPDFData, swErrors, swWarnings) Then
                         stInfoGateway &= Format(myPDMStandard.mcmyCAD.Traduction2("DocPublication.msg066"), r_ssToFormat) & namePath & vbCrLf
                         Dim og As GeneratedFile = New GeneratedFile(namePath, v_sFinalPdfPath)
                         gl.Add(og)
@@ -1253,7 +1263,7 @@ Friend Class GeneratePDF
                 swSWExtension.SaveAs(namePath,
                                 SolidWorks.Interop.swconst.swSaveAsVersion_e.swSaveAsCurrentVersion,
                                 SolidWorks.Interop.swconst.swSaveAsOptions_e.swSaveAsOptions_Silent,
-                                swExportPDFData, CInt(swErrors), CInt(swWarnings))
+                                swExportPDFData, swErrors, swWarnings)
 
                 ' For models, the SaveAs return value is not used. The PDF counts as generated
                 ' only if the file exists afterwards.
