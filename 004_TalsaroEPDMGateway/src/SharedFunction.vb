@@ -36,7 +36,7 @@ Friend NotInheritable Class SharedFunction
         Dim stPathStartExe As String = Replace(_rtcmTaskConfigMng.Configuration.MigrationStartExePath, "$AddinsFolder", oFileLocation, , , CompareMethod.Text)
         If File.Exists(stPathStartExe) Then
             ePDMGatewayStandard.myCAD_WriteInLog("Start exe and wait " & stPathStartExe)
-            Dim operationProcess As New Process()
+            Using operationProcess As New Process()
             operationProcess.StartInfo.FileName = stPathStartExe
 
             ' In the arguments, $File and $AddinsFolder are wrapped in double quotes but $Folder
@@ -75,6 +75,7 @@ Friend NotInheritable Class SharedFunction
                 End If
                 Return False
             End If
+            End Using
         Else
             ePDMGatewayStandard.myCAD_WriteInLog(stPathStartExe & " do not exist")
             Return False
@@ -420,11 +421,11 @@ Friend NotInheritable Class SharedFunction
                             Dim stFileType As String = oExportData.FileType
                             ' ERPField holds the condition as pipe-separated text. Element 0 is
                             ' the vault variable and element 2 is the expected value, which may
-                            ' contain wildcards. Without any '|' the expected value is empty.
+                            ' contain wildcards. Without the second '|' the expected value is empty.
                             Dim stSplitVariablesBoM() As String = oExportData.ERPField.Split("|")
                             Dim stVariable As String = stSplitVariablesBoM(0)
                             Dim stValue As String
-                            If stSplitVariablesBoM.Length > 1 Then
+                            If stSplitVariablesBoM.Length > 2 Then
                                 stValue = stSplitVariablesBoM(2)
                             Else
                                 stValue = ""
@@ -644,20 +645,22 @@ Friend NotInheritable Class SharedFunction
                 "e", _
                 "f"}
 
-            Dim archiveTableKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\SolidWorks\Applications\PDMWorks Enterprise\ArchiveServer\Vaults\" & localVault, Microsoft.Win32.RegistryKeyPermissionCheck.ReadSubTree, System.Security.AccessControl.RegistryRights.EnumerateSubKeys Or System.Security.AccessControl.RegistryRights.QueryValues)
+            Using archiveTableKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\SolidWorks\Applications\PDMWorks Enterprise\ArchiveServer\Vaults\" & localVault, Microsoft.Win32.RegistryKeyPermissionCheck.ReadSubTree, System.Security.AccessControl.RegistryRights.EnumerateSubKeys Or System.Security.AccessControl.RegistryRights.QueryValues)
             If archiveTableKey IsNot Nothing Then
                 ' If the vault key exists but has no ArchiveTable subkey, the read below throws
                 ' and the whole result becomes an empty dictionary.
-                Dim archiveTable As Microsoft.Win32.RegistryKey = archiveTableKey.OpenSubKey("ArchiveTable", Microsoft.Win32.RegistryKeyPermissionCheck.ReadSubTree, System.Security.AccessControl.RegistryRights.EnumerateSubKeys Or System.Security.AccessControl.RegistryRights.QueryValues)
+                Using archiveTable As Microsoft.Win32.RegistryKey = archiveTableKey.OpenSubKey("ArchiveTable", Microsoft.Win32.RegistryKeyPermissionCheck.ReadSubTree, System.Security.AccessControl.RegistryRights.EnumerateSubKeys Or System.Security.AccessControl.RegistryRights.QueryValues)
 
                 For Each archive As String In archivesListing
                     result(archive) = CStr(archiveTable.GetValue("ArchiveTable" & archive))
                 Next
+                End Using
             Else
                 For Each archive As String In archivesListing
                     result(archive) = "ArchivePath\" & archive
                 Next
             End If
+            End Using
 
 
             Return result
