@@ -809,13 +809,13 @@ Public Class TaskConfigData
             End Get
         End Property
 
-        ReadOnly Property PathTemplate As Boolean
+        ReadOnly Property PathTemplate As String
             Get
                 Return _sPath
             End Get
         End Property
 
-        ReadOnly Property NameTemplate As Boolean
+        ReadOnly Property NameTemplate As String
             Get
                 Return _sName
             End Get
