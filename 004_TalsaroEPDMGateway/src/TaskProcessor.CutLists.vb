@@ -74,6 +74,7 @@ Partial Friend Class TaskProcessor
 
             bomComp = New BOMComponent(_riedmVault, lbom, lVolume, ePDMGatewayStandard, "")
             v_aepdmBom.glItemList.Add(bomComp)
+            Return True
 
         Catch ex As Exception
             ePDMGatewayStandard.myCAD_WriteInLog("ExtractBrut error")
@@ -90,7 +91,7 @@ Partial Friend Class TaskProcessor
         Dim refData As RefData
         Dim CutListItems As Array
         Dim cutListItem As SolidWorks.Interop.swdocumentmgr.SwDMCutListItem2
-        Dim swDocument As SolidWorks.Interop.swdocumentmgr.SwDMDocument15
+        Dim swDocument As SolidWorks.Interop.swdocumentmgr.SwDMDocument15 = Nothing
         Dim epdmFile As IEdmFile8
         Dim epdmFilePath As String
         Dim WithReadOnly As Boolean = True
@@ -145,6 +146,7 @@ Partial Friend Class TaskProcessor
                         bomCompCut._Bom.NameCutFolder = cutListItem.Name
 
                     Catch ex As Exception
+                        Throw
                     End Try
                     ExtractWeldInformationFromCell(cutListItem, refData, bomCompCut._Bom)
                     v_aepdmBom.glItemList.Add(bomCompCut)
@@ -157,6 +159,8 @@ Partial Friend Class TaskProcessor
             ePDMGatewayStandard.myCAD_WriteInLog("Error in ExtractCutList")
             ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
             Return False
+        Finally
+            If swDocument IsNot Nothing Then swDocument.CloseDoc()
         End Try
     End Function
 
