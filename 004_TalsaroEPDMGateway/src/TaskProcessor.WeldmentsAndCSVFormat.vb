@@ -191,16 +191,17 @@ Partial Friend Class TaskProcessor
             ' Stylesheets go to the parent of stTempExportFolder: "C:\Temp\Export" gives
             ' "C:\Temp". The paths stored in vListXslt above use the same folder.
             stFichierXslt = IO.Path.Combine(IO.Path.GetDirectoryName(stTempExportFolder), stArticleXSLT)
-            ' False overwrites any stylesheet already at this path.
-            swFichierXslt = New StreamWriter(stFichierXslt, False)
             bmtXmlData = New StreamReader(strwXslt)
 
             stContenuXsl = bmtXmlData.ReadToEnd
+            bmtXmlData.Close()
             ' The encoding written into the stylesheet is always "utf-8", whatever FormatEncodage
             ' holds.
             stContenuXsl = stContenuXsl.Replace("[Encoding]", "utf-8")
             stContenuXsl = stContenuXsl.Replace("[Separator]", stSeparateur)
             stContenuXsl = stContenuXsl.Replace("[HeaderExport]", _rtcmTaskConfigMng.Configuration.ExportHeadLine.ToString.ToUpper)
+            ' False overwrites any stylesheet already at this path.
+            swFichierXslt = New StreamWriter(stFichierXslt, False)
             swFichierXslt.Write(stContenuXsl)
             swFichierXslt.Flush()
             swFichierXslt.Close()
@@ -208,13 +209,14 @@ Partial Friend Class TaskProcessor
             strwXslt = [Assembly].GetCallingAssembly().GetManifestResourceStream(stBomXSLT)
 
             stFichierXslt = IO.Path.Combine(IO.Path.GetDirectoryName(stTempExportFolder), stBomXSLT)
-            swFichierXslt = New StreamWriter(stFichierXslt, False)
             bmtXmlData = New StreamReader(strwXslt)
 
             stContenuXsl = bmtXmlData.ReadToEnd
+            bmtXmlData.Close()
             stContenuXsl = stContenuXsl.Replace("[Encoding]", "utf-8")
             stContenuXsl = stContenuXsl.Replace("[Separator]", stSeparateur)
             stContenuXsl = stContenuXsl.Replace("[HeaderExport]", _rtcmTaskConfigMng.Configuration.ExportHeadLine.ToString.ToUpper)
+            swFichierXslt = New StreamWriter(stFichierXslt, False)
             swFichierXslt.Write(stContenuXsl)
             swFichierXslt.Flush()
             swFichierXslt.Close()
@@ -234,7 +236,7 @@ Partial Friend Class TaskProcessor
 
             Return True
         Catch ex As Exception
-            ePDMGatewayStandard.myCAD_WriteInLog(Format(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", ""), ex.Message), False)
+            ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
             Return False
         End Try
 
