@@ -196,8 +196,8 @@ Partial Friend Class TaskProcessor
 
                                 If _rtcmTaskConfigMng.Configuration.ImportUseReponseFile = True Then
                                     Try
-                                        File_ToAdd = True
                                         glFileToExportImportError.Add(glFileToExportImport(Index))
+                                        File_ToAdd = True
                                     Catch ex As Exception
                                         ePDMGatewayStandard.myCAD_WriteInLog(" stFileImportIfError.Add(stFileImport(i)) erreur ")
                                         ePDMGatewayStandard.myCAD_WriteInLog(ex.Message)
@@ -228,7 +228,7 @@ Partial Friend Class TaskProcessor
                         ' After any failure, only the response files of exports that were copied
                         ' are checked. The check therefore does not wait for answers to files that
                         ' never reached the export folder.
-                        If bGen = False Then glFileToExportImport = glFileToExportImportError
+                        If bGen = False Then glFileToExportImport = New Generic.List(Of ImportFileInfo)(glFileToExportImportError)
                         ' A failed check returns at once, so the BOM phase and the follow-up
                         ' program are skipped. Finally still removes the temp folder.
                         If Check_Import(glFileToExportImport, stPathXSLTArt) = False Then
@@ -318,9 +318,9 @@ Partial Friend Class TaskProcessor
                                     ' this run by a BOM whose template gave the same name. This
                                     ' BOM is appended to it, so several BOMs share one export
                                     ' file.
-                                    If File.Exists(Tools.AddOnlyKnownExtension(Path.Combine(stTempExportFolder, stFileBom), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension)) Then
+                                    If File.Exists(stFilePathBom) Then
                                         _alxmlBOMXML = New ePDMGatewayStandard2014.Talsaro.Library.XmlManagement
-                                        _alxmlBOMXML.OpenFile(Tools.AddOnlyKnownExtension(Path.Combine(stTempExportFolder, stFileBom), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension))
+                                        _alxmlBOMXML.OpenFile(stFilePathBom)
                                         xmlRoot3 = _alxmlBOMXML.FindNode("EPDM_GATEWAY")
                                         xmlRoot = _alxmlBOMXML.FindNode(xmlRoot3, "EPDM_GATEWAY_ACTION")
                                         glBom.FileConverter.ForceDate = dtDate
@@ -446,9 +446,9 @@ Partial Friend Class TaskProcessor
 
                                     ' When appending, this BOM goes directly under EPDM_GATEWAY.
                                     ' Only the BOM that created the file sits under TOTAL_BOM.
-                                    If File.Exists(Tools.AddOnlyKnownExtension(Path.Combine(stTempExportFolder, stFileBom), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension)) Then
+                                    If File.Exists(stFilePathBom) Then
                                         _alxmlBOMXML = New ePDMGatewayStandard2014.Talsaro.Library.XmlManagement
-                                        _alxmlBOMXML.OpenFile(Tools.AddOnlyKnownExtension(Path.Combine(stTempExportFolder, stFileBom), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension))
+                                        _alxmlBOMXML.OpenFile(stFilePathBom)
                                         xmlRoot3 = _alxmlBOMXML.FindNode("EPDM_GATEWAY")
                                         xmlRoot = _alxmlBOMXML.FindNode(xmlRoot3, "EPDM_GATEWAY_ACTION")
                                         ImportedNodeBOM = glBom.ToXML(_rtcmTaskConfigMng.Configuration.MultiNiveau, stArticleId, stChampArticleConfigIdent, _alxmlBOMXML)
