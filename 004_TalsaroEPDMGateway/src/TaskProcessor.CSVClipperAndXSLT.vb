@@ -123,7 +123,7 @@ Partial Friend Class TaskProcessor
                 ePDMGatewayStandard.myCAD_WriteInLog(vbTab & "--------------------------------------------------------------------", False)
             End If
         Catch ex As Exception
-            ePDMGatewayStandard.myCAD_WriteInLog(String.Format(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage03", "", "", "", "", ""), {EpdmArticles.Epdmfile.Name, _iedmUser.Name, ex.Message}), False)
+            ePDMGatewayStandard.myCAD_WriteInLog(String.Format(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage03", "", "", "", "", ""), {If(EpdmArticles Is Nothing, "", EpdmArticles.Epdmfile.Name), _iedmUser.Name, ex.Message}), False)
             boSucces = False
         End Try
         ePDMGatewayStandard.myCAD_WriteInLog(vbTab & "--------------------------------------------------------------------", False)
@@ -190,13 +190,10 @@ Partial Friend Class TaskProcessor
                                               End Sub)
                 End If
                 ePDMGatewayStandard.myCAD_WriteInLog(vbTab & "--------------------------------------------------------------------", False)
-                ' This runs whenever a BOM file name is configured, even when _glBoms is empty.
-                DeleteTempFolder(stTempExportFolder)
             Else
                 ePDMGatewayStandard.myCAD_WriteInLog(vbTab & "Pas d'export du fichier de'article", False)
                 ePDMGatewayStandard.myCAD_WriteInLog(vbTab & "--------------------------------------------------------------------", False)
             End If
-            boSucces = True
         Catch ex As Exception
             ' The log line carries a date and time prefix. LastErrorMessage gets the same text
             ' without it.
@@ -209,6 +206,7 @@ Partial Friend Class TaskProcessor
             If boSucces = False Then
                 If LastErrorMessage = "" Then LastErrorMessage = "Erreur lors de la création des fichiers de sortie"
             End If
+            DeleteTempFolder(stTempExportFolder)
         End Try
         Return boSucces
 
@@ -265,11 +263,13 @@ Partial Friend Class TaskProcessor
                         ' "C:\Temp\Export1" puts the sheet at "C:\Temp\ArticlesNodeTo2012.xsl".
                         stFileTransformation = Path.Combine(Path.GetDirectoryName(stTempExportFolder), "ArticlesNodeTo2012.xsl")
 
+                        Dim streamRead As New StreamReader(stream1)
+                        Dim stContenuXsl As String = streamRead.ReadToEnd
+                        streamRead.Close()
                         ' Passing False for append makes any earlier copy of the sheet get
                         ' overwritten.
                         Dim streamWrite As New StreamWriter(stFileTransformation, False)
-                        Dim streamRead As New StreamReader(stream1)
-                        streamWrite.Write(streamRead.ReadToEnd)
+                        streamWrite.Write(stContenuXsl)
                         streamWrite.Flush()
                         streamWrite.Close()
                         xmlNode = ltXMLParse.ApplyXLSTtoNode(stFileTransformation, xmlNode)
@@ -288,9 +288,11 @@ Partial Friend Class TaskProcessor
                     End Select
                     Dim stream1 As IO.Stream = System.Reflection.Assembly.GetCallingAssembly.GetManifestResourceStream(stNameWithRessourceExtension)
                     stFileTransformation = Path.Combine(Path.GetDirectoryName(stTempExportFolder), stNameWithRessourceExtension)
-                    Dim streamWrite As New StreamWriter(stFileTransformation, False)
                     Dim streamRead As New StreamReader(stream1)
-                    streamWrite.Write(streamRead.ReadToEnd)
+                    Dim stContenuXsl As String = streamRead.ReadToEnd
+                    streamRead.Close()
+                    Dim streamWrite As New StreamWriter(stFileTransformation, False)
+                    streamWrite.Write(stContenuXsl)
                     streamWrite.Flush()
                     streamWrite.Close()
 
