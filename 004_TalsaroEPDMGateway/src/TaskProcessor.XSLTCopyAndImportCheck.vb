@@ -78,9 +78,8 @@ Partial Friend Class TaskProcessor
                         Throw New ApplicationException(vbTab & vbTab & Me.ePDMGatewayStandard.mcmyCAD.Traduction2("msg181", "", "", "", "", "", "") & stDestPathXml) 'Error while copying the file to destination folder -> 
                     End If
 
-                    ' StartExe gets stDestPathXml, not the copied file's path, and runs once per
-                    ' transformed file.
-                    If SharedFunction.StartExe(Me._rtcmTaskConfigMng, Me.ePDMGatewayStandard, Path.GetDirectoryName(stDestPathXml), stDestPathXml, True) = False Then
+                    ' StartExe gets the copied file's path and runs once per transformed file.
+                    If SharedFunction.StartExe(Me._rtcmTaskConfigMng, Me.ePDMGatewayStandard, Path.GetDirectoryName(stDestPathXml), Path.Combine(Path.GetDirectoryName(stDestPathXml), Path.GetFileName(stFileName)), True) = False Then
                         Throw New ApplicationException(vbTab & vbTab & Me.ePDMGatewayStandard.mcmyCAD.Traduction2("msg181-1", "", "", "", "", "", ""))
                     End If
                 Next

@@ -231,6 +231,17 @@ Public Class ExportJobTests
         Assert.True(v.Export("frame.sldasm"))
         Assert.Equal({"ART-frame.xml", "BOM-frame.xml"}, File.ReadAllLines(calls).Select(Function(l) Path.GetFileName(l)))
 
+        ' A file that the user's XSLT writes under another name is passed under that name.
+        File.Delete(calls)
+        Dim xsl = Path.Combine(v.Root, "copy.xsl")
+        File.WriteAllText(xsl, "<xsl:stylesheet version='1.0' xmlns:xsl='http://www.w3.org/1999/XSL/Transform'>" &
+                          "<xsl:template match='/'><xsl:copy-of select='.'/></xsl:template></xsl:stylesheet>")
+        v.Settings.Configuration.UseXSLT = True
+        v.Settings.Configuration.ListXSLT.Add(New TaskConfigData.XSLTInfo(TaskConfigData.TypeXSLT.BOM, "", xsl, "ERP-|I#name|"))
+        Assert.True(v.Export("frame.sldasm"))
+        Assert.Equal({"ART-frame.xml", "ERP-BOM-frame.xml"}, File.ReadAllLines(calls).Select(Function(l) Path.GetFileName(l)))
+        v.Settings.Configuration.UseXSLT = False
+
         File.Delete(calls)
         v.Settings.Configuration.MigrationStartExeType = TaskConfigData.enmStartExe.OneAtEnd
         v.Settings.Configuration.MigrationStartExeReturnCodeSucess = 0
