@@ -170,8 +170,8 @@ Partial Friend Class TaskProcessor
                         ' lines, while AddConfigurationResult gets this unescaped value.
                         Dim sReference As String = msReference
 
-                        Dim blnCarsRecherche As Boolean
-                        Dim bSansExtension As Boolean
+                        Dim blnCarsRecherche As Boolean = False
+                        Dim bSansExtension As Boolean = False
 
                         ' The reference is escaped the same way as the other criteria, and the
                         ' flag records whether exact-name filtering is needed later.
@@ -181,6 +181,7 @@ Partial Friend Class TaskProcessor
                                 ' Without an extension, .% is added so any extension matches.
                                 If Tools.EPDMGetExtension(msReference) = "" Then
                                     oSearch.FileName = msReference & ".%"
+                                    bSansExtension = True
                                 Else
                                     oSearch.FileName = msReference
                                 End If
@@ -188,6 +189,7 @@ Partial Friend Class TaskProcessor
                                 ' cas ou l'utilisateur renseigne uniquement le nom sans l'extension
                                 ' on ajoute une extention % qui correspond a toutes les extentions
                                 oSearch.FileName = msReference & ".%"
+                                bSansExtension = True
 
                             Case TaskConfigData.eTypeSearch.Attribut
                                 'Recherche par un attribut
@@ -304,27 +306,27 @@ Partial Friend Class TaskProcessor
                                 Continue While
                             End If
 
-                            ' The file counts as found here, before the exact-name filter below
-                            ' runs.
-                            bTrouve = True
+                            ' The file counts as found once it passes the exact-name filter
+                            ' below.
                             ePDMGatewayStandard.myCAD_WriteInLog(vbTab & vbTab & ePDMGatewayStandard.mcmyCAD.Traduction2("msg197") & sr.Name & " -> " & sr.Path)
 
-                            If blnCarsRecherche Then
+                            If blnCarsRecherche AndAlso Not bSearchAttribut AndAlso _rtcmTaskConfigMng.Configuration.TaskImport_TypeSearch <> TaskConfigData.eTypeSearch.IDPDM Then
                                 If bSansExtension Then
                                     ' The bracket wildcards in the search can match names that
                                     ' differ in those positions, so only a case-insensitive exact
                                     ' match on the name is kept.
-                                    If Path.GetFileNameWithoutExtension(sr.Path).ToLower <> msReference.ToLower Then
+                                    If Path.GetFileNameWithoutExtension(sr.Path).ToLower <> sReference.ToLower Then
                                         sr = oSearch.GetNextResult
                                         Continue While
                                     End If
                                 Else
-                                    If Path.GetFileName(sr.Path).ToLower <> msReference.ToLower Then
+                                    If Path.GetFileName(sr.Path).ToLower <> sReference.ToLower Then
                                         sr = oSearch.GetNextResult
                                         Continue While
                                     End If
                                 End If
                             End If
+                            bTrouve = True
                             ofl5 = Me._riedmVault.GetFileFromPath(sr.Path, of6)
                             Dim vConfUS = ofl5.GetConfigurations
 
