@@ -121,10 +121,9 @@ Partial Friend Class TaskProcessor
         Catch ex As Exception
             ePDMGatewayStandard.myCAD_WriteInLog("Error in ImportAttributsSQL", False)
             ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
-            ' Only importToSQL needs closing here, because the Using block disposes the
-            ' transaction connection.
-            importToSQL.Close()
             Return False
+        Finally
+            importToSQL.Close()
         End Try
     End Function
 
@@ -216,6 +215,7 @@ Partial Friend Class TaskProcessor
             ' description.
             nErr = myBatchUpdate.CommitUpdate(myError2)
             If nErr > 0 Then
+                bSuccess = False
                 For Each myError As EdmBatchError2 In myError2
                     Try
                         Dim strname As String = ""
