@@ -194,7 +194,9 @@ Partial Friend Class TaskProcessor
             ' Each source path is passed to GetVersion before it is copied or tested, so that
             ' call must keep coming first.
             ePDMGatewayStandard.mcPdm.GetVersion(New List(Of String)({strNamefileOrigin}), _riedmVault)
-            ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, strNamefileOrigin, Path.Combine(strFolderExport, strFileNameWithExt))
+            If ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, strNamefileOrigin, Path.Combine(strFolderExport, strFileNameWithExt)) = False AndAlso Not _rtcmTaskConfigMng.Configuration.PDFSeparateSheet Then
+                Return False
+            End If
 
             If _rtcmTaskConfigMng.Configuration.PDFSeparateSheet Then
                 ' Sheet files use the suffixes -00 to -50. The format "0#" pads to two digits,
@@ -203,8 +205,8 @@ Partial Friend Class TaskProcessor
                 For i As Integer = 0 To 50
                     strNamefileOrigin = Path.Combine(strFolder, straFilename & "-" & i.ToString("0#") & ".pdf")
                     ePDMGatewayStandard.mcPdm.GetVersion(New List(Of String)({strNamefileOrigin}), _riedmVault)
-                    If File.Exists(strNamefileOrigin) Then
-                        ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, strNamefileOrigin, Path.Combine(strFolderExport, straFilename & "-" & i.ToString("0#") & ".pdf"))
+                    If File.Exists(strNamefileOrigin) AndAlso ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, strNamefileOrigin, Path.Combine(strFolderExport, straFilename & "-" & i.ToString("0#") & ".pdf")) = False Then
+                        Return False
                     End If
                 Next
             End If
