@@ -250,14 +250,15 @@ Partial Friend Class TaskProcessor
                         partDoc.FileConverter = New FieldConverter2(ChildRefFile, ChildRefFolder, sChildConfig, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, Date.MinValue, iVersionRef, False)
                         oBomComponent = New BOMComponent(Me._riedmVault, partDoc, oRefData.RefCount, v_Rank & "/" & Format(iIndexEnfant, "#000"), ePDMGatewayStandard, vBomCell.GetPathName)
                     Else
-                        oBomComponent = New BOMComponent(_riedmVault, New BOM(oRefData.ConfigurationName, Me.ePDMGatewayStandard, Me._OptionPDF, SQLConnection), oRefData.RefCount, v_Rank & "/" & Format(iIndexEnfant, "#000"), ePDMGatewayStandard, vBomCell.GetPathName)
+                        partDoc = New BOM(oRefData.ConfigurationName, Me.ePDMGatewayStandard, Me._OptionPDF, SQLConnection)
+                        oBomComponent = New BOMComponent(_riedmVault, partDoc, oRefData.RefCount, v_Rank & "/" & Format(iIndexEnfant, "#000"), ePDMGatewayStandard, vBomCell.GetPathName)
                         partDoc.FileConverter = Nothing
                     End If
 
                     partDoc.ClassName = SharedFunction.GetClassName(Me.ePDMGatewayStandard, Me._rtcmTaskConfigMng.Configuration.ListClasseArticle, partDoc.FileConverter)
 
                 Catch ex As Exception
-
+                    Throw
                 End Try
 
                 ' The child configuration is recorded on the article only when not all
@@ -335,15 +336,14 @@ Partial Friend Class TaskProcessor
                             Continue For
                         Case BOM_TYPE.eArticle_OUI
                             'je vérifie si l'article n'a pas déjà été ajouté dans la liste
-                            If System.IO.Path.GetExtension(File.ToLower).Contains("prt") Then
+                            If Tools.EPDMGetExtension(File).ToLower.Contains("prt") Then
                                 'Pour le moment on va verifier si la piece n'existe pas deja dans la nomenclature pour ne pas la facturer deux fois. 
                                 'Dans le cas de la Clipper on va juste modifier la quantité de la piece enfant de l'assemblage de premier niveau 
                                 Dim vfind As BOMComponent = Nothing
                                 If Not aepdmBom.glItemList Is Nothing Then
-                                    ' Duplicates are found by ReferenceArticle through Like,
-                                    ' which treats *, ?, # and [ in the searched reference as
-                                    ' pattern characters.
-                                    vfind = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle Like oBomComponent.ReferenceArticle)
+                                    ' Duplicates are found by an exact match on
+                                    ' ReferenceArticle.
+                                    vfind = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle = oBomComponent.ReferenceArticle)
                                 End If
                                 If Not vfind Is Nothing Then
                                     'Donc elle à été trouver Dans la Nomenclature. 
@@ -369,7 +369,7 @@ Partial Friend Class TaskProcessor
                                     ' A new part is recursed into first, which picks up
                                     ' derived or mirrored parts, and then its cut list is
                                     ' handled.
-                                    Me.BomExtractionMultiLevel(oProcessArticle, partDoc, False, v_Rank.ToString & "/" & Format(iIndexEnfant, "#000"), oRefData.RefCount, ListVariablePDF, LevelBOM + 1)
+                                    If Not Me.BomExtractionMultiLevel(oProcessArticle, partDoc, False, v_Rank.ToString & "/" & Format(iIndexEnfant, "#000"), oRefData.RefCount, ListVariablePDF, LevelBOM + 1) Then Return False
 
                                     If IsPartContainCutList(ChildRefFile, ChildRefFolder) Then
                                         'je vais analyser les débits pour les intégrer dans la nomenclature.
@@ -383,7 +383,7 @@ Partial Friend Class TaskProcessor
                                         cutListComponent = New BOMComponent(Me._riedmVault, partDoc, oRefData.RefCount, v_Rank & "/" & Format(iIndexEnfant, "#000"), ePDMGatewayStandard, vBomCell.GetPathName)
                                         vfind = Nothing
                                         If Not aepdmBom.glItemList Is Nothing Then
-                                            vfind = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle Like cutListComponent.ReferenceArticle)
+                                            vfind = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle = cutListComponent.ReferenceArticle)
                                         End If
                                         If Not vfind Is Nothing Then
                                             aepdmBom.glItemList.Remove(vfind)
@@ -415,7 +415,7 @@ Partial Friend Class TaskProcessor
                                     End If
                                     ' The children are extracted before the assembly itself is
                                     ' added, so their articles are registered ahead of it.
-                                    Me.BomExtractionMultiLevel(oProcessArticle, partDoc, False, v_Rank.ToString & "/" & Format(iIndexEnfant, "#000"), oRefData.RefCount, ListVariablePDF, LevelBOM + 1, iQtyForce)
+                                    If Not Me.BomExtractionMultiLevel(oProcessArticle, partDoc, False, v_Rank.ToString & "/" & Format(iIndexEnfant, "#000"), oRefData.RefCount, ListVariablePDF, LevelBOM + 1, iQtyForce) Then Return False
 
                                     ' Only an assembly counted by the numbering above carries
                                     ' a rank.
@@ -428,7 +428,7 @@ Partial Friend Class TaskProcessor
                                     asmComponent.CheckPieceClipper = Me._rtcmTaskConfigMng.Configuration.Clipper_CheckPiece
                                     vItemList = Nothing
                                     If Not aepdmBom.glItemList Is Nothing Then
-                                        vItemList = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle Like asmComponent.ReferenceArticle)
+                                        vItemList = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle = asmComponent.ReferenceArticle)
                                     End If
                                     If Not vItemList Is Nothing Then
                                         aepdmBom.glItemList.Remove(vItemList)
@@ -450,12 +450,12 @@ Partial Friend Class TaskProcessor
                         ' example, a phantom of quantity 2 holding 3 screws yields 6 screws
                         ' here.
                         Case BOM_TYPE.eArticle_FANTOME
-                            If System.IO.Path.GetExtension(File.ToLower).Contains("prt") Then
+                            If Tools.EPDMGetExtension(File).ToLower.Contains("prt") Then
                                 'Je vais rechercher les pieces enfants pour m'affranchir des assemblages fantomes
                                 '1- ON va extraire les débits si le composant contient des débits
                                 'etd Integrer les débits dans la nomeclature
                                 If Not partDoc Is Nothing Then
-                                    Me.BomExtractionMultiLevel(oProcessArticle, partDoc, False, v_Rank.ToString & "/" & Format(iIndexEnfant, "#000"), oRefData.RefCount, ListVariablePDF, LevelBOM + 1, oRefData.RefCount)
+                                    If Not Me.BomExtractionMultiLevel(oProcessArticle, partDoc, False, v_Rank.ToString & "/" & Format(iIndexEnfant, "#000"), oRefData.RefCount, ListVariablePDF, LevelBOM + 1, oRefData.RefCount) Then Return False
                                     'Partiedivision de pieces parentes
                                     If IsPartContainCutList(ChildRefFile, ChildRefFolder) Then
                                         'je vais analyser les débits pour les intégrer dans la nomenclature.
@@ -468,7 +468,7 @@ Partial Friend Class TaskProcessor
                                             bomComponentFantome = partDoc.glItemList(GlItemListBomComponent)
                                             Dim vfind As BOMComponent = Nothing
                                             If Not aepdmBom.glItemList Is Nothing Then
-                                                vfind = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle Like bomComponentFantome.ReferenceArticle)
+                                                vfind = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle = bomComponentFantome.ReferenceArticle)
                                             End If
                                             If Not vfind Is Nothing Then
                                                 aepdmBom.glItemList.Remove(vfind)
@@ -493,13 +493,13 @@ Partial Friend Class TaskProcessor
                                 End If
                                 Dim bomComponentFantome As BOMComponent
                                 '2- Exploration de la structure de l'assemblage
-                                Me.BomExtractionMultiLevel(oProcessArticle, partDoc, False, v_Rank.ToString & "/" & Format(iIndexEnfant, "#000"), oRefData.RefCount, ListVariablePDF, LevelBOM + 1, oRefData.RefCount)
+                                If Not Me.BomExtractionMultiLevel(oProcessArticle, partDoc, False, v_Rank.ToString & "/" & Format(iIndexEnfant, "#000"), oRefData.RefCount, ListVariablePDF, LevelBOM + 1, oRefData.RefCount) Then Return False
 
                                 For GlItemListBomComponent As Integer = 0 To partDoc.glItemList.Count - 1
                                     bomComponentFantome = partDoc.glItemList(GlItemListBomComponent)
                                     Dim vfind As BOMComponent = Nothing
                                     If Not aepdmBom.glItemList Is Nothing Then
-                                        vfind = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle Like bomComponentFantome.ReferenceArticle)
+                                        vfind = aepdmBom.glItemList.Find(Function(comp) comp.ReferenceArticle = bomComponentFantome.ReferenceArticle)
                                     End If
 
                                     If Not vfind Is Nothing Then
