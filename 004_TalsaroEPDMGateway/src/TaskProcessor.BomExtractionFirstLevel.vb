@@ -171,7 +171,7 @@ Partial Friend Class TaskProcessor
                         Dim directComponent As BOMComponent = Nothing
 
 
-                        ' Any exception in this block is swallowed. The row then has no BOM or
+                        ' Any exception in this block is logged. The row then has no BOM or
                         ' converter and drops out at the guard further down.
                         Try
                             oEdmFolder5 = Nothing
@@ -241,6 +241,7 @@ Partial Friend Class TaskProcessor
 
 
                         Catch ex As Exception
+                            ePDMGatewayStandard.myCAD_WriteInLog("Fichier non pris en compte dans la nomenclature: " & lpEdmBomCell.GetPathName() & " : " & ex.Message, False)
                         End Try
 
 
@@ -266,11 +267,11 @@ Partial Friend Class TaskProcessor
 
 
                                             Dim oBomComponent As New BOMComponent(_riedmVault, aepdmBomFromComponent, oRefData.RefCount, Me.ePDMGatewayStandard, lpEdmBomCell.GetPathName())
-                                            ' Merging is by file name only, so two configurations
-                                            ' of the same assembly collapse into one line.
+                                            ' Merging is by file name and configuration, so two
+                                            ' configurations of the same assembly stay separate.
                                             ' Quantities are summed through CInt as whole numbers,
                                             ' for example 2 existing plus 3 new gives 5.
-                                            Dim allreadyexist As BOMComponent = v_aepdmBom.glItemList.Find(Function(p) p.Epdmfile.Name = oBomComponent.Epdmfile.Name)
+                                            Dim allreadyexist As BOMComponent = v_aepdmBom.glItemList.Find(Function(p) p.Epdmfile.Name = oBomComponent.Epdmfile.Name AndAlso p._Bom.Configuration = oBomComponent._Bom.Configuration)
 
                                             If allreadyexist IsNot Nothing Then
                                                 ' Remove then Add moves the merged entry to the end
