@@ -220,6 +220,7 @@ Partial Friend Class TaskProcessor
     ''' turned into components.
     ''' </summary>
     Private Function BOMFirstLevelCutListExtraction(ByVal v_aepdmBom As BOM, ByVal v_sbFirstLevel As Boolean, ByVal v_sQuantity As String, ByRef r_glepdmBoms As List(Of BOM), ListVariablePDF As List(Of Attribut), Optional ByVal intQuantityFantome As Integer = 1) As Boolean
+        Dim swDoc As SwDMDocument15 = Nothing
         Try
             Dim epdmFile As IEdmFile8
             epdmFile = v_aepdmBom.Epdmfile
@@ -232,7 +233,6 @@ Partial Friend Class TaskProcessor
 
             Dim IsDerived As Boolean
 
-            Dim swDoc As SwDMDocument15
             Dim ListCutItem As Array
             Dim cutListFolderData As SwDMCutListItem2
 
@@ -304,7 +304,9 @@ Partial Friend Class TaskProcessor
                         bomComp._Bom.IsWeldment = True
                         bomComp._Bom.NameCutFolder = cutListFolderData.Name
                     Catch ex3 As Exception
-
+                        ePDMGatewayStandard.myCAD_WriteInLog("Error in FirstLevelCutListExtraction")
+                        ePDMGatewayStandard.myCAD_WriteErrInLog(ex3, Err)
+                        Continue For
                     End Try
 
                     ExtractWeldInformationFromCell(cutListFolderData, ePDM, bomComp._Bom)
@@ -329,6 +331,8 @@ Partial Friend Class TaskProcessor
             ePDMGatewayStandard.myCAD_WriteInLog("Error in FirstLevelCutListExtraction")
             ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
             Return False
+        Finally
+            If swDoc IsNot Nothing Then swDoc.CloseDoc()
         End Try
     End Function
 
@@ -345,8 +349,9 @@ Partial Friend Class TaskProcessor
             _weldments.ieFile = edmFile
             If _weldments.HasWeldmentBOM Then
                 ' edmFile is ByRef, so the caller's reference is replaced with the latest version
-                ' only when a weldment BOM exists.
-                edmFile = _weldments.getFileLastVersion(edmFile, ieParentFolder)
+                ' only when a weldment BOM exists and the latest version is found.
+                Dim lastFile = _weldments.getFileLastVersion(edmFile, ieParentFolder)
+                If lastFile IsNot Nothing Then edmFile = lastFile
                 Return True
             Else
                 Return False
