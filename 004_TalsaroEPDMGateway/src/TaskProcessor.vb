@@ -213,7 +213,7 @@ Friend Partial Class TaskProcessor
             ' msg218 lines above append whatever message is already stored.
             LastErrorMessage = ex.Message
 
-            ePDMGatewayStandard.myCAD_WriteInLog(Format(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", ""), ex.Message), False)
+            ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
 
             Return False
 
@@ -254,7 +254,7 @@ Friend Partial Class TaskProcessor
                 End If
             End If
         Catch ex As Exception
-            ePDMGatewayStandard.myCAD_WriteInLog(Format(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", ""), ex.Message), False)
+            ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
             Return False
         End Try
 
@@ -388,6 +388,7 @@ Friend Partial Class TaskProcessor
                                 ' order as srFilePath. A value that CInt cannot convert
                                 ' throws, and the Catch below turns that into False.
                                 ePDMGatewayStandard.mcPdm.GetCopyFileFromVault(path, _riedmVault, CInt(sliRefVer(iCounter)), LocalEpdmFile, LocalEpdmFolder)
+                                iCounter += 1
                                 ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg083", "", "", "", "", "", "") + path, False)
 
                                 If _rtcmTaskConfigMng.Configuration.ExportMode = TaskConfigData.eExportMode.CSV Then
@@ -395,12 +396,12 @@ Friend Partial Class TaskProcessor
 
                                     ' The referenced document's path is exported, but the
                                     ' assembly's file and folder are passed as the owner.
-                                    Return SW_GenerateCSVFileBOM(path, ofile.EpdmFile, ofile.ParentFolder, _rtcmTaskConfigMng.Configuration.stSeparateurCSV)
+                                    If Not SW_GenerateCSVFileBOM(path, ofile.EpdmFile, ofile.ParentFolder, _rtcmTaskConfigMng.Configuration.stSeparateurCSV) Then Return False
 
                                 ElseIf _rtcmTaskConfigMng.Configuration.ExportMode = TaskConfigData.eExportMode.XML Then
                                     ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg085", "", "", "", "", "", ""), False)
 
-                                    Return SW_GenerateXMLFileBOM(path, ofile.EpdmFile, ofile.ParentFolder)
+                                    If Not SW_GenerateXMLFileBOM(path, ofile.EpdmFile, ofile.ParentFolder) Then Return False
 
                                 End If
 
@@ -431,12 +432,12 @@ Friend Partial Class TaskProcessor
                                 If _rtcmTaskConfigMng.Configuration.ExportMode = TaskConfigData.eExportMode.CSV Then
                                     ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg084", "", "", "", "", "", ""), False)
 
-                                    Return SW_GenerateCSVFileBOM(path, ofile.EpdmFile, ofile.ParentFolder, _rtcmTaskConfigMng.Configuration.stSeparateurCSV)
+                                    If Not SW_GenerateCSVFileBOM(path, ofile.EpdmFile, ofile.ParentFolder, _rtcmTaskConfigMng.Configuration.stSeparateurCSV) Then Return False
 
                                 ElseIf _rtcmTaskConfigMng.Configuration.ExportMode = TaskConfigData.eExportMode.XML Then
                                     ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg085", "", "", "", "", "", ""), False)
 
-                                    Return SW_GenerateXMLFileBOM(path, ofile.EpdmFile, ofile.ParentFolder)
+                                    If Not SW_GenerateXMLFileBOM(path, ofile.EpdmFile, ofile.ParentFolder) Then Return False
 
                                 End If
 
