@@ -84,7 +84,9 @@ Public Class UCConcatButton
                 obj.Left = inFocusPosX
                 ' The width fits the text exactly, with no padding. MeasureString returns a Single
                 ' that is converted to Integer.
-                obj.Width = obj.CreateGraphics.MeasureString(obj.Text, New Font(myButton.Font.Name, 8.25)).Width
+                Using g As Graphics = obj.CreateGraphics, f As New Font(myButton.Font.Name, 8.25)
+                    obj.Width = g.MeasureString(obj.Text, f).Width
+                End Using
                 obj.TextAlign = HorizontalAlignment.Center
                 myButton = obj
                 swfpDefineName.Controls.Add(myButton)
@@ -111,7 +113,9 @@ Public Class UCConcatButton
                 DirectCast(myButton, Button).UseVisualStyleBackColor = True
                 ' Measured at 9.25 pt against an 8.25 pt font, plus 20 for the icon. For example,
                 ' text measuring 70 gives a width of 90, capped at 115 by MaximumSize.
-                myButton.Width = myButton.CreateGraphics.MeasureString(myButton.Text, New Font(myButton.Font.Name, 9.25)).Width + 20
+                Using g As Graphics = myButton.CreateGraphics, f As New Font(myButton.Font.Name, 9.25)
+                    myButton.Width = g.MeasureString(myButton.Text, f).Width + 20
+                End Using
                 myButton.Left = inFocusPosX
                 swfttInfo.SetToolTip(myButton, stValue.TrimStart)
                 DirectCast(myButton, Button).ImageList = ImageList
@@ -164,7 +168,9 @@ Public Class UCConcatButton
                 Localize()
                 If loButtons.Count > 0 Then ControlGotFocus(loButtons.Last.btButton)
             Else
-                obj.Width = obj.CreateGraphics.MeasureString(obj.Text, New Font(obj.Font.Name, 8.25)).Width
+                Using g As Graphics = obj.CreateGraphics, f As New Font(obj.Font.Name, 8.25)
+                    obj.Width = g.MeasureString(obj.Text, f).Width
+                End Using
                 ' Keep Tag equal to Text so the typed text reaches GetValue.
                 obj.Tag = obj.Text
                 Localize()
@@ -367,6 +373,9 @@ Public Class UCConcatButton
         Try
             loButtons.Clear()
 
+            Do While swfpDefineName.Controls.Count > 0
+                swfpDefineName.Controls(0).Dispose()
+            Loop
             swfpDefineName.Controls.Clear()
             Localize()
         Catch ex As Exception
@@ -383,6 +392,7 @@ Public Class UCConcatButton
                 End If
             Next
             swfpDefineName.Controls.Remove(sender)
+            sender.Dispose()
             Localize()
             If loButtons.Count > 0 Then ControlGotFocus(loButtons.Last.btButton)
         Catch ex As Exception
@@ -400,7 +410,7 @@ Public Class UCConcatButton
 
     Public Sub ControlPaste(ByVal sender As Control)
         Try
-            Clipboard.SetText(sender.Tag)
+            RaiseEvent PasteFormat()
         Catch ex As Exception
         End Try
     End Sub
@@ -508,7 +518,8 @@ Public Class UCConcatButton
     End Sub
 
     Private Sub CopierTousLesChampsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopierTousLesChampsToolStripMenuItem.Click
-        Clipboard.SetText(GetValue())
+        Dim stAll As String = GetValue()
+        If stAll <> String.Empty Then Clipboard.SetText(stAll)
     End Sub
 
     Private Sub SupprimerToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SupprimerToolStripMenuItem.Click
@@ -516,10 +527,12 @@ Public Class UCConcatButton
         If Not m Is Nothing Then
             If Not m.btButton Is Nothing Then
                 swfpDefineName.Controls.Remove(m.btButton)
+                m.btButton.Dispose()
                 loButtons.Remove(m)
             End If
             If Not m.tbTextBox Is Nothing Then
                 swfpDefineName.Controls.Remove(m.tbTextBox)
+                m.tbTextBox.Dispose()
                 loButtons.Remove(m)
             End If
             Localize()
@@ -565,7 +578,7 @@ Public Class UCConcatButton
     Private Sub EnLargeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EnLargeToolStripMenuItem.Click
 
         ' Ouverture de la fenêtre contenant le grand UC
-        Dim swfEnlarge As New swffEnLarge(ovault, myPDMStandard, GetValue)
+        Using swfEnlarge As New swffEnLarge(ovault, myPDMStandard, GetValue)
         swfEnlarge.TopMost = True
         myPDMStandard.mcmyCAD.TraductionsForm(swfEnlarge, swfEnlarge, Nothing)
         If swfEnlarge.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -573,5 +586,6 @@ Public Class UCConcatButton
             ' Modification de la valeur dans l'UC de dessous
             ucConcatFileName.SetValue(str)
         End If
+        End Using
     End Sub
 End Class
