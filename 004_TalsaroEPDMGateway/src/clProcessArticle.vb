@@ -458,10 +458,11 @@ Partial Friend Class clProcessArticle
             End If
 
             ' Each nested pass also runs this move and the migration start before it returns, so
-            ' they run once per pass, innermost first. A failed move is only logged and does not
-            ' change the result.
+            ' they run once per pass, innermost first. A failed move is logged and returns False
+            ' without starting the migration.
             If _ExportXMLMigration.ExportAllXMLInFinalFolder(False) = False Then
                 _ePDMGatewayStandard.myCAD_WriteInLog(_ePDMGatewayStandard.mcmyCAD.Traduction2("msg113"), False)
+                Return False
             End If
             _ePDMGatewayStandard.myCAD_WriteInLog(_ePDMGatewayStandard.mcmyCAD.Traduction2("msg227-0") & intCalculAllArticle, False)
             _ePDMGatewayStandard.myCAD_WriteInLog(_ePDMGatewayStandard.mcmyCAD.Traduction2("msg227") & intCalculAllVersion, False)
@@ -491,6 +492,9 @@ Partial Friend Class clProcessArticle
             Dim oFile As IEdmFile5 = _riedmVault.GetObject(EdmObjectType.EdmObject_File, oInfoID.IDFile)
             Dim oFolder As IEdmFolder5 = _riedmVault.GetObject(EdmObjectType.EdmObject_Folder, oInfoID.IDFolder)
             If oFile Is Nothing Or oFolder Is Nothing Then
+                If blDraw Then
+                    SQLConnection.DeleteItemsDraw(oInfoID.IDFile, oInfoID.IDFolder, _rtcmTaskConfigMng.Configuration.ExportAllVersions, ExportOnlyItemsByDate)
+                End If
                 Return enResult.WarningNoExport
             End If
 
@@ -610,7 +614,7 @@ Partial Friend Class clProcessArticle
             If _rtcmTaskConfigMng.Configuration.ExportAllVersions AndAlso _rtcmTaskConfigMng.Configuration.ExportFileByDate = False Then
                 oarticle.AddAllVersion()
             Else
-                If _rtcmTaskConfigMng.Configuration.ExportFileByDate Then
+                If ExportOnlyItemsByDate Then
                     ' Uses the by-date work list kept by GetAllArticlesMigration, which is
                     ' assigned only in by-date mode.
                     Dim _gluptoversionexist = _glallFilesAndParentsIDbydate.FindAll(Function(m) m.IDFile = _edmFile.ID AndAlso m.IDFolder = _edmFolder.ID)
@@ -1039,7 +1043,7 @@ Partial Friend Class clProcessArticle
                             aepdmBom = Nothing
                         Else
                             If Not BomExtractionOneLevelMigration(aepdmBom, ioFieldConverter, oVersion.Version.VersionNo, ListVariablePDF, blNoBOM, 0) Then
-                                Return True
+                                Return False
                             End If
                             ' An extracted BOM with no rows is stored as Nothing rather than as an
                             ' empty BOM.
@@ -1353,7 +1357,7 @@ Partial Friend Class clProcessArticle
                                 End If
 
                             Catch ex As Exception
-
+                                Throw
                             End Try
 
                             'refresh Bon Attribute
@@ -1384,7 +1388,7 @@ Partial Friend Class clProcessArticle
                     Dim ioBomOpen As New ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOM(_riedmVault, ioChild.ioFile, ioChild.ioFolder, stConfig, intVersionRef, _OptionPDF, _ePDMGatewayStandard, SQLConnection)
                     ioBomOpen.FileConverter = New ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2(ioChild.ioFile, ioChild.ioFolder,
                                                                                                                stConfig, SQLConnection, _ePDMGatewayStandard, blConfigOrCustomProperty, ,
-                                                                                                               ioChild.intVersionRef)
+                                                                                                               intVersionRef)
                     ioBomOpen.ClassName = SharedFunction.GetClassName(_ePDMGatewayStandard, _rtcmTaskConfigMng.Configuration.ListClasseArticle, ioBomOpen.FileConverter)
                     Dim oRefBom3 As New ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent(_riedmVault, ioBomOpen, ioChild.intQuantity, _ePDMGatewayStandard, ioChild.stPathname)
                     oRefBom3.Typelink = ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent.enmtypelink.Exclude
@@ -1413,7 +1417,7 @@ Partial Friend Class clProcessArticle
                     Dim ioBomOpen As New ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOM(_riedmVault, ioChild.ioFile, ioChild.ioFolder, stConfig, intVersionRef, _OptionPDF, _ePDMGatewayStandard, SQLConnection)
                     ioBomOpen.FileConverter = New ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2(ioChild.ioFile, ioChild.ioFolder,
                                                                                                                stConfig, SQLConnection, _ePDMGatewayStandard, blConfigOrCustomProperty, ,
-                                                                                                               ioChild.intVersionRef)
+                                                                                                               intVersionRef)
                     ioBomOpen.ClassName = SharedFunction.GetClassName(_ePDMGatewayStandard, _rtcmTaskConfigMng.Configuration.ListClasseArticle, ioBomOpen.FileConverter)
                     Dim oRefBom3 As New ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent(_riedmVault, ioBomOpen, ioChild.intQuantity, _ePDMGatewayStandard, ioChild.stPathname)
                     oRefBom3.Typelink = ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent.enmtypelink.Suppress
@@ -1455,7 +1459,7 @@ Partial Friend Class clProcessArticle
                     Dim ioBomOpen As New ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOM(_riedmVault, ioChild.ioFile, ioChild.ioFolder, stConfig, intVersionRef, _OptionPDF, _ePDMGatewayStandard, SQLConnection)
                     ioBomOpen.FileConverter = New ePDMGatewayStandard2014.Talsaro.EPDM.Library.FieldConverter2(ioChild.ioFile, ioChild.ioFolder,
                                                                                                                stConfig, SQLConnection, _ePDMGatewayStandard, blConfigOrCustomProperty, ,
-                                                                                                               ioChild.intVersionRef)
+                                                                                                               intVersionRef)
                     ioBomOpen.ClassName = SharedFunction.GetClassName(_ePDMGatewayStandard, _rtcmTaskConfigMng.Configuration.ListClasseArticle, ioBomOpen.FileConverter)
                     Dim oRefBom2 As New ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent(_riedmVault, ioBomOpen, ioChild.intQuantity, _ePDMGatewayStandard, ioChild.stPathname)
                     oRefBom2.Typelink = ePDMGatewayStandard2014.Talsaro.EPDM.Library.BOMComponent.enmtypelink.Reference
@@ -1591,9 +1595,10 @@ Partial Friend Class clProcessArticle
 
                 ' The manifest resource name must match exactly. GetCallingAssembly resolves to
                 ' the assembly of the method that called this one.
-                Dim stream As Stream = Assembly.GetCallingAssembly.GetManifestResourceStream("ExcludeSuppFromBOM.sql")
-                Dim reader As New StreamReader(stream)
-                Dim text As String = reader.ReadToEnd()
+                Dim text As String
+                Using stream As Stream = Assembly.GetCallingAssembly.GetManifestResourceStream("ExcludeSuppFromBOM.sql"), reader As New StreamReader(stream)
+                    text = reader.ReadToEnd()
+                End Using
                 ' The script must contain the literal tokens [RevNr] and [DocumentID]. They are
                 ' replaced by the integer values as text, not bound as parameters.
                 text = text.Replace("[RevNr]", intVersion)
@@ -1678,9 +1683,10 @@ Partial Friend Class clProcessArticle
                 Return New List(Of ItemBomComponent)
             End If
 
-            Dim stream As Stream = Assembly.GetCallingAssembly.GetManifestResourceStream("RefInContext.sql")
-            Dim reader As New StreamReader(stream)
-            Dim text As String = reader.ReadToEnd()
+            Dim text As String
+            Using stream As Stream = Assembly.GetCallingAssembly.GetManifestResourceStream("RefInContext.sql"), reader As New StreamReader(stream)
+                text = reader.ReadToEnd()
+            End Using
             text = text.Replace("[RevNr]", intVersion)
             text = text.Replace("[DocumentID]", v_riedmCurrentFile.ID)
             Dim oCommand = New OleDb.OleDbCommand(text, SQLConnection.p_SQLConnection)
