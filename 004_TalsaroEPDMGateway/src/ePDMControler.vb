@@ -32,8 +32,9 @@ Friend Class ePDMControler
             _SelectedPDMVault = New Global.EPDM.Interop.epdm.EdmVault5
             _SelectedPDMVault.GetVaultViews(SelectedPDMViews, False)
 
-            ReDim _ePDMViews(SelectedPDMViews.Length - 1)
+            _ePDMViews = New String() {}
             If (SelectedPDMViews IsNot Nothing) Then
+                ReDim _ePDMViews(SelectedPDMViews.Length - 1)
                 Dim i As Integer = 0
                 For Each varInfo As Global.EPDM.Interop.epdm.EdmViewInfo In SelectedPDMViews
                     _ePDMViews(i) = varInfo.mbsVaultName
