@@ -17,7 +17,7 @@ Public Class frmMigration
 
 
     Private Sub frmMigration_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        swfInfo.Text = myStandard.mcmyCAD.Traduction("msg265", "", "", "", "", "")
+        swfInfo.Text = myStandard.mcmyCAD.Traduction(If(swfExportAll.Checked AndAlso swfcbFilterDate.Checked, "msg265", "msg264"), "", "", "", "", "")
     End Sub
 
     ''' <summary>
