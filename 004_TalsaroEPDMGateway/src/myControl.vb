@@ -64,15 +64,15 @@ Friend Class myControl
 
     Private Sub oButton_KeyDown(sender As Object, e As KeyEventArgs) Handles oButton.KeyDown
 
-        If e.KeyCode = Keys.Delete Or CInt(e.KeyCode = Keys.IMENonconvert) = 8 Then
+        If e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Back Then
             ' Invoke runs the owner's handler synchronously on its UI thread and throws if the
             ' owner's handle is not yet created.
             oMain.Invoke(New EventSuppress(AddressOf oMain.ControlSuppress), oButton)
 
-        ElseIf e.KeyCode = Keys.Delete And (e.Control) Then
+        ElseIf e.KeyCode = Keys.C And (e.Control) Then
             oMain.Invoke(New EventCopy(AddressOf oMain.ControlCopy), oButton)
 
-        ElseIf e.KeyCode = Keys.Delete And (e.Control) Then
+        ElseIf e.KeyCode = Keys.V And (e.Control) Then
             oMain.Invoke(New EventPaste(AddressOf oMain.ControlPaste), oButton)
 
         End If
