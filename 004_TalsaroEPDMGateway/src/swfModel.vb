@@ -44,7 +44,7 @@ Public Class swfModel
                 GetAllSubNodes(currentNode, result)
             End If
         Next
-        If result.Count = 0 AndAlso result(0) = "$model" Then
+        If result.Count = 1 AndAlso result(0) = "$model" Then
             Return Nothing
         End If
 
@@ -167,9 +167,9 @@ Public Class swfModel
             Dim newName As String = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg255", "", "", "", "", "", ""), elt.Text)
             Dim tmpFolder As String = elt.FullPath
             If newName <> "" Then
-                ' GetInvalidPathChars does not contain a backslash, so a name with one is kept and
-                ' splits into nested folders on reload.
-                newName = System.Text.RegularExpressions.Regex.Replace(newName, "[" + System.Text.RegularExpressions.Regex.Escape(New String(System.IO.Path.GetInvalidPathChars)) + "]", "_")
+                ' GetInvalidPathChars does not contain a backslash, so one is added here; a name with
+                ' one would split into nested folders on reload.
+                newName = System.Text.RegularExpressions.Regex.Replace(newName, "[" + System.Text.RegularExpressions.Regex.Escape(New String(System.IO.Path.GetInvalidPathChars) + "\") + "]", "_")
                 elt.Text = newName
             End If
         End If
@@ -187,7 +187,7 @@ Public Class swfModel
         If Not elt Is Nothing Then
             Dim newName As String = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg250", "", "", "", "", "", ""), "")
             If newName <> "" Then
-                newName = System.Text.RegularExpressions.Regex.Replace(newName, "[" + System.Text.RegularExpressions.Regex.Escape(New String(System.IO.Path.GetInvalidPathChars)) + "]", "_")
+                newName = System.Text.RegularExpressions.Regex.Replace(newName, "[" + System.Text.RegularExpressions.Regex.Escape(New String(System.IO.Path.GetInvalidPathChars) + "\") + "]", "_")
                 ' The name is also the key, and Add does not reject duplicate siblings.
                 Dim newNode As TreeNode = elt.Nodes.Add(newName, newName, 1, 1)
                 elt.ExpandAll()
