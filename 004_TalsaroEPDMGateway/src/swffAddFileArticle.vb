@@ -189,7 +189,7 @@ Public Class swffAddFileArticle
             ' The click handlers ignore sender and e, so Nothing is passed for both.
             Me.swftsmAllCheched_Click(Nothing, Nothing)
         Else
-            Me.swftsmAllUnCheched_Click(Nothing, Nothing)
+            Me.swftsbAllUnCheched_Click(Nothing, Nothing)
 
             For Each ochild As TreeNode In swftvListDoc.Nodes
                 ochild.Checked = True
