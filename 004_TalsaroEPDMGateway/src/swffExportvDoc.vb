@@ -333,7 +333,7 @@ Friend Class swffExportvDoc
             End If
             swforight.LoadData(stPath)
             If ovdocClass.MajorVersion < 9 Then
-                If String.IsNullOrEmpty(MessageNotify) Then
+                If Not String.IsNullOrEmpty(MessageNotify) Then
                     swforight.MessageNotifyChange()
                     swforight.swfbObject.Text = SubjectNotify
                     swforight.swfbMessage.Text = MessageNotify
@@ -544,6 +544,9 @@ Friend Class swffExportvDoc
             End If
         Catch ex As Exception
 
+            myPDMStandard.myCAD_WriteInLog("Error in CreateFolderVdoc", False)
+            myPDMStandard.myCAD_WriteInLog(ex.Message, False)
+            Throw
         End Try
     End Sub
 
@@ -623,8 +626,8 @@ Friend Class swffExportvDoc
                                 If saveso.Level = 0 Then
                                     Exit Do
                                 Else
-                                    ovdocClass.GetRights(saveso.FullPath.Replace("\", "/"), False)
-                                    If Not oldListGroups.Exists(Function(m) m.protocol_uri = stGroupR AndAlso m.right = "R" AndAlso m.entity = "OBJECT") Then
+                                    Dim ancestorGroups As List(Of Groups) = ovdocClass.GetRights(saveso.FullPath.Replace("\", "/"), False)
+                                    If Not ancestorGroups.Exists(Function(m) m.protocol_uri = stGroupR AndAlso m.right = "R" AndAlso m.entity = "OBJECT") Then
                                         ovdocClass.AddRightToFolder(saveso.Tag, stGroupR, ClVdoc.enmright.Read, ClVdoc.enmEntity.Thisobject)
                                     End If
                                 End If
@@ -668,8 +671,8 @@ Friend Class swffExportvDoc
                                 If saveso.Level = 0 Then
                                     Exit Do
                                 Else
-                                    ovdocClass.GetRights(saveso.FullPath.Replace("\", "/"), False)
-                                    If Not oldListGroups.Exists(Function(m) m.protocol_uri = stGroupRW AndAlso m.right = "R" AndAlso m.entity = "OBJECT") Then
+                                    Dim ancestorGroups As List(Of Groups) = ovdocClass.GetRights(saveso.FullPath.Replace("\", "/"), False)
+                                    If Not ancestorGroups.Exists(Function(m) m.protocol_uri = stGroupRW AndAlso m.right = "R" AndAlso m.entity = "OBJECT") Then
                                         ovdocClass.AddRightToFolder(saveso.Tag, stGroupRW, ClVdoc.enmright.Read, ClVdoc.enmEntity.Thisobject)
                                     End If
                                 End If
@@ -778,9 +781,9 @@ Friend Class swffExportvDoc
             If Not onode Is Nothing Then
                 Dim resulttt = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg250", "", "", "", "", "", ""))
                 If Not resulttt = "" Then
-                    ' Characters from GetInvalidPathChars become '_'. The name must differ,
+                    ' Characters from GetInvalidPathChars and path separators become '_'. The name must differ,
                     ' ignoring case, from every sibling's name.
-                    resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars())) + "]", "_")
+                    resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
                     For Each oObject As System.Windows.Forms.TreeNode In onode.Nodes
                         If oObject.Text.ToLower = resulttt.ToLower Then
                             MessageBox.Show(myPDMStandard.mcmyCAD.Traduction2("RightDocument.msg13", resulttt, "", "", "", "", ""), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -877,8 +880,14 @@ Friend Class swffExportvDoc
                 Dim resulttt = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg255", "", "", "", "", "", ""), onode.Text)
                 Dim stFullPath = onode.FullPath
                 If Not resulttt = "" Then
-                    resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars())) + "]", "_")
+                    resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
                     onode.Text = resulttt
+                    For i As Integer = 0 To oRightInfo.Count - 1
+                        Dim stKey As String = oRightInfo(i).Item1
+                        If stKey = stFullPath OrElse stKey.StartsWith(stFullPath & swftvInfo.PathSeparator) Then
+                            oRightInfo(i) = New Tuple(Of String, List(Of users))(onode.FullPath & stKey.Substring(stFullPath.Length), oRightInfo(i).Item2)
+                        End If
+                    Next
                     If Not swftxtSearch.Text = "" Then
                         blModifyFolder = True
                         ' The old path is recorded so that, when the full tree is restored, the
@@ -948,10 +957,7 @@ Friend Class swffExportvDoc
                 Dim lstNodes = New List(Of Windows.Forms.TreeNode)
                 myPDMStandard.mcControl.GetAllNodes(swftvInfo, lstNodes, -1, 3)
                 For Each anode In lstNodes
-                    Dim onodefind = GetNodeByFullPath(swftvInfo, anode.FullPath)
-                    If onodefind Is Nothing Then
-                        alNewNodeToAdd.Add(New Tuple(Of String, Integer)(anode.FullPath, anode.ImageIndex))
-                    End If
+                    alNewNodeToAdd.Add(New Tuple(Of String, Integer)(anode.FullPath, anode.ImageIndex))
                 Next
                 ' The filtered view holds copies built by AddNodesWithParent, and "*" puts back
                 ' the original nodes kept in AllNodes, which do not carry edits made in the
@@ -995,10 +1001,7 @@ Friend Class swffExportvDoc
                     Dim lstNodes = New List(Of Windows.Forms.TreeNode)
                     myPDMStandard.mcControl.GetAllNodes(swftvInfo, lstNodes, -1, 3)
                     For Each anode In lstNodes
-                        Dim onodefind = GetNodeByFullPath(swftvInfo, anode.FullPath)
-                        If onodefind Is Nothing Then
-                            alNewNodeToAdd.Add(New Tuple(Of String, Integer)(anode.FullPath, anode.ImageIndex))
-                        End If
+                        alNewNodeToAdd.Add(New Tuple(Of String, Integer)(anode.FullPath, anode.ImageIndex))
                     Next
                     AddAllNodeCorresponding("*")
                     For Each asrtr In lsRemoveNode
@@ -1018,7 +1021,7 @@ Friend Class swffExportvDoc
                 End If
                 ' The pattern is wrapped in '*' on both sides and matched by CheckEgalityWithJoker
                 ' against the Text of each node in lstNodes.
-                AddAllNodeCorresponding("*" & sender.ToString & "*")
+                AddAllNodeCorresponding("*" & swftxtSearch.Text & "*")
                 swftxtSearch.Focus()
                 swftxtSearch.SelectionLength = 0
                 swftxtSearch.SelectionStart = swftxtSearch.Text.Length
@@ -1074,15 +1077,22 @@ Friend Class swffExportvDoc
     End Function
 
     Public Function GetNodeByFullPath(treeView As System.Windows.Forms.TreeView, fullPath As String) As System.Windows.Forms.TreeNode
-        ' TreeNodeCollection.Find compares the key (Name) of nodes at any depth, not FullPath.
-        ' Nodes added with Nodes.Add(key, text, ...) have their text as Name, while nodes made by
-        ' CreatePath have an empty Name. The first node in search order is returned.
-        Dim nodeList As Windows.Forms.TreeNode() = treeView.Nodes.Find(fullPath, True)
+        ' Compares the FullPath of nodes at any depth. The first node in search order is returned.
+        Dim found As New List(Of Windows.Forms.TreeNode)
+        CollectNodesByFullPath(treeView.Nodes, fullPath, found)
+        Dim nodeList As Windows.Forms.TreeNode() = found.ToArray()
         If nodeList.Count() > 0 Then
             Return nodeList(0)
         End If
         Return Nothing
     End Function
+
+    Private Sub CollectNodesByFullPath(ByVal nodes As System.Windows.Forms.TreeNodeCollection, ByVal fullPath As String, ByVal found As List(Of Windows.Forms.TreeNode))
+        For Each node As System.Windows.Forms.TreeNode In nodes
+            If node.FullPath = fullPath Then found.Add(node)
+            CollectNodesByFullPath(node.Nodes, fullPath, found)
+        Next
+    End Sub
 
     Private Function AddAllNodeCorresponding(ByVal stSearch As String) As Boolean
         If stSearch = "*" Then
@@ -1230,7 +1240,7 @@ Friend Class swffExportvDoc
         If Not onode Is Nothing Then
             Dim resulttt = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg250", "", "", "", "", "", ""))
             If Not resulttt = "" Then
-                resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars())) + "]", "_")
+                resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
                 For Each oObject As System.Windows.Forms.TreeNode In onode.Nodes
                     If oObject.Text.ToLower = resulttt.ToLower Then
                         MessageBox.Show("Le dossier " & resulttt & " existe déja !", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1270,8 +1280,8 @@ Friend Class swffExportvDoc
 
     ''' <summary>
     ''' Loads every folder below the roots while showing a marquee and locking the tree and OK.
-    ''' Whether the load finished or was cancelled, it ends by rebuilding AllNodes and lstNodes and
-    ''' unlocking.
+    ''' Whether the load finished or was cancelled, it ends by rebuilding AllNodes and lstNodes when
+    ''' no filter is shown, and unlocking.
     ''' </summary>
     Private Function LoadAllFolderTechCenter() As Boolean
         Me.swfpProgress.Visible = True
@@ -1287,10 +1297,12 @@ Friend Class swffExportvDoc
             End If
         Next
         ProcessAnalyseAllFolder = False
-        AllNodes.Clear()
-        lstNodes.Clear()
-        myPDMStandard.mcControl.GetAllNodes(swftvInfo, AllNodes, 0, -1)
-        myPDMStandard.mcControl.GetAllNodes(swftvInfo, lstNodes, -1, -1)
+        If String.IsNullOrEmpty(CStr(swftxtSearch.Tag)) Then
+            AllNodes.Clear()
+            lstNodes.Clear()
+            myPDMStandard.mcControl.GetAllNodes(swftvInfo, AllNodes, 0, -1)
+            myPDMStandard.mcControl.GetAllNodes(swftvInfo, lstNodes, -1, -1)
+        End If
         Me.swfpProgress.Visible = False
         swfbCancel.Enabled = True
         swftvInfo.Enabled = True
