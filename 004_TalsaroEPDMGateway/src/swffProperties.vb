@@ -287,6 +287,7 @@ Public Class swffProperties
             swfControl.Tag = newValue
 
         End If
+        swfVarOptions.Dispose()
     End Sub
 
 #End Region
