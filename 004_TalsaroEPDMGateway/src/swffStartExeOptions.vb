@@ -32,9 +32,16 @@ Public Class swffStartExeOptions
     End Sub
 
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles swfbExitCode.TextChanged
-        ' Val keeps only the leading number, so "12abc" becomes "12" and empty text "0". The
-        ' reassignment raises TextChanged once more, which then settles because the text no longer
+        ' Val keeps only the leading number, so "12abc" becomes "12"; empty text or a lone minus sign
+        ' is left as typed. The text is only reassigned when it differs, with the caret put at the end;
+        ' the reassignment raises TextChanged once more, which then settles because the text no longer
         ' changes.
-        swfbExitCode.Text = Val(swfbExitCode.Text)
+        Dim sValue As String = swfbExitCode.Text
+        If sValue = "" OrElse sValue = "-" Then Exit Sub
+        Dim sNew As String = CStr(Val(sValue))
+        If sNew <> sValue Then
+            swfbExitCode.Text = sNew
+            swfbExitCode.SelectionStart = sNew.Length
+        End If
     End Sub
 End Class
