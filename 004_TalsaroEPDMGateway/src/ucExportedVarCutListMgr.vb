@@ -48,10 +48,9 @@ Public Class ucExportedVarCutListMgr
     ' affichage de la liste de variable dans le bon contexte, soit pour un article en standard : classe * , soit pour une classe : classe de l'article
     Private Sub addArticleInList(ByVal stInfo As TaskConfigData.ExportData)
 
-        ' Rows built here hold three cells: FileType, ERPField, EPDMVar. Rows from Initialize,
-        ' AddVar and paste hold two: ERPField, EPDMVar.
-        Dim lvi As ListViewItem = lvItemsCutList.Items.Add(stInfo.FileType)
-        lvi.SubItems.Add(stInfo.ERPField)
+        ' Rows built here hold two cells, as do rows from Initialize, AddVar and paste:
+        ' ERPField, EPDMVar.
+        Dim lvi As ListViewItem = lvItemsCutList.Items.Add(stInfo.ERPField)
         lvi.SubItems.Add(stInfo.EPDMVar)
 
     End Sub
@@ -202,9 +201,9 @@ Public Class ucExportedVarCutListMgr
 
                 Dim lvi As ListViewItem = lsvListView.SelectedItems(index)
                 If Me.enType = enmType.Classe Then
-                    ' In Classe mode the entry is found instead by lvi.Text, sub-item 2 and the
-                    ' current class, which fits the three-cell rows built by addArticleInList.
-                    itmIndex = r_tgVariables.FindIndex(Function(m1) m1.ERPField = lvi.Text AndAlso m1.EPDMVar = lvi.SubItems(2).Text AndAlso m1.ClassArticle = stClassArticle)
+                    ' In Classe mode the entry is found instead by lvi.Text, sub-item 1 and the
+                    ' current class, which fits the two-cell rows of the view.
+                    itmIndex = r_tgVariables.FindIndex(Function(m1) m1.ERPField = lvi.Text AndAlso m1.EPDMVar = lvi.SubItems(1).Text AndAlso m1.ClassArticle = stClassArticle)
                 End If
                 If itmIndex <> -1 Then
                     r_tgVariables.RemoveAt(itmIndex)
