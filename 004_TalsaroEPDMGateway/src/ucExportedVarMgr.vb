@@ -19,7 +19,7 @@ Public Class ucExportedVarMgr
             ' Only touches the filter while the Article list is shown; otherwise the new mode
             ' takes effect at the next ShowVarInList.
             If enTypeVar = enmTypeVar.Article Then
-                If enTypeArticle = enmTypeClass.Classe Then
+                If enTypeArticle = enmTypeClass.Standard Then
                     swfcbFilterClassArticle.Visible = False
                 Else
                     swfcbFilterClassArticle.Visible = True
@@ -38,10 +38,10 @@ Public Class ucExportedVarMgr
             ' Only acts while the Folder list is shown; otherwise the mode is just stored for
             ' ShowVarInList.
             If enTypeVar = enmTypeVar.Folder Then
-                If enTypeFolder = enmTypeClass.Classe Then
-                    swfcbFilterClassArticle.Visible = False
+                If enTypeFolder = enmTypeClass.Standard Then
+                    swfcbFilterClassFolder.Visible = False
                 Else
-                    swfcbFilterClassArticle.Visible = True
+                    swfcbFilterClassFolder.Visible = True
                     SelectFirstClass()
                 End If
             End If
@@ -379,7 +379,6 @@ Public Class ucExportedVarMgr
             myexp(2) = cbEpdmArticleVar.Text
 
             m_lvwRecord = New ListViewItem(myexp)
-            v_lvItems.Items.Add(m_lvwRecord)
 
 
 
@@ -395,6 +394,7 @@ Public Class ucExportedVarMgr
 
                 ListofVariables.Add(New TaskConfigData.ExportData(myexp(0), myexp(1), myexp(2), iType, namevariable, stClassArticle))
             End If
+            v_lvItems.Items.Add(m_lvwRecord)
 
 
         Catch ex As Exception
@@ -498,16 +498,18 @@ Public Class ucExportedVarMgr
     ''' </summary>
     Private Sub RemovevarsFromList(ByVal lsvListView As System.Windows.Forms.ListView, ByRef r_tgVariables As List(Of TaskConfigData.ExportData), ByVal otype As enmTypeVar)
         For i As Int32 = lsvListView.SelectedItems.Count - 1 To 0 Step -1
-            ' For Folder in Standard mode, this view position is used unchanged as the list index.
+            ' This view position is only a starting value; each branch below replaces it with the list index.
             Dim index As Int32 = -1
             index = lsvListView.SelectedItems(i).Index
             Dim litem As ListViewItem = lsvListView.SelectedItems(i)
             If otype = enmTypeVar.Folder Then
                 If enTypeFolder = enmTypeClass.Classe Then
                     index = r_tgVariables.FindIndex(Function(m1 As TaskConfigData.ExportData) m1.FileType = litem.Text AndAlso m1.ERPField = litem.SubItems(1).Text AndAlso m1.EPDMVar = litem.SubItems(2).Text AndAlso m1.ClassArticle = stClassFolder)
+                Else
+                    index = r_tgVariables.FindIndex(Function(m1 As TaskConfigData.ExportData) m1.FileType = litem.Text AndAlso m1.ERPField = litem.SubItems(1).Text AndAlso m1.EPDMVar = litem.SubItems(2).Text AndAlso m1.ClassArticle = stClassFolder)
                 End If
             Else
-                If otype = enmTypeVar.Article AndAlso enTypeArticle = enmTypeClass.Classe Then
+                If (otype = enmTypeVar.Article OrElse otype = enmTypeVar.BOMHeader OrElse otype = enmTypeVar.BOMComponant) AndAlso enTypeArticle = enmTypeClass.Classe Then
                     index = r_tgVariables.FindIndex(Function(m1 As TaskConfigData.ExportData) m1.FileType = litem.Text AndAlso m1.ERPField = litem.SubItems(1).Text AndAlso m1.EPDMVar = litem.SubItems(2).Text AndAlso m1.ClassArticle = stClassArticle)
                 Else
                     ' Only the three texts are compared here, so the first entry with those texts
@@ -1105,6 +1107,7 @@ Public Class ucExportedVarMgr
                 cbEpdmArticleVar.Text = "|String#" + _ufAddVar.ucfVarInfo.TextValue + "|"
             End If
         End If
+        _ufAddVar.Dispose()
 
     End Sub
 End Class
