@@ -69,7 +69,8 @@ Public Class ucSelectFieldName
                         stS = Replace(stS, "¤", "")
 
                         ' These are Contains tests checked in order, so the first marker found
-                        ' wins. A segment that is not Counter#, D# or I# becomes a VarFile button.
+                        ' wins. A segment that is not Counter#, D#, I# or a parent-file F# variable
+                        ' becomes a VarFile button.
                         If stS.Contains("Counter#") Then
                             UcConcatValue.AddButton(UCConcatButton.TypeButton.Counter, myPDMStandard.mcmyCAD.Traduction2("ConcatNameFile.msg062", "", "", "", "", "", ""), "|Counter#|", 0)
                         ElseIf stS.Contains("D#") Then
@@ -92,6 +93,9 @@ Public Class ucSelectFieldName
                             UcConcatValue.AddButton(UCConcatButton.TypeButton.Sys, stName, "|" & stS & "|", 0)
 
 
+                        ElseIf stS.Replace("SBR#", "").Split(":").Last().StartsWith("F#") Then
+                            Dim VarArray() As String = stS.Replace("SBR#", "").Split(":")
+                            UcConcatValue.AddButton(UCConcatButton.TypeButton.VarFather, VarArray(VarArray.Length - 1).Substring(2), "|" & stS & "|", 0)
                         Else
                             Dim VarArray() As String = stS.Replace("SBR#", "").Split(":")
                             UcConcatValue.AddButton(UCConcatButton.TypeButton.VarFile, VarArray(VarArray.Length - 1), "|" & stS & "|", 0)
@@ -213,6 +217,7 @@ Public Class ucSelectFieldName
                         AddCounter()
                 End Select
             End If
+            ss.Dispose()
             ' Raised whenever the dialog closes, whether OK or cancelled.
             RaiseEvent ucConcatFileName_textChanged(Nothing, Nothing)
         Catch ex As Exception
@@ -320,11 +325,11 @@ Public Class ucSelectFieldName
                 Case 0
                     ss.swfrbePDMVarFolder.Checked = True
                     ss.swfcbePDMVarFolder.Text = btClicked.Text.TrimStart()
-                    ' The part of the tag before the last ":" is kept in the combo's Tag and
+                    ' The part of the tag up to and including the last ":" is kept in the combo's Tag and
                     ' reused as the prefix when the tag is rebuilt. Without a ":", the Tag is left
                     ' unset and the tag is built from the bare name.
                     If btClicked.Tag.ToString.Contains(":") Then
-                        ss.swfcbePDMVarFolder.Tag = btClicked.Tag.ToString.Substring(0, btClicked.Tag.ToString.LastIndexOf(":"))
+                        ss.swfcbePDMVarFolder.Tag = btClicked.Tag.ToString.Substring(0, btClicked.Tag.ToString.LastIndexOf(":") + 1)
                     End If
                     ss.swfcbePDMVarFolder.Focus()
                     'Var file
@@ -332,7 +337,7 @@ Public Class ucSelectFieldName
                     ss.swfrbePDMVar.Checked = True
                     ss.swfcbePDMVar.Text = btClicked.Text.TrimStart()
                     If btClicked.Tag.ToString.Contains(":") Then
-                        ss.swfcbePDMVar.Tag = btClicked.Tag.ToString.Substring(0, btClicked.Tag.ToString.LastIndexOf(":"))
+                        ss.swfcbePDMVar.Tag = btClicked.Tag.ToString.Substring(0, btClicked.Tag.ToString.LastIndexOf(":") + 1)
                     End If
                     ss.swfcbePDMVar.Focus()
                     'Sys var
@@ -340,7 +345,7 @@ Public Class ucSelectFieldName
                     ss.swfrbSysVar.Checked = True
                     ss.swfcbSysVar.Text = btClicked.Text.TrimStart()
                     If btClicked.Tag.ToString.Contains(":") Then
-                        ss.swfcbSysVar.Tag = btClicked.Tag.ToString.Substring(0, btClicked.Tag.ToString.LastIndexOf(":"))
+                        ss.swfcbSysVar.Tag = btClicked.Tag.ToString.Substring(0, btClicked.Tag.ToString.LastIndexOf(":") + 1)
                     End If
                     ss.swfcbSysVar.Focus()
                     'Counter
@@ -351,7 +356,7 @@ Public Class ucSelectFieldName
                     ss.swfrbFather.Checked = True
                     ss.swfcbFather.Text = btClicked.Text.TrimStart()
                     If btClicked.Tag.ToString.Contains(":") Then
-                        ss.swfcbFather.Tag = btClicked.Tag.ToString.Substring(0, btClicked.Tag.ToString.LastIndexOf(":"))
+                        ss.swfcbFather.Tag = btClicked.Tag.ToString.Substring(0, btClicked.Tag.ToString.LastIndexOf(":") + 1)
                     End If
                     ss.swfcbFather.Focus()
             End Select
@@ -415,6 +420,7 @@ Public Class ucSelectFieldName
                         btClicked.Tag = stTag
                 End Select
             End If
+            ss.Dispose()
 
 
         Catch ex As Exception
