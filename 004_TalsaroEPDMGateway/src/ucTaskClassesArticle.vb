@@ -107,7 +107,7 @@ Public Class ucTaskClassesArticle
                 ' loop. Rows already removed in this pass stay removed.
                 If iVarToSuppress = 0 Then
                     MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Exit Sub
+                    Exit For
                 End If
                 If iVarToSuppress <> -1 Then
                     ' The same index is removed from the list so it stays aligned with the rows.
@@ -144,7 +144,7 @@ Public Class ucTaskClassesArticle
         Try
             If lvItemsClass.SelectedItems.Count = 0 Then Exit Sub
             Dim item As ListViewItem = lvItemsClass.SelectedItems(0)
-            Dim x As Integer = Windows.Forms.Cursor.Position.X - Me.Left - 26
+            Dim x As Integer = lvItemsClass.PointToClient(Windows.Forms.Cursor.Position).X
             Dim subItem As ListViewItem.ListViewSubItem = Nothing
             Dim x0 As Integer = 0, x1 As Integer = 0, i As Integer = 0
             Dim iColIndex As Integer = 0
@@ -282,7 +282,7 @@ _exit:
 
 #Region "Use Background Thread"
 
-    Private WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker = New System.ComponentModel.BackgroundWorker()
+    Private WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker = New System.ComponentModel.BackgroundWorker() With {.WorkerSupportsCancellation = True}
 
 #Region "Background user method"
     Private Sub LoadDataBackground()
@@ -299,6 +299,10 @@ _exit:
     ' Back ground thread
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+                Exit Sub
+            End If
             'load exported senses in grid
             Me.lvItemsClass.Items.Clear()
             ' The list is passed ByRef, so a new list created in Initialize replaces the
@@ -332,6 +336,7 @@ _exit:
 
             ' These three pseudo variables come first in the combo. swfcbEPDMVar_TextChanged
             ' matches these exact strings, so both places must change together.
+            swfcbEPDMVar.Items.Clear()
             swfcbEPDMVar.Items.Add("|I#absolutedirectory|")
             swfcbEPDMVar.Items.Add("|I#NameWithExtension|")
             swfcbEPDMVar.Items.Add("|I#Name|")
@@ -510,6 +515,7 @@ _exit:
                 If Not ucExport Is Nothing Then
 
                     ucExport.Enabled = True
+                    ucExport.swfcbClassArt.Enabled = True
                     ucExport.swfcbClassArt.Items.Clear()
                     ' In this mode the translated msg002 entry sits at index 0, ahead of the
                     ' classes, so SelectedIndex 0 selects it.
