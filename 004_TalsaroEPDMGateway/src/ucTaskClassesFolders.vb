@@ -96,11 +96,10 @@ Public Class ucTaskClassesFolders
                 iVarIdx = v_lvListe.SelectedItems.Item(i).Index
                 ' Index 0 is the "*" entry seeded by Initialize and cannot be deleted. Because the
                 ' loop runs from the highest selected index down, higher selected rows are already
-                ' removed when this is reached. Exit Sub also skips the refresh of the other
-                ' panels below.
+                ' removed when this is reached.
                 If iVarIdx = 0 Then
                     MessageBox.Show(ePDMGStandard.mcmyCAD.Traduction2("ucTaskClassesFolders.msg001",), "PDM Gateway", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Exit Sub
+                    Exit For
                 ElseIf iVarIdx <> -1 Then
                     r_tgVariables.RemoveAt(iVarIdx)
                 End If
@@ -140,7 +139,7 @@ Public Class ucTaskClassesFolders
             If lvItemsClass.SelectedItems.Count = 0 Then Exit Sub
             toSubItem = lvItemsClass.SelectedItems.Item(0)
 
-            Dim pos As Integer = Windows.Forms.Cursor.Position.X - Me.Left - 26
+            Dim pos As Integer = lvItemsClass.PointToClient(Windows.Forms.Cursor.Position).X
 
             Dim start As Integer = 0
             Dim [end] As Integer = 0
@@ -164,6 +163,7 @@ Public Class ucTaskClassesFolders
                         Exit For
                     End If
                 Next
+                If lvSubItem IsNot Nothing Then Exit For
             Next
 
             ' The left edge of the hit column is the sum of the widths displayed before it, for
@@ -269,7 +269,7 @@ Public Class ucTaskClassesFolders
         ePDMGStandard = _ePDMGStandard
     End Sub
 
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
 
     Private Sub LoadDataBackground()
         Me.BackgroundWorker1.RunWorkerAsync()
@@ -283,6 +283,11 @@ Public Class ucTaskClassesFolders
         Dim itemVar As ListViewItem
         Dim newValue(2) As String
         Dim objCls As TaskConfigData.ClasseData
+        ' The body updates controls, so it runs on the thread that owns them.
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Object, System.ComponentModel.DoWorkEventArgs)(AddressOf BackgroundWorker1_DoWork), sender, e)
+            Exit Sub
+        End If
         Try
             Me.lvItemsClass.Items.Clear()
             ' Initialize runs before the rows are built. The list is passed ByRef, so a missing or
