@@ -160,7 +160,7 @@ Public Class ucTaskExportDocClassesArticle
                 If iIndex = 0 Then
                     ' Not delete first row
                     Call MessageBox.Show(ePDMGStandard.mcmyCAD.Traduction("ucTaskClassesArticle.msg001"), "PDM Gateway", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
-                    Exit Sub
+                    Exit For
                 Else
                     If iIndex <> -1 Then
                         ' remove variable from list
@@ -199,7 +199,7 @@ Public Class ucTaskExportDocClassesArticle
             Dim r_rectSelSubItem As Rectangle
 
             ' Find the column under the cursor, following the columns' display order
-            Dim stDebut As Integer = Cursor.Position.X - Me.Left - 26
+            Dim stDebut As Integer = lvItemsClass.PointToClient(Cursor.Position).X
             Dim stFin As Integer = 0
             Dim stFilteredLeader As Integer = 0
 
@@ -340,6 +340,11 @@ step03:
     End Sub
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            ' Controls are updated on the thread that owns them.
+            If Me.InvokeRequired Then
+                Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+                Exit Sub
+            End If
             lvItemsClass.Items.Clear()
             ' Initialize runs first. Given a Nothing or empty class list, it supplies one holding
             ' the "*" class. Since VB copies a property passed ByRef back, the configuration then
@@ -479,6 +484,7 @@ step03:
         Try
             ' While loading is still running, nothing is saved and the command is not cancelled.
             If BackgroundWorker1.IsBusy = True Then
+                BackgroundWorker1.WorkerSupportsCancellation = True
                 BackgroundWorker1.CancelAsync()
                 Exit Sub
             End If
