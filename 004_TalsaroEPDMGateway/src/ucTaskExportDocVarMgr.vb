@@ -30,7 +30,7 @@ Partial Public Class ucTaskExportDocVarMgr
         End Get
         Set(value As enmTypeClass)
             enTypeArticle = value
-            If enTypeArticle = enmTypeClass.Classe Then
+            If enTypeArticle = enmTypeClass.Standard Then
                 Me.swfcbFilterClassArticle.Visible = False
             Else
                 Me.swfcbFilterClassArticle.Visible = True
