@@ -12,11 +12,11 @@ Public Class ucTaskExportDocVariable
 #Region "Add Object"
 
     ''' <summary>
-    ''' FindString matches case-insensitively on the start of an item. A name that is a prefix of
-    ''' one already listed therefore counts as present and is not added.
+    ''' FindStringExact matches case-insensitively on the whole item. A name already listed
+    ''' therefore counts as present and is not added.
     ''' </summary>
     Public Sub AddClasseArticle(ByVal cd As TaskConfigData.ClasseData)
-        If UcExportedVarMgr.swfcbFilterClassArticle.FindString(cd.Name) = -1 Then
+        If UcExportedVarMgr.swfcbFilterClassArticle.FindStringExact(cd.Name) = -1 Then
             UcExportedVarMgr.swfcbFilterClassArticle.Items.Add(cd.Name)
         End If
     End Sub
@@ -80,12 +80,17 @@ Public Class ucTaskExportDocVariable
 
 #Region "BackGround Load Var On Load"
 
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
     Private Sub LoadDataBackground()
         Me.BackgroundWorker1.RunWorkerAsync()
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        ' The controls are filled on the UI thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+            Exit Sub
+        End If
         Try
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
             If rtcmTaskConfigMng.Configuration.TaskExportDoc_Exportvdoc Then
