@@ -54,7 +54,7 @@ Public Class ucTaskExportPDF
 #End Region
 
 #Region "BackgroundWorker"
-    Private WithEvents BackgroundWorker1 As New BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New BackgroundWorker With {.WorkerSupportsCancellation = True}
 
     Private Sub LoadDataBackground()
         BackgroundWorker1.RunWorkerAsync() ' launch the thread
@@ -63,6 +63,10 @@ Public Class ucTaskExportPDF
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+                Exit Sub
+            End If
 
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
 
