@@ -24,14 +24,14 @@ Partial Public Class ucTaskExportVariable
         ePDMGStandard = _ePDMGStandard
     End Sub
     Public Sub AddClasseArticle(ByVal cd As TaskConfigData.ClasseData)
-        ' FindString matches the start of an item and ignores case, so a name that begins an
-        ' existing item is not added. For example, "Part" is skipped when "Parts" is listed.
-        If UcExportedVarMgr.swfcbFilterClassArticle.FindString(cd.Name) = -1 Then
+        ' FindStringExact matches the whole item and ignores case, so only a name already listed
+        ' is not added. For example, "Part" is still added when "Parts" is listed.
+        If UcExportedVarMgr.swfcbFilterClassArticle.FindStringExact(cd.Name) = -1 Then
             UcExportedVarMgr.swfcbFilterClassArticle.Items.Add(cd.Name)
         End If
     End Sub
     Public Sub AddClasseFolder(ByVal cd As TaskConfigData.ClasseData)
-        If UcExportedVarMgr.swfcbFilterClassFolder.FindString(cd.Name) = -1 Then
+        If UcExportedVarMgr.swfcbFilterClassFolder.FindStringExact(cd.Name) = -1 Then
             UcExportedVarMgr.swfcbFilterClassFolder.Items.Add(cd.Name)
         End If
     End Sub
@@ -44,12 +44,16 @@ Partial Public Class ucTaskExportVariable
     End Function
 #Region " Initialisation "
 
-    Dim WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Dim WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
     Private Sub LoadDataBackground()
         BackgroundWorker1.RunWorkerAsync()
     End Sub
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New Action(Of Object, System.ComponentModel.DoWorkEventArgs)(AddressOf BackgroundWorker1_DoWork), sender, e)
+                Exit Sub
+            End If
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, Me.ToolTip1)
             Me.UcExportedVarMgr.Initialize(Me._riedmVault, Me.ePDMGStandard, Me.rtcmTaskConfigMng, Me.rtcmTaskConfigMng.Configuration.ArticleVariables, _
                                            Me.rtcmTaskConfigMng.Configuration.HeaderBomVariables, Me.rtcmTaskConfigMng.Configuration.PDFVariables, _
@@ -89,6 +93,8 @@ Partial Public Class ucTaskExportVariable
                     Me.Enabled = False
 
             End Select
+            ' LoadData built the type list before blMigration was known.
+            If blMigration Then loadListExport(True)
             ' The handler is called directly because assigning an index that is already selected
             ' raises no SelectedIndexChanged event.
             Me.swfcbTypeVar.SelectedIndex = 0
