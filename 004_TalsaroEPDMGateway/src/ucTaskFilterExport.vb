@@ -82,7 +82,7 @@ Public Class ucTaskFilterExport
                     ' A new list is assigned before copying because ExportedVariables may be the
                     ' very list held in ListExportConditions, and clearing that list in place
                     ' would empty both. If ExportedVariables is Nothing, AddRange throws, the
-                    ' inner Catch swallows it and the command is flagged as cancelled at the end.
+                    ' inner Catch logs it and the command is flagged as cancelled at the end.
                     rtcmTaskConfigMng.Configuration.ListExportConditions = New List(Of TaskConfigData.ExportData)
                     rtcmTaskConfigMng.Configuration.ListExportConditions.AddRange(ExportedVariables)
 
@@ -99,7 +99,9 @@ Public Class ucTaskFilterExport
                             Exit Sub
                         End If
                     End If
-                Catch
+                Catch ex As Exception
+                    ePDMGStandard.myCAD_WriteInLog("Error in StoreData", False)
+                    ePDMGStandard.myCAD_WriteErrInLog(ex, Err)
                 End Try
             End If
 
@@ -558,7 +560,7 @@ Public Class ucTaskFilterExport
 
 
 #Region "Méthodes Background"
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
 
     ''' <summary>
     ''' Chargement des variables via un background
@@ -575,6 +577,8 @@ Public Class ucTaskFilterExport
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        ' The controls below belong to the UI thread, so the body runs there.
+        If Me.InvokeRequired Then Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e) : Exit Sub
         Try
 
             ' Declaration des variables
