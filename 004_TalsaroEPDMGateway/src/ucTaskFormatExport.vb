@@ -33,7 +33,7 @@ Public Class ucTaskFormatExport
     Private _edmCmd As EdmCmd
 
     Private _IsSwExport As Boolean
-    Private WithEvents BackgroundWorker1 As New BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New BackgroundWorker With {.WorkerSupportsCancellation = True}
 
     Public Sub New()
         InitializeComponent()
@@ -76,6 +76,11 @@ Public Class ucTaskFormatExport
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        ' Control access must happen on the thread that owns the controls.
+        If Me.InvokeRequired Then
+            Me.Invoke(New DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+            Return
+        End If
         Try
 
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
@@ -844,7 +849,7 @@ Public Class ucTaskFormatExport
     Private Sub bSettingsSW2D_Click(sender As Object, e As EventArgs) Handles bSettingsExe.Click
 
 
-        Dim ofSettings As New swffStartExeOptions
+        Using ofSettings As New swffStartExeOptions
 
         ePDMGStandard.mcmyCAD.TraductionsForm(ofSettings, ofSettings, Nothing)
         ofSettings.ePDMGStandard = ePDMGStandard
@@ -879,6 +884,7 @@ Public Class ucTaskFormatExport
 
 
         End If
+        End Using
 
     End Sub
 
