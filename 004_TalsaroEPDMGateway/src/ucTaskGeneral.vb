@@ -57,12 +57,16 @@ Partial Public Class ucTaskGeneral
         ePDMGStandard = _ePDMGStandard
     End Sub
 
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
 
     Private Sub LoadDataBackground()
         BackgroundWorker1.RunWorkerAsync()
     End Sub
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        If Me.InvokeRequired Then
+            Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+            Exit Sub
+        End If
         Dim Traduction As Boolean = False
         Try
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
@@ -94,7 +98,8 @@ Partial Public Class ucTaskGeneral
 
 
             Catch ex As Exception
-
+                ePDMGStandard.myCAD_WriteInLog("Error in BackgroundWorker1_DoWork (list)", False)
+                Call ePDMGStandard.myCAD_WriteErrInLog(ex, Err())
             End Try
 
             Select Case ePDMGStandard.mcmyCAD.TypeLicence
@@ -241,6 +246,7 @@ Partial Public Class ucTaskGeneral
             ComboBoxLanguage.SelectedIndex = rtcmGeneralConfigMng.Configuration.General_Language
 
             stTaskName = _stTaskName
+            redmCmd = r_edmCmd
             If riedmTaskProperties Is Nothing Then
                 riedmTaskProperties = r_edmCmd.mpoExtra
             End If
@@ -533,7 +539,7 @@ Partial Public Class ucTaskGeneral
             Dim DBName As String = ""
             ePDMGStandard.mcPdm.GetDbServerAndDbName(DBServer, DBName, _riedmVault)
             Dim connectionString As String = String.Format("Provider=sqloledb;Data Source={0};Initial Catalog={1};Persist Security Info=True;User ID={2};Password={3}", DBServer, DBName, swftxtSQLUser.Text, swftxtSQLPassword.Text)
-            Dim con As New OleDb.OleDbConnection(connectionString)
+            Using con As New OleDb.OleDbConnection(connectionString)
             ePDMGStandard.myCAD_WriteInLog("DataBase " + DBName, False)
             ePDMGStandard.myCAD_WriteInLog("DBServer " + DBServer, False)
             ePDMGStandard.myCAD_WriteInLog("Connection string " + String.Format("Provider=sqloledb;Data Source={0};Initial Catalog={1};Persist Security Info=True;User ID={2};Password=****", DBServer, DBName, swftxtSQLUser.Text), False)
@@ -541,6 +547,7 @@ Partial Public Class ucTaskGeneral
             con.Open()
 
             MessageBox.Show(ePDMGStandard.mcmyCAD.Traduction2("ucTaskGeneral.msg009", "", "", "", "", "", "") + con.State.ToString, "PDM Gateway", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ePDMGStandard.mcmyCAD.Traduction2("ucTaskGeneral.msg009", "", "", "", "", "", "") + ex.Message, "PDM Gateway", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -604,6 +611,7 @@ Partial Public Class ucTaskGeneral
         rswfShowList.ListName = swfbList.Text
         rswfShowList.r_rtcmTaskGeneral = rtcmGeneralConfigMng
         rswfShowList.ShowDialog()
+        rswfShowList.Dispose()
 
 
     End Sub
