@@ -49,6 +49,7 @@ Public Class ucTaskImport
 
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            Me.Invoke(Sub()
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, Me.ToolTip1) 'CAD traduction ADD
             Dim oEdmVarMgr As IEdmVariableMgr5 = _riedmVault
             Dim varloop As IEdmVariable5
@@ -100,6 +101,7 @@ Public Class ucTaskImport
             swfcbIdentifiantArt.Items.Add(ePDMGStandard.mcmyCAD.Traduction2("ucTaskImportOptions.msg005-2", "", "", "", "", "", ""))
             ' An out-of-range stored value throws here and is only logged by the Catch below.
             swfcbIdentifiantArt.SelectedIndex = CInt(rtcmTaskConfigMng.Configuration.TaskImport_TypeSearch)
+                      End Sub)
         Catch ex As Exception
             ePDMGStandard.myCAD_WriteInLog("Error in BackgroundWorker1", False)
             ePDMGStandard.myCAD_WriteErrInLog(ex, Err)
