@@ -10,7 +10,7 @@ Public Class ucTaskImportAvanced
     Private oFormPropValue As swffModifyProp
     Private ePDMGStandard As ePDMGatewayStandard2014.Standard
     Private _edmCmd As Global.EPDM.Interop.epdm.EdmCmd
-    Private WithEvents BackgroundWorker1 As New BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New BackgroundWorker With {.WorkerSupportsCancellation = True}
     ''' <summary>
     ''' The manager comes in ByRef and is kept, so edits here land in the caller's configuration
     ''' object.
@@ -37,7 +37,9 @@ Public Class ucTaskImportAvanced
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Me.Invoke(New MethodInvoker(Sub()
         Try
+            Dim blLegacyTemplate As Boolean = False
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
 
             'GetEics
@@ -83,6 +85,7 @@ Public Class ucTaskImportAvanced
                 ' Catch ends loading here.
                 lviListViewItem.SubItems.Add(IO.Path.GetExtension(rtcmTaskConfigMng.Configuration.TaskImport_PathModelPart).Substring(1))
                 rtcmTaskConfigMng.Configuration.TaskImport_PathModelPart = String.Empty
+                blLegacyTemplate = True
 
             End If
 
@@ -93,6 +96,7 @@ Public Class ucTaskImportAvanced
                 lviListViewItem.SubItems.Add(_riedmVault.RootFolderPath & rtcmTaskConfigMng.Configuration.TaskImport_PathModelASM)
                 lviListViewItem.SubItems.Add(IO.Path.GetExtension(rtcmTaskConfigMng.Configuration.TaskImport_PathModelASM).Substring(1))
                 rtcmTaskConfigMng.Configuration.TaskImport_PathModelASM = String.Empty
+                blLegacyTemplate = True
 
             End If
 
@@ -103,10 +107,14 @@ Public Class ucTaskImportAvanced
                     lviListViewItem.SubItems.Add(clmoTemplate._sName)
                 Next
             End If
+            If blLegacyTemplate Then
+                SaveTemplates()
+            End If
         Catch ex As Exception
             ePDMGStandard.myCAD_WriteInLog("Error in BackgroundWorker1", False)
             ePDMGStandard.myCAD_WriteErrInLog(ex, Err)
         End Try
+        End Sub))
 
     End Sub
 
@@ -300,7 +308,7 @@ Public Class ucTaskImportAvanced
     End Function
 
     ''' <summary>
-    ''' With no workflows the result is a one-element array holding Nothing, not an empty array. On
+    ''' With no workflows the result is an empty array. On
     ''' error the method returns Nothing.
     ''' </summary>
     Public Function FillWorkFlows() As String()
@@ -314,7 +322,7 @@ Public Class ucTaskImportAvanced
 
             ' Iterate workflows
             iPos = iWfMgr.GetFirstWorkflowPosition
-            ReDim stArWfNames(i - 1)
+            stArWfNames = New String() {}
             While (iPos.IsNull = False)
                 ' The array grows by one per workflow; i is one past the last filled slot, so
                 ' three workflows give a length of 3.
@@ -343,7 +351,7 @@ Public Class ucTaskImportAvanced
 
             ' Iterate workflows
             iWfPos = iWfMgr.GetFirstWorkflowPosition
-            ReDim stArStateNames(i - 1)
+            stArStateNames = New String() {}
             While (iWfPos.IsNull = False)
                 Dim iWf As Global.EPDM.Interop.epdm.IEdmWorkflow6 = iWfMgr.GetNextWorkflow(iWfPos)
                 If sWorkFlowName = iWf.Name Then
