@@ -40,7 +40,7 @@ Public Class ucTaskImportOptions
     End Sub
 
 
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
 
     Private Sub LoadDataBackground()
         Me.BackgroundWorker1.RunWorkerAsync()
@@ -48,7 +48,7 @@ Public Class ucTaskImportOptions
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
-
+            Me.Invoke(New MethodInvoker(Sub()
 
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, Me.ToolTip1)
 
@@ -118,7 +118,11 @@ Public Class ucTaskImportOptions
             Me.tbxExchangePath.Text = Me.rtcmTaskConfigMng.Configuration.TaskImport_ImportDirectory
 
             If Me.rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT <> "" Then
-                Me.swftxtXSLTImportArticle.Text = Me._riedmVault.RootFolderPath & Me.rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                If IO.Path.GetPathRoot(Me.rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1 Then
+                    Me.swftxtXSLTImportArticle.Text = Me.rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                Else
+                    Me.swftxtXSLTImportArticle.Text = Me._riedmVault.RootFolderPath & Me.rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                End If
             End If
 
             'Caractères de séparateur
@@ -136,6 +140,7 @@ Public Class ucTaskImportOptions
             End If
 
             AddVarToList()
+                                        End Sub))
 
         Catch ex As Exception : ePDMGStandard.myCAD_WriteInLog("Error in BackgroundWorker1", False) : ePDMGStandard.myCAD_WriteErrInLog(ex, Err)
         End Try
