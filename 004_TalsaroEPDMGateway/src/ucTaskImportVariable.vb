@@ -32,7 +32,7 @@ Public Class ucTaskImportVariable
 #End Region
 
 #Region "DEVELOPPEMENT"
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
     Private Sub LoadDataBackground()
 
         BackgroundWorker1.RunWorkerAsync()
@@ -40,6 +40,11 @@ Public Class ucTaskImportVariable
     End Sub
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            ' Controls can only be changed on the thread that owns them.
+            If Me.InvokeRequired Then
+                Me.Invoke(New MethodInvoker(Sub() BackgroundWorker1_DoWork(sender, e)))
+                Exit Sub
+            End If
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
 
             AddVarToList()
