@@ -2519,6 +2519,10 @@ searchedcase1_1:
                     epdmFolder = Nothing
                     Return Nothing
                 End Try
+                If epdmFile Is Nothing Then
+                    epdmFolder = Nothing
+                    Return Nothing
+                End If
 
                 Dim epdmUser As IEdmUser6
                 epdmUser = CType(vault, IEdmUserMgr7).GetLoggedInUser

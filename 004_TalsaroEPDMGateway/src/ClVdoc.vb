@@ -127,6 +127,7 @@ Friend Class ClVdoc
             Dim myHttpWebResponse As WebResponse = myHttpWebRequest.GetResponse()
             Dim xmlDoc As XmlDocument = New XmlDocument()
             xmlDoc.Load(myHttpWebResponse.GetResponseStream())
+            myHttpWebResponse.Close()
 
 
             Return xmlDoc.SelectSingleNode("/response").Attributes("version").Value.Split("-")(0)
@@ -142,6 +143,7 @@ Friend Class ClVdoc
             Dim myHttpWebResponse As WebResponse = myHttpWebRequest.GetResponse()
             Dim xmlDoc As XmlDocument = New XmlDocument()
             xmlDoc.Load(myHttpWebResponse.GetResponseStream())
+            myHttpWebResponse.Close()
             Return xmlDoc.SelectSingleNode("/response").Attributes("url").Value
 
 
@@ -159,6 +161,7 @@ Friend Class ClVdoc
             Dim myHttpWebResponse As WebResponse = myHttpWebRequest.GetResponse()
             Dim xmlDoc As XmlDocument = New XmlDocument()
             xmlDoc.Load(myHttpWebResponse.GetResponseStream())
+            myHttpWebResponse.Close()
             Return xmlDoc.SelectSingleNode("/response").Attributes("url").Value
 
 
@@ -176,6 +179,7 @@ Friend Class ClVdoc
             Dim myHttpWebResponse As WebResponse = myHttpWebRequest.GetResponse()
             Dim xmlDoc As XmlDocument = New XmlDocument()
             xmlDoc.Load(myHttpWebResponse.GetResponseStream())
+            myHttpWebResponse.Close()
             Return xmlDoc.SelectSingleNode("/response").Attributes("url").Value
 
 
@@ -193,6 +197,7 @@ Friend Class ClVdoc
             Dim myHttpWebResponse As WebResponse = myHttpWebRequest.GetResponse()
             Dim xmlDoc As XmlDocument = New XmlDocument()
             xmlDoc.Load(myHttpWebResponse.GetResponseStream())
+            myHttpWebResponse.Close()
             Return CBool(xmlDoc.SelectSingleNode("options/option[@key='versioningEnabled']").InnerText)
         Catch ex As Exception
             Return False
@@ -1026,6 +1031,7 @@ Friend Class ClVdoc
             Dim myHttpWebResponse As WebResponse = myHttpWebRequest.GetResponse()
             Dim xmlDoc As XmlDocument = New XmlDocument()
             xmlDoc.Load(myHttpWebResponse.GetResponseStream())
+            myHttpWebResponse.Close()
             Dim templates As List(Of notificationTemplate) = New List(Of notificationTemplate)
 
             For Each mynode As XmlNode In xmlDoc.SelectNodes("/notificationTemplates/notificationTemplate")
@@ -1128,6 +1134,7 @@ Friend Class ClVdoc
             myHttpWebRequest.UserAgent = "PDM Gateway"
             Dim myStreamReader As StreamReader = New StreamReader(myHttpWebResponse.GetResponseStream())
             stType &= myStreamReader.ReadToEnd
+            myHttpWebResponse.Close()
             myPDMStandard.myCAD_WriteInLog(vbTab & stType, False)
             Return stType
         Catch ex As Exception
@@ -1184,6 +1191,7 @@ Friend Class ClVdoc
         Dim myStreamResult As Stream = myHttpWebResponse.GetResponseStream()
         Dim myReader As StreamReader = New StreamReader(myStreamResult)
         Dim resultxml As String = myReader.ReadToEnd()
+        myHttpWebResponse.Close()
         Dim xmlDoc As New XmlDocument
         xmlDoc.LoadXml(resultxml)
         Dim grplst As New List(Of Groups)

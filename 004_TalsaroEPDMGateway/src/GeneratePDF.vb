@@ -611,8 +611,8 @@ Friend Class GeneratePDF
 
         Dim bExist As Boolean = IO.Directory.Exists(sDirPdfComputedPath)
         ' Whether the target is in the vault is decided by a case-insensitive substring test
-        ' against the vault root path.
-        Dim bIsPdfInVault As Boolean = sDirPdfComputedPath.ToLower.Contains(_riedmOnCmdVault.RootFolderPath.ToLower)
+        ' against the vault root path followed by "\".
+        Dim bIsPdfInVault As Boolean = (sDirPdfComputedPath.ToLower & "\").Contains(_riedmOnCmdVault.RootFolderPath.ToLower & "\")
         Dim bRet As Boolean
         Dim iedmFilePDF As IEdmFile6
         Dim iedmFolderPDF As IEdmFolder6
@@ -830,7 +830,7 @@ Friend Class GeneratePDF
             r_sFinalPdfComputedFullPath = Path.GetFullPath(r_sFinalPdfComputedFullPath) + "." + v_ssExtension
             r_sTempPdfComputedFullPath = Path.GetFullPath(r_sTempPdfComputedFullPath) + "." + v_ssExtension
 
-            Dim isPdfInVault As Boolean = r_sFinalPdfComputedFullPath.Contains(_riedmOnCmdVault.RootFolderPath)
+            Dim isPdfInVault As Boolean = r_sFinalPdfComputedFullPath.Contains(_riedmOnCmdVault.RootFolderPath & "\")
 
             ' A leftover temp file is removed so it cannot be taken as fresh output. A failed
             ' delete is only logged.

@@ -62,7 +62,7 @@ Friend Partial Class TaskProcessor
         Catch ex As Exception
             ' The message is logged and not rethrown. The scan stops at the failing entry, and the
             ' entries gathered before it are still returned.
-            DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteInLog(Format(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", ""), ex.Message), False)
+            DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
         End Try
 
         Return _rglFilesAndParents
@@ -90,7 +90,7 @@ Friend Partial Class TaskProcessor
             Next
 
         Catch ex As Exception
-            DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteInLog(Format(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", ""), ex.Message), False)
+            DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
         End Try
 
         Return _rglFilesAndParents

@@ -36,13 +36,17 @@ Public Class ucTaskBOM
         ePDMGStandard = _ePDMGStandard
     End Sub
 
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
 
     Private Sub LoadDataBackground()
         BackgroundWorker1.RunWorkerAsync()
     End Sub
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+                Exit Sub
+            End If
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
 
             Dim tabBomTemplate() As EdmBomLayout = Nothing

@@ -34,7 +34,7 @@ Public Class ucTaskExportDocOptions
         ucOption = _ucOption
     End Sub
 
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
     Private Sub LoadDataBackground()
         ' Démarre l'exécution de l'opération en arrière-plan.
         BackgroundWorker1.RunWorkerAsync()
@@ -45,6 +45,10 @@ Public Class ucTaskExportDocOptions
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+                Exit Sub
+            End If
 
             ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
             swftxtURI.Text = rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocURI
@@ -620,7 +624,7 @@ Public Class ucTaskExportDocOptions
     End Sub
 
     Private Sub bSettingsExe_Click(sender As Object, e As EventArgs) Handles bSettingsExe.Click
-        Dim oFStartExeOptions = New swffStartExeOptions
+        Using oFStartExeOptions As New swffStartExeOptions
         ePDMGStandard.mcmyCAD.TraductionsForm(oFStartExeOptions, oFStartExeOptions, Nothing)
         oFStartExeOptions.ePDMGStandard = ePDMGStandard
         oFStartExeOptions.swftxtPathexe.Text = rtcmTaskConfigMng.Configuration.MigrationStartExePath
@@ -650,6 +654,7 @@ Public Class ucTaskExportDocOptions
 
             End Select
         End If
+        End Using
 
     End Sub
 

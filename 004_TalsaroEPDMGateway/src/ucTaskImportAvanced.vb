@@ -411,7 +411,7 @@ Public Class ucTaskImportAvanced
 
                     ' Paths are stored relative to the vault root, so a file outside it is
                     ' refused.
-                    If sFilePath.Contains(_riedmVault.RootFolderPath) = False Then
+                    If sFilePath.Contains(_riedmVault.RootFolderPath & "\") = False Then
                         MessageBox.Show(ePDMGStandard.mcmyCAD.Traduction2("ucTaskImportAvanced.msg004", "", "", "", "", "", ""), "PDM Gateway", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Exit Sub
                     End If

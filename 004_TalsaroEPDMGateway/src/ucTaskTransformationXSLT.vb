@@ -54,7 +54,7 @@ Public Class ucTaskTransformationXSLT
 #End Region
 
 #Region " -- Methods Backgrounder -- "
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
 
     Private Sub LoadDataBackground()
         BackgroundWorker1.RunWorkerAsync()
@@ -67,6 +67,10 @@ Public Class ucTaskTransformationXSLT
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker1_DoWork), sender, e)
+                Exit Sub
+            End If
 
             '--- Start
             Me.ePDMGStandard.mcmyCAD.TraductionsForm(Me, Me, ToolTip1)
@@ -265,7 +269,7 @@ Public Class ucTaskTransformationXSLT
 
             ' j'ai ajouté cette vérification de la présence de la classe avant de de ajout
             ' J'avais ajouté cette vérification lors de la modification dans ucsetyoutclas
-            If swfcbClassArt.FindString(cd.Name) = -1 Then
+            If swfcbClassArt.FindStringExact(cd.Name) = -1 Then
                 Me.swfcbClassArt.Items.Add(cd.Name)
             End If
 
@@ -277,7 +281,7 @@ Public Class ucTaskTransformationXSLT
 
     Public Sub AddClasseFolder(ByVal cd As TaskConfigData.ClasseData)
         Try
-            If swfcbClassFolder.FindString(cd.Name) = -1 Then
+            If swfcbClassFolder.FindStringExact(cd.Name) = -1 Then
                 Me.swfcbClassFolder.Items.Add(cd.Name)
             End If
 
@@ -431,8 +435,7 @@ Public Class ucTaskTransformationXSLT
             If Me.lvItemsXslt.SelectedItems.Count = 0 Then Exit Sub
             Dim lvItemTmp As ListViewItem = Me.lvItemsXslt.SelectedItems(0)
             'Recuperer la position de la colonne à modifier
-            Dim iXposColomm As Integer = System.Windows.Forms.Cursor.Position.X _
-                 - Me.Left - 26
+            Dim iXposColomm As Integer = Me.lvItemsXslt.PointToClient(System.Windows.Forms.Cursor.Position).X
             Dim lsviSubItemtmp As ListViewItem.ListViewSubItem = Nothing
             Dim iWidthLeft As Integer = 0
             Dim iWidthRight As Integer = 0
@@ -456,6 +459,7 @@ Public Class ucTaskTransformationXSLT
                         Exit For
                     End If
                 Next
+                If lsviSubItemtmp IsNot Nothing Then Exit For
             Next
             iXpos = 0
             ' iXpos is the summed width of the columns displayed before the chosen one.

@@ -256,6 +256,7 @@ Public Class Xml
         m_oxdDocument = New XmlDocument
         m_oxdDocument.XmlResolver = Nothing
         m_oxdDocument.LoadXml(v_sXml)
+        m_sDefaultNamespace = ""
         m_oxnmNamespace = New XmlNamespaceManager(m_oxdDocument.NameTable)
 
         If m_oxdDocument.DocumentElement IsNot Nothing AndAlso m_oxdDocument.DocumentElement.Attributes IsNot Nothing AndAlso m_oxdDocument.DocumentElement.Attributes.Count > 0 Then

@@ -948,7 +948,7 @@ Public Class Article
                 'Check if file exist
                 Dim sttmp As String = IO.Path.Combine(stPdfpath, stPDFFileName)
                 ' Uses the same vault-or-disk existence rule as for 2D PDFs.
-                If stPdfpath.ToUpper.Contains(_oArticle._riedmVault.RootFolderPath.ToUpper) Then
+                If (stPdfpath.ToUpper & "\").Contains(_oArticle._riedmVault.RootFolderPath.ToUpper & "\") Then
                     Try
                         Dim pdfEpdm As Global.EPDM.Interop.epdm.IEdmFile5 = _oArticle._riedmVault.GetFileFromPath(sttmp, Nothing)
 
@@ -989,6 +989,7 @@ Public Class Article
 
 
             Dim glResult As New List(Of AttachedFile)
+            Dim pswDrawing As SwDMDocument13 = Nothing
             Try
 
 
@@ -1002,7 +1003,7 @@ Public Class Article
                     Dim nret As SwDmDocumentOpenError
                     ' Document Manager opens the drawing from the folder's local path, which is
                     ' why the local copy is fetched just above.
-                    Dim pswDrawing As SwDMDocument13 = Standard_Global.pswDataManager.GetDocument(IO.Path.Combine(objDrawing.DrawingEpdmParentFolder.LocalPath, objDrawing.DrawingEpdmFile.Name), SwDmDocumentType.swDmDocumentDrawing, True, nret)
+                    pswDrawing = Standard_Global.pswDataManager.GetDocument(IO.Path.Combine(objDrawing.DrawingEpdmParentFolder.LocalPath, objDrawing.DrawingEpdmFile.Name), SwDmDocumentType.swDmDocumentDrawing, True, nret)
 
                     'msg101 description: can't load
                     If pswDrawing Is Nothing Then
@@ -1028,7 +1029,7 @@ Public Class Article
                         ' A path under the vault root counts only if the vault holds the file; any
                         ' other path is checked on disk. Lookup errors are swallowed and leave the
                         ' PDF out.
-                        If pdfPath.ToUpper.Contains(_oArticle._riedmVault.RootFolderPath.ToUpper) Then
+                        If (pdfPath.ToUpper & "\").Contains(_oArticle._riedmVault.RootFolderPath.ToUpper & "\") Then
                             Try
                                 Dim pdfEpdm As Global.EPDM.Interop.epdm.IEdmFile5 = _oArticle._riedmVault.GetFileFromPath(stPathPdf, Nothing)
 
@@ -1059,7 +1060,7 @@ Public Class Article
                             pdf.SourceFormat = "2D"
                             'Check if file exist
                             Dim stPathPdf As String = IO.Path.Combine(pdfPath, stpdfName)
-                            If pdfPath.ToUpper.Contains(_oArticle._riedmVault.RootFolderPath.ToUpper) Then
+                            If (pdfPath.ToUpper & "\").Contains(_oArticle._riedmVault.RootFolderPath.ToUpper & "\") Then
                                 Try
                                     Dim pdfEpdm As Global.EPDM.Interop.epdm.IEdmFile5 = _oArticle._riedmVault.GetFileFromPath(stPathPdf, Nothing)
 
@@ -1086,10 +1087,12 @@ Public Class Article
 
                     ' Le 16-19/09/2013 Pas besoin de modifier le fichier on prend directement dans le DW
                     pswDrawing.CloseDoc()
+                    pswDrawing = Nothing
                 Next
 
                 Return glResult
             Catch excp As Exception
+                If pswDrawing IsNot Nothing Then pswDrawing.CloseDoc()
                 _oArticle._ePDMGatewayStandard.myCAD_WriteInLog("Error in GetPDFs", False)
                 _oArticle._ePDMGatewayStandard.myCAD_WriteErrInLog(excp, Err)
                 Return glResult
