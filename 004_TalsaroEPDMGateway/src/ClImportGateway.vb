@@ -235,7 +235,7 @@ Public Class ClImportGateway
                     ' CAS XML DETECTED
                     '******************************
                     If Not rsImportFile.ToLower.EndsWith(".xml") Then
-                        If Not _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Or Not File.Exists(_riedmVault.RootFolderPath & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT) Then
+                        If Not _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Or Not File.Exists(If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT) Then
                             Throw New Exception(ePDMGatewayStandard.mcmyCAD.Traduction2("msg033", "", "", "", "", "", ""))
                         Else
                             ' ON TRANSFORME LES ELEMENTS AVEC LE FICHIER XSLT from GED FORMATE
@@ -262,7 +262,7 @@ Public Class ClImportGateway
                                 '**********************************
                                 ' PROCES XLST TO GET XML WE NEED
                                 '*********************************
-                                Dim sXslPath As String = _riedmVault.RootFolderPath & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                                Dim sXslPath As String = If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
                                 getFileLastVersion(0, sXslPath, _riedmVault)
                                 Dim prdouctsNode As XmlNode
                                 If File.Exists(sXslPath) Then
@@ -291,7 +291,7 @@ Public Class ClImportGateway
                         ' ON PEUT AVOIR APPELER EN MEME TEMPS LA FONCTION D'IMPORT DES CSV                    
                         If _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Then
                             Try
-                                Dim sXslPath As String = _riedmVault.RootFolderPath & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                                Dim sXslPath As String = If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
                                 getFileLastVersion(0, sXslPath, _riedmVault)
                                 If System.IO.File.Exists(sXslPath) Then
                                     Dim sString As String = TransformXMLDocument(alxmlXML.oXml, sXslPath)
@@ -1605,7 +1605,7 @@ searchedcasenext:
             ' CAS XML DETECTED
             '******************************
             If Not rsImportFile.ToLower.EndsWith(".xml") Then
-                If Not _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Or Not File.Exists(_riedmVault.RootFolderPath & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT) Then
+                If Not _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Or Not File.Exists(If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT) Then
                     Throw New Exception(ePDMGatewayStandard.mcmyCAD.Traduction2("msg033", "", "", "", "", "", ""))
                 Else
                     ' ON TRANSFORME LES ELEMENTS AVEC LE FICHIER XSLT from GED FORMATE
@@ -1618,7 +1618,7 @@ searchedcasenext:
 
                 If _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Then
                     Try
-                        Dim sXslPath As String = _riedmVault.RootFolderPath & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                        Dim sXslPath As String = If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
                         getFileLastVersion(0, sXslPath, _riedmVault)
                         If System.IO.File.Exists(sXslPath) Then
                             _alxmlARTICLEXML = New XmlManagement
@@ -1679,7 +1679,7 @@ searchedcasenext:
             ' GET check if XLST exist
             '*********************************
 
-            Dim sXslPath As String = _riedmVault.RootFolderPath & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+            Dim sXslPath As String = If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
             getFileLastVersion(0, sXslPath, _riedmVault)
             Dim prdouctsNode As XmlNode
 
