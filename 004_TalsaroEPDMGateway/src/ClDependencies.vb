@@ -12,8 +12,6 @@ Imports Talsaro.EPDM.Gateway.Addins_ePDMGateway
 ''' </summary>
 Friend Class ClDependencies
     Private blSubFile As Boolean
-    ' Shared ID list of the tree being built, read by ExtractDrawings.
-    Private oListTreeIDs As List(Of Integer)
     Private EpdmGatewayStandard As ePDMGatewayStandard2014.Standard
     Sub New(ByVal _EpdmGatewayStandard As ePDMGatewayStandard2014.Standard)
         EpdmGatewayStandard = _EpdmGatewayStandard
@@ -280,8 +278,7 @@ Friend Class ClDependencies
                         ' In migration mode, the drawings that reference this file are listed
                         ' under it as checked nodes.
                         If blMigration2015 = True Then
-                            oListTreeIDs = olist
-                            ExtractDrawings(fileD.File, fileD.Folder, onodereference)
+                            ExtractDrawings(fileD.File, fileD.Folder, onodereference, olist)
                         End If
                     End If
                 End If
@@ -502,9 +499,10 @@ Friend Class ClDependencies
 
     ''' <summary>
     ''' Adds each drawing found among this file's parent references as a checked child of onode.
+    ''' A drawing whose ID is already in oListTreeIDs, the IDs of the tree, is not added again.
     ''' Returns True when the walk ends, and False after a logged error.
     ''' </summary>
-    Private Function ExtractDrawings(ByVal v_riedmCurrentFile As Global.EPDM.Interop.epdm.IEdmFile5, ByVal v_riedmCurrentFileParentFolder As Global.EPDM.Interop.epdm.IEdmFolder5, onode As TreeNode) As Boolean
+    Private Function ExtractDrawings(ByVal v_riedmCurrentFile As Global.EPDM.Interop.epdm.IEdmFile5, ByVal v_riedmCurrentFileParentFolder As Global.EPDM.Interop.epdm.IEdmFolder5, onode As TreeNode, oListTreeIDs As List(Of Integer)) As Boolean
         Dim oParentRef As Global.EPDM.Interop.epdm.IEdmReference9
         Dim oParentFileRef As Global.EPDM.Interop.epdm.IEdmReference9
         Try

@@ -441,15 +441,14 @@ Friend Class ClExportXml
             End If
 
             'apply Article XSLT if exist 
-            stFileTempArticle.ForEach(Function(m1)
+            stFileTempArticle.ForEach(Sub(m1)
                                           ' The temp file is found from the destination's file
                                           ' name inside the temp folder. A destination entry and
                                           ' its temp file must therefore always share the same
                                           ' file name. NewArt, NewBOM, NewFolder and the final
                                           ' save build both from the same base name and number.
                                           If Not CopyPendingFile(AddOnlyKnownExtension(Path.Combine(stTempExportFolder, Path.GetFileName(m1)), ".xml"), m1, TaskConfigData.TypeXSLT.ArticleGlobal) Then blCopyOk = False
-                                          Return blCopyOk
-                                      End Function)
+                                      End Sub)
 
             'apply BOM XSLT if exist 
             For Each m As String In stFileTempBOM
@@ -462,10 +461,9 @@ Friend Class ClExportXml
 
 
             If Not stFileTempFolder Is Nothing Then
-                stFileTempFolder.ForEach(Function(m1)
+                stFileTempFolder.ForEach(Sub(m1)
                                              If Not CopyPendingFile(ePDMGatewayStandard2014.Talsaro.EPDM.Library.Tools.AddOnlyKnownExtension(Path.Combine(stTempExportFolder, Path.GetFileName(m1)), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension), m1, TaskConfigData.TypeXSLT.DossierGlobal) Then blCopyOk = False
-                                             Return blCopyOk
-                                         End Function)
+                                         End Sub)
             End If
 
             If Not blCopyOk Then ExportAllXMLInFinalFolder = False

@@ -235,7 +235,7 @@ Public Class ClImportGateway
                     ' CAS XML DETECTED
                     '******************************
                     If Not rsImportFile.ToLower.EndsWith(".xml") Then
-                        If Not _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Or Not File.Exists(If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT) Then
+                        If Not _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Or Not File.Exists(GetPathXSLT()) Then
                             Throw New Exception(ePDMGatewayStandard.mcmyCAD.Traduction2("msg033", "", "", "", "", "", ""))
                         Else
                             ' ON TRANSFORME LES ELEMENTS AVEC LE FICHIER XSLT from GED FORMATE
@@ -262,7 +262,7 @@ Public Class ClImportGateway
                                 '**********************************
                                 ' PROCES XLST TO GET XML WE NEED
                                 '*********************************
-                                Dim sXslPath As String = If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                                Dim sXslPath As String = GetPathXSLT()
                                 getFileLastVersion(0, sXslPath, _riedmVault)
                                 Dim prdouctsNode As XmlNode
                                 If File.Exists(sXslPath) Then
@@ -291,7 +291,7 @@ Public Class ClImportGateway
                         ' ON PEUT AVOIR APPELER EN MEME TEMPS LA FONCTION D'IMPORT DES CSV                    
                         If _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Then
                             Try
-                                Dim sXslPath As String = If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                                Dim sXslPath As String = GetPathXSLT()
                                 getFileLastVersion(0, sXslPath, _riedmVault)
                                 If System.IO.File.Exists(sXslPath) Then
                                     Dim sString As String = TransformXMLDocument(alxmlXML.oXml, sXslPath)
@@ -1605,7 +1605,7 @@ searchedcasenext:
             ' CAS XML DETECTED
             '******************************
             If Not rsImportFile.ToLower.EndsWith(".xml") Then
-                If Not _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Or Not File.Exists(If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT) Then
+                If Not _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Or Not File.Exists(GetPathXSLT()) Then
                     Throw New Exception(ePDMGatewayStandard.mcmyCAD.Traduction2("msg033", "", "", "", "", "", ""))
                 Else
                     ' ON TRANSFORME LES ELEMENTS AVEC LE FICHIER XSLT from GED FORMATE
@@ -1618,7 +1618,7 @@ searchedcasenext:
 
                 If _rtcmTaskConfigMng.Configuration.TaskImport_ApplyXSLT Then
                     Try
-                        Dim sXslPath As String = If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+                        Dim sXslPath As String = GetPathXSLT()
                         getFileLastVersion(0, sXslPath, _riedmVault)
                         If System.IO.File.Exists(sXslPath) Then
                             _alxmlARTICLEXML = New XmlManagement
@@ -1652,6 +1652,15 @@ searchedcasenext:
 
     End Function
 
+    ''' <summary>
+    ''' The import XSLT: a path stored with its drive (a file outside the vault) is used as it is,
+    ''' any other path is under the vault root.
+    ''' </summary>
+    Private Function GetPathXSLT() As String
+        Dim stPathXSLT As String = _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+        Return If(Path.GetPathRoot(stPathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & stPathXSLT
+    End Function
+
     Private Function TransformCSVImport(ByVal rssImportFilePath As String, ByRef sxmlRootNode As XmlNode) As XmlManagement
         Try
             Dim sxmlTypeActionNode As XmlNode
@@ -1679,7 +1688,7 @@ searchedcasenext:
             ' GET check if XLST exist
             '*********************************
 
-            Dim sXslPath As String = If(Path.GetPathRoot(_rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT).Length > 1, "", _riedmVault.RootFolderPath) & _rtcmTaskConfigMng.Configuration.TaskImport_PathXSLT
+            Dim sXslPath As String = GetPathXSLT()
             getFileLastVersion(0, sXslPath, _riedmVault)
             Dim prdouctsNode As XmlNode
 

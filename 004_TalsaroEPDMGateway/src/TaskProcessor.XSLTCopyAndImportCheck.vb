@@ -74,12 +74,13 @@ Partial Friend Class TaskProcessor
                     Me.ePDMGatewayStandard.myCAD_WriteInLog(vbTab & Me.ePDMGatewayStandard.mcmyCAD.Traduction2("msg180", "", "", "", "", "", ""), False) 'Exporting file...
                     ' Each transformed file keeps its own name in the destination folder; only the
                     ' folder of stDestPathXml is used here.
-                    If Me.ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, stFileName, Path.Combine(Path.GetDirectoryName(stDestPathXml), Path.GetFileName(stFileName))) = False Then
+                    Dim stCopiedPathXml As String = Path.Combine(Path.GetDirectoryName(stDestPathXml), Path.GetFileName(stFileName))
+                    If Me.ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, stFileName, stCopiedPathXml) = False Then
                         Throw New ApplicationException(vbTab & vbTab & Me.ePDMGatewayStandard.mcmyCAD.Traduction2("msg181", "", "", "", "", "", "") & stDestPathXml) 'Error while copying the file to destination folder -> 
                     End If
 
                     ' StartExe gets the copied file's path and runs once per transformed file.
-                    If SharedFunction.StartExe(Me._rtcmTaskConfigMng, Me.ePDMGatewayStandard, Path.GetDirectoryName(stDestPathXml), Path.Combine(Path.GetDirectoryName(stDestPathXml), Path.GetFileName(stFileName)), True) = False Then
+                    If SharedFunction.StartExe(Me._rtcmTaskConfigMng, Me.ePDMGatewayStandard, Path.GetDirectoryName(stDestPathXml), stCopiedPathXml, True) = False Then
                         Throw New ApplicationException(vbTab & vbTab & Me.ePDMGatewayStandard.mcmyCAD.Traduction2("msg181-1", "", "", "", "", "", ""))
                     End If
                 Next
