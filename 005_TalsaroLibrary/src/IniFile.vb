@@ -10,10 +10,15 @@ Public Class IniFile
     Private ReadOnly gProgramTrace As ILog = LogManager.GetLogger(MethodBase.GetCurrentMethod().DeclaringType.FullName)
 
     ''' <summary>
-    ''' The read buffer size in bytes, the scan limit when parsing, and the largest value length
-    ''' WriteValue accepts.
+    ''' The scan limit when parsing keys and sections, and the largest value length WriteValue
+    ''' accepts.
     ''' </summary>
     Private Const m_csi32VALUE_MAX_LENGTH As Integer = 2048
+    ''' <summary>
+    ''' The read buffer size in bytes: m_csi32VALUE_MAX_LENGTH characters of the ANSI code page
+    ''' plus the terminating zero.
+    ''' </summary>
+    Private Shared ReadOnly m_csi32READ_BUFFER_LENGTH As Integer = Encoding.Default.GetMaxByteCount(m_csi32VALUE_MAX_LENGTH) + 1
     ''' <summary>
     ''' Compared against the extension without its dot, after ToUpper.
     ''' </summary>
@@ -345,7 +350,7 @@ Public Class IniFile
             Throw New ArgumentNullException("", "v_ssValue Is Null")
         End If
 
-        ' The limit is the same 2048 used as the read buffer size.
+        ' The read buffer holds this many characters plus the terminating zero.
         If (v_ssValue.Length > m_csi32VALUE_MAX_LENGTH) Then
             gProgramTrace.Error( _
                 String.Format( _
@@ -504,9 +509,9 @@ Public Class IniFile
 
                 ' si32Length stays 0, so the result is every byte before the first zero, decoded
                 ' with the ANSI code page to match the "A" entry point. For example, bytes
-                ' 'o','n',0 return "on". If no zero turns up within 2048 bytes, the caller's
+                ' 'o','n',0 return "on". If no zero turns up within the buffer, the caller's
                 ' default is used.
-                For lsbIndex As Integer = 0 To m_csi32VALUE_MAX_LENGTH - 1
+                For lsbIndex As Integer = 0 To m_csi32READ_BUFFER_LENGTH - 1
                     If (lsbBuffer(lsbIndex) = 0) Then
                         ' we reach the last value
                         lssDefaultValue = Encoding.Default.GetString(lsbBuffer, si32Length, lsbIndex - si32Length)
@@ -633,7 +638,7 @@ Public Class IniFile
 
         ' The value is the bytes before the first zero. For example, "abc",0 returns "abc". A key
         ' present with an empty value returns "".
-        For lsbIndex As Integer = 0 To m_csi32VALUE_MAX_LENGTH - 1
+        For lsbIndex As Integer = 0 To m_csi32READ_BUFFER_LENGTH - 1
             If (lsbBuffer(lsbIndex) = 0) Then
                 ' we reach the last value
                 lssDefaultValue = Encoding.Default.GetString(lsbBuffer, si32Length, lsbIndex - si32Length)
@@ -663,7 +668,7 @@ Public Class IniFile
     End Function
 
     ''' <summary>
-    ''' Reads through GetPrivateProfileString into a 2048-byte unmanaged buffer and returns a
+    ''' Reads through GetPrivateProfileString into an m_csi32READ_BUFFER_LENGTH-byte unmanaged buffer and returns a
     ''' managed copy of the same size. The API's return count leaves out the terminating zero and
     ''' stays below the buffer size, so the byte at that index is always zero. Callers depend on
     ''' this to find where the data ends. API exceptions are logged and rethrown.
@@ -672,12 +677,12 @@ Public Class IniFile
                                 ByVal v_ssKeyName As String, _
                                 ByVal v_ssDefaultValue As String) As Byte()
 
-        Dim lsbBuffer(m_csi32VALUE_MAX_LENGTH - 1) As Byte
+        Dim lsbBuffer(m_csi32READ_BUFFER_LENGTH - 1) As Byte
         Dim lsipBuffer As IntPtr
         Dim lsi32Length As Integer
 
         ' set memory of read buffer to 0
-        For lsi32Index As Integer = 0 To m_csi32VALUE_MAX_LENGTH - 1
+        For lsi32Index As Integer = 0 To m_csi32READ_BUFFER_LENGTH - 1
             lsbBuffer(lsi32Index) = 0
         Next
 
@@ -692,7 +697,7 @@ Public Class IniFile
                                 v_ssKeyName, _
                                 v_ssDefaultValue, _
                                 lsipBuffer, _
-                                m_csi32VALUE_MAX_LENGTH, _
+                                m_csi32READ_BUFFER_LENGTH, _
                                 ssFileName)
             ' copy ptr to array
             Marshal.Copy(lsipBuffer, lsbBuffer, 0, lsi32Length)
