@@ -399,6 +399,8 @@ Public Class ucTaskTransformationXSLT
                     lviTmp.SubItems(1).Text = Me.swfcbClassArt.Text
                 ElseIf Me.swfcbTypeExport.SelectedIndex = 3 Then
                     lviTmp.SubItems(1).Text = Me.swfcbClassFolder.Text
+                Else
+                    lviTmp.SubItems(1).Text = ""
                 End If
 
                 If IO.File.Exists(Me.swftxtPathXslt.Text) AndAlso (ePDMGatewayStandard2014.Talsaro.EPDM.Library.Tools.EPDMGetExtension(Me.swftxtPathXslt.Text).ToLower = ".xslt" Or ePDMGatewayStandard2014.Talsaro.EPDM.Library.Tools.EPDMGetExtension(Me.swftxtPathXslt.Text).ToLower = ".xsl" Or ePDMGatewayStandard2014.Talsaro.EPDM.Library.Tools.EPDMGetExtension(Me.swftxtPathXslt.Text).ToLower = ".xlst") Then
