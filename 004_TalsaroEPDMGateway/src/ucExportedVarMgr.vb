@@ -503,11 +503,8 @@ Public Class ucExportedVarMgr
             index = lsvListView.SelectedItems(i).Index
             Dim litem As ListViewItem = lsvListView.SelectedItems(i)
             If otype = enmTypeVar.Folder Then
-                If enTypeFolder = enmTypeClass.Classe Then
-                    index = r_tgVariables.FindIndex(Function(m1 As TaskConfigData.ExportData) m1.FileType = litem.Text AndAlso m1.ERPField = litem.SubItems(1).Text AndAlso m1.EPDMVar = litem.SubItems(2).Text AndAlso m1.ClassArticle = stClassFolder)
-                Else
-                    index = r_tgVariables.FindIndex(Function(m1 As TaskConfigData.ExportData) m1.FileType = litem.Text AndAlso m1.ERPField = litem.SubItems(1).Text AndAlso m1.EPDMVar = litem.SubItems(2).Text AndAlso m1.ClassArticle = stClassFolder)
-                End If
+                ' Folder entries always hold stClassFolder, in both modes.
+                index = r_tgVariables.FindIndex(Function(m1 As TaskConfigData.ExportData) m1.FileType = litem.Text AndAlso m1.ERPField = litem.SubItems(1).Text AndAlso m1.EPDMVar = litem.SubItems(2).Text AndAlso m1.ClassArticle = stClassFolder)
             Else
                 If (otype = enmTypeVar.Article OrElse otype = enmTypeVar.BOMHeader OrElse otype = enmTypeVar.BOMComponant) AndAlso enTypeArticle = enmTypeClass.Classe Then
                     index = r_tgVariables.FindIndex(Function(m1 As TaskConfigData.ExportData) m1.FileType = litem.Text AndAlso m1.ERPField = litem.SubItems(1).Text AndAlso m1.EPDMVar = litem.SubItems(2).Text AndAlso m1.ClassArticle = stClassArticle)
