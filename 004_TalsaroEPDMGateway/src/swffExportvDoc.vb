@@ -1078,21 +1078,17 @@ Friend Class swffExportvDoc
 
     Public Function GetNodeByFullPath(treeView As System.Windows.Forms.TreeView, fullPath As String) As System.Windows.Forms.TreeNode
         ' Compares the FullPath of nodes at any depth. The first node in search order is returned.
-        Dim found As New List(Of Windows.Forms.TreeNode)
-        CollectNodesByFullPath(treeView.Nodes, fullPath, found)
-        Dim nodeList As Windows.Forms.TreeNode() = found.ToArray()
-        If nodeList.Count() > 0 Then
-            Return nodeList(0)
-        End If
-        Return Nothing
+        Return FindNodeByFullPath(treeView.Nodes, fullPath)
     End Function
 
-    Private Sub CollectNodesByFullPath(ByVal nodes As System.Windows.Forms.TreeNodeCollection, ByVal fullPath As String, ByVal found As List(Of Windows.Forms.TreeNode))
+    Private Function FindNodeByFullPath(ByVal nodes As System.Windows.Forms.TreeNodeCollection, ByVal fullPath As String) As System.Windows.Forms.TreeNode
         For Each node As System.Windows.Forms.TreeNode In nodes
-            If node.FullPath = fullPath Then found.Add(node)
-            CollectNodesByFullPath(node.Nodes, fullPath, found)
+            If node.FullPath = fullPath Then Return node
+            Dim found As System.Windows.Forms.TreeNode = FindNodeByFullPath(node.Nodes, fullPath)
+            If found IsNot Nothing Then Return found
         Next
-    End Sub
+        Return Nothing
+    End Function
 
     Private Function AddAllNodeCorresponding(ByVal stSearch As String) As Boolean
         If stSearch = "*" Then
