@@ -334,7 +334,7 @@ step03:
     End Sub
 
 
-    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker
+    Private WithEvents BackgroundWorker1 As New System.ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
     Private Sub LoadDataBackground()
         BackgroundWorker1.RunWorkerAsync()
     End Sub
@@ -484,7 +484,6 @@ step03:
         Try
             ' While loading is still running, nothing is saved and the command is not cancelled.
             If BackgroundWorker1.IsBusy = True Then
-                BackgroundWorker1.WorkerSupportsCancellation = True
                 BackgroundWorker1.CancelAsync()
                 Exit Sub
             End If
