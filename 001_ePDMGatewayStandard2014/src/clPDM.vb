@@ -364,7 +364,7 @@ Public Class clPDM
             ' ignoring case.
             ' Outside paths are created on disk; inside paths go through the vault API, so the
             ' folders are added to the vault as well.
-            If (stPath.ToLower & "\").Contains(VaultPath & "\") = False Then
+            If Talsaro.EPDM.Library.Tools.IsPathInFolder(stPath, VaultPath) = False Then
 
                 If Directory.Exists(stPath) Then
                     Return True

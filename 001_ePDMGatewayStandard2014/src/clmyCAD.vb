@@ -993,7 +993,7 @@ Public Class clmyCAD
         ' disk.
         If IO.File.Exists(stTempPath) Then
             'Verifie if the destination is in the Vault
-            If (stDestPath.ToLower & "\").Contains(ovault.RootFolderPath.ToLower & "\") Then
+            If Talsaro.EPDM.Library.Tools.IsPathInFolder(stDestPath, ovault.RootFolderPath) Then
                 'The fiel is already in the vault in the good directory
                 If CopyFileToVault(ovault, stDestPath, stTempPath) Then
                     my_Standard.myCAD_WriteInLog(vbTab & vbTab & stMsg & ": " & Traduction2("msg187", "", "", "", "", "", ""), False)
@@ -1157,7 +1157,7 @@ Public Class clmyCAD
             Dim stRacine As String = edmVault.RootFolderPath.ToLower
             ' The root followed by "\" is searched anywhere in the lowercased path, not only at
             ' its start.
-            If (stPath.ToLower & "\").Contains(stRacine & "\") = False Then
+            If Talsaro.EPDM.Library.Tools.IsPathInFolder(stPath, stRacine) = False Then
                 'Path outside of the vault
                 If IO.Directory.Exists(stPath) Then
                     Return True

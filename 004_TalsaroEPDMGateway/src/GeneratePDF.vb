@@ -612,7 +612,7 @@ Friend Class GeneratePDF
         Dim bExist As Boolean = IO.Directory.Exists(sDirPdfComputedPath)
         ' Whether the target is in the vault is decided by a case-insensitive substring test
         ' against the vault root path followed by "\".
-        Dim bIsPdfInVault As Boolean = (sDirPdfComputedPath.ToLower & "\").Contains(_riedmOnCmdVault.RootFolderPath.ToLower & "\")
+        Dim bIsPdfInVault As Boolean = Tools.IsPathInFolder(sDirPdfComputedPath, _riedmOnCmdVault.RootFolderPath)
         Dim bRet As Boolean
         Dim iedmFilePDF As IEdmFile6
         Dim iedmFolderPDF As IEdmFolder6

@@ -948,7 +948,7 @@ Public Class Article
                 'Check if file exist
                 Dim sttmp As String = IO.Path.Combine(stPdfpath, stPDFFileName)
                 ' Uses the same vault-or-disk existence rule as for 2D PDFs.
-                If (stPdfpath.ToUpper & "\").Contains(_oArticle._riedmVault.RootFolderPath.ToUpper & "\") Then
+                If Tools.IsPathInFolder(stPdfpath, _oArticle._riedmVault.RootFolderPath) Then
                     Try
                         Dim pdfEpdm As Global.EPDM.Interop.epdm.IEdmFile5 = _oArticle._riedmVault.GetFileFromPath(sttmp, Nothing)
 
@@ -1029,7 +1029,7 @@ Public Class Article
                         ' A path under the vault root counts only if the vault holds the file; any
                         ' other path is checked on disk. Lookup errors are swallowed and leave the
                         ' PDF out.
-                        If (pdfPath.ToUpper & "\").Contains(_oArticle._riedmVault.RootFolderPath.ToUpper & "\") Then
+                        If Tools.IsPathInFolder(pdfPath, _oArticle._riedmVault.RootFolderPath) Then
                             Try
                                 Dim pdfEpdm As Global.EPDM.Interop.epdm.IEdmFile5 = _oArticle._riedmVault.GetFileFromPath(stPathPdf, Nothing)
 
@@ -1060,7 +1060,7 @@ Public Class Article
                             pdf.SourceFormat = "2D"
                             'Check if file exist
                             Dim stPathPdf As String = IO.Path.Combine(pdfPath, stpdfName)
-                            If (pdfPath.ToUpper & "\").Contains(_oArticle._riedmVault.RootFolderPath.ToUpper & "\") Then
+                            If Tools.IsPathInFolder(pdfPath, _oArticle._riedmVault.RootFolderPath) Then
                                 Try
                                     Dim pdfEpdm As Global.EPDM.Interop.epdm.IEdmFile5 = _oArticle._riedmVault.GetFileFromPath(stPathPdf, Nothing)
 

@@ -335,7 +335,7 @@ Namespace Talsaro.EPDM.Library
                         ' without case, is checked through the vault. Any other folder is checked
                         ' on disk. A lookup error counts as not found, so that PDF is silently left
                         ' out.
-                        If (PDFFolder.ToUpper & "\").Contains(Me._riedmVault.RootFolderPath.ToUpper & "\") Then 'PDF  in Vault 
+                        If Tools.IsPathInFolder(PDFFolder, Me._riedmVault.RootFolderPath) Then 'PDF  in Vault 
 
                             Try
                                 If Me._riedmVault.GetFileFromPath(strPathFil, Nothing) IsNot Nothing Then
@@ -367,7 +367,7 @@ Namespace Talsaro.EPDM.Library
 
                             Dim strPathFil As String = IO.Path.Combine(PDFFolder, PDFName)
 
-                            If (PDFFolder.ToUpper & "\").Contains(Me._riedmVault.RootFolderPath.ToUpper & "\") Then 'PDF  in Vault 
+                            If Tools.IsPathInFolder(PDFFolder, Me._riedmVault.RootFolderPath) Then 'PDF  in Vault 
 
                                 Try
                                     If Me._riedmVault.GetFileFromPath(strPathFil, Nothing) IsNot Nothing Then
@@ -425,7 +425,7 @@ Namespace Talsaro.EPDM.Library
 
                 Dim strPathFil As String = IO.Path.Combine(PDFFolder, PDFName)
 
-                If (PDFFolder.ToUpper & "\").Contains(Me._riedmVault.RootFolderPath.ToUpper & "\") Then 'PDF  in Vault 
+                If Tools.IsPathInFolder(PDFFolder, Me._riedmVault.RootFolderPath) Then 'PDF  in Vault 
 
                     Try
                         If Me._riedmVault.GetFileFromPath(strPathFil, Nothing) IsNot Nothing Then

@@ -36,6 +36,15 @@ Namespace Talsaro.EPDM.Library
         End Function
 
         ''' <summary>
+        ''' True when stPath holds stFolder followed by "\" or at its end, case ignored, so a sibling
+        ''' whose name starts with the folder's is outside: with "C:\Vault", "C:\Vault\PDF" is in and
+        ''' "C:\Vault-out" is not.
+        ''' </summary>
+        Public Function IsPathInFolder(ByVal stPath As String, ByVal stFolder As String) As Boolean
+            Return (stPath.ToUpper & "\").Contains(stFolder.ToUpper & "\")
+        End Function
+
+        ''' <summary>
         ''' True for the patterns that stand for every file type: "*.*", "*" and "%".
         ''' </summary>
         Public Function IndentifyWildcard(ByVal stExtension As String) As Boolean
