@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 Public Class TraceTests
-    ' 003 configures its logging through Trace: the configuration file named is found beside the
+    ' GetFile configures its logging through Trace: the configuration file named is found beside the
     ' calling assembly and log4net is configured from it.
     <Fact>
     Public Sub Initialize_FindsTheNamedConfigBesideTheCaller()
