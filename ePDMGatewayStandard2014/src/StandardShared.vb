@@ -16,7 +16,6 @@ Public MustInherit Class StandardShared
     Public Function myCAD_WriteInLog(stValue As String, Optional OnSameLine As Boolean = False) As Boolean
         Try
             If pLogFile Is Nothing Then
-                Dim callingAsm As System.Reflection.Assembly = System.Reflection.Assembly.GetCallingAssembly()
                 pLogFile = CreateLogFile("LogAuto-PDMGateway", "", 5, False, False)
             End If
             If OnSameLine Then
@@ -35,7 +34,6 @@ Public MustInherit Class StandardShared
         Try
             Dim blCreated As Boolean = False
             If _pLogPassed Is Nothing Then
-                Dim callingAsm As System.Reflection.Assembly = System.Reflection.Assembly.GetCallingAssembly()
                 _pLogPassed = CreateLogFile("LogAuto-PDM.Gateway", "", 5, True, False)
                 blCreated = True
             End If

@@ -1192,7 +1192,7 @@ Public Class clmyCAD
             Dim stChemin2 As String = ""
             Dim stSubDir() As String = stPath.Split("\")
             Dim blFolderInVault As Boolean = False
-            Dim _ovault As EPDM.Interop.epdm.IEdmFolder5 = Nothing
+            Dim currentFolder As EPDM.Interop.epdm.IEdmFolder5 = Nothing
             Dim folder As EPDM.Interop.epdm.EdmFolderData
             Dim fold As EPDM.Interop.epdm.IEdmFolder5
             ' The whole path already existing ends the method early. Otherwise each level from the
@@ -1209,16 +1209,16 @@ Public Class clmyCAD
                     If fold Is Nothing = True Then
                         ' A missing level before any parent folder has been found cannot be
                         ' created, so the method returns False.
-                        If _ovault Is Nothing = False Then
+                        If currentFolder Is Nothing = False Then
                             Try
-                                _ovault = _ovault.AddFolder(0, subDir, folder)
+                                currentFolder = currentFolder.AddFolder(0, subDir, folder)
                                 Continue For
                             Catch ex As Exception
                                 ' If AddFolder fails, the folder is looked up again in case it now
                                 ' exists. If it is still missing, the error goes to the outer
                                 ' handler, which logs it and returns False.
-                                _ovault = edmVault.GetFolderFromPath(stChemin2)
-                                If _ovault Is Nothing Then
+                                currentFolder = edmVault.GetFolderFromPath(stChemin2)
+                                If currentFolder Is Nothing Then
                                     Throw ex
                                 End If
                                 Continue For
@@ -1227,9 +1227,9 @@ Public Class clmyCAD
                             Return False
                         End If
                     End If
-                    ' Continue For after AddFolder skips this line, so _ovault keeps the newly
+                    ' Continue For after AddFolder skips this line, so currentFolder keeps the newly
                     ' added folder as parent for the next level.
-                    _ovault = fold
+                    currentFolder = fold
                 End If
             Next
             Return True
@@ -2175,7 +2175,7 @@ Search:
                     Return mcIO.ReplaceSpecialFolderToPath(Value)
                 End If
             Else
-                Value = CType(xmlSubNode2.InnerText, String)
+                Value = xmlSubNode2.InnerText
             End If
             Return mcIO.ReplaceSpecialFolderToPath(Value)
         Catch ex As Exception
@@ -2782,7 +2782,7 @@ ContextMenuStrip:
 Translate:
             Select Case oControlParent.GetType.Name
                 Case "UserPanel"
-                    CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & oControlParent.Name & ".Text", CType(oControlParent, System.Windows.Forms.Control).Text)
+                    CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & oControlParent.Name & ".Text", oControlParent.Text)
                 Case "TabControl"
                     Dim oTabControl As System.Windows.Forms.TabControl = oControlParent
                     Dim oControl As System.Windows.Forms.Control
@@ -2892,7 +2892,7 @@ ContextMenuStrip:
 Translate:
             Select Case oControlParent.GetType.Name
                 Case "UserPanel"
-                    CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & oControlParent.Name & ".Text", CType(oControlParent, System.Windows.Forms.Control).Text)
+                    CreateNLSNode(xmlDoc, xmlTranslations, stFormName & "." & oControlParent.Name & ".Text", oControlParent.Text)
                 Case "TabControl"
                     Dim oTabControl As System.Windows.Forms.TabControl = oControlParent
                     Dim oControl As System.Windows.Forms.Control

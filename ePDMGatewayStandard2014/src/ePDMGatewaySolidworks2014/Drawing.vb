@@ -131,7 +131,7 @@ Public Class Drawing
                         intDocType = Global.SolidWorks.Interop.swconst.swDocumentTypes_e.swDocASSEMBLY
                 End Select
 
-                swREfDraw = g_swApp.OpenDoc6(stRefDraw, intDocType, 1, stRefConfig, intOpenDocErrors, intOpenDocWarnings)
+                swREfDraw = g_swApp.OpenDoc6(stRefDraw, intDocType, Global.SolidWorks.Interop.swconst.swOpenDocOptions_e.swOpenDocOptions_Silent, stRefConfig, intOpenDocErrors, intOpenDocWarnings)
 
             End If
 
@@ -159,22 +159,22 @@ Public Class Drawing
     Public Function GetReferencedDrawDocument(ByVal g_swApp As Global.SolidWorks.Interop.sldworks.SldWorks, ByVal swDraw As Global.SolidWorks.Interop.sldworks.DrawingDoc, ByRef stConfiguration As String) As Global.SolidWorks.Interop.sldworks.ModelDoc2
         Dim swREfDraw As Global.SolidWorks.Interop.sldworks.ModelDoc2
 
-        Dim stView As Global.SolidWorks.Interop.sldworks.View
+        Dim swView As Global.SolidWorks.Interop.sldworks.View
 
         Try
             ' The first view returned is the sheet itself, so the next one is the first real
             ' drawing view on the active sheet. Only that view is used.
-            stView = CType(swDraw.GetFirstView(), Global.SolidWorks.Interop.sldworks.View)
-            stView = CType(stView.GetNextView(), Global.SolidWorks.Interop.sldworks.View)
+            swView = CType(swDraw.GetFirstView(), Global.SolidWorks.Interop.sldworks.View)
+            swView = CType(swView.GetNextView(), Global.SolidWorks.Interop.sldworks.View)
 
-            If stView Is Nothing Then Return Nothing
+            If swView Is Nothing Then Return Nothing
 
-            swREfDraw = GetReferencedViewDocument(g_swApp, stView)
+            swREfDraw = GetReferencedViewDocument(g_swApp, swView)
 
             If Not swREfDraw Is Nothing Then
                 ' stConfiguration is only written when a document was found; otherwise it keeps
                 ' the caller's value.
-                stConfiguration = stView.ReferencedConfiguration
+                stConfiguration = swView.ReferencedConfiguration
                 Return swREfDraw
             End If
 

@@ -22,8 +22,8 @@ Public Class SolidWorksResponding
     Private myProcessSldWorks As Process
     Private ProcessThreadSW As Thread
     Private swApp As SldWorks
-    Private dblMemoryVrBefore As Double
     Private dblMemoryPhBefore As Double
+    Private dblMemoryVrBefore As Double
     Private intNumberNoReponse As Integer
     Private intNumberNoMemoryChange As Integer
     Private oProcessSW As Process
@@ -93,14 +93,13 @@ Public Class SolidWorksResponding
 
             If Not (oProcessSW Is Nothing) Then
                 oProcessSW.Refresh()
-                ' As named here, Vr holds the peak working set and Ph the virtual size. Both must
-                ' match the previous tick to count as stalled.
-                Dim dblMemoryVrNow As Double = oProcessSW.PeakWorkingSet64
-                Dim dblMemoryPhNow As Double = oProcessSW.VirtualMemorySize64
+                ' Both sizes must match the previous tick to count as stalled.
+                Dim dblMemoryPhNow As Double = oProcessSW.PeakWorkingSet64
+                Dim dblMemoryVrNow As Double = oProcessSW.VirtualMemorySize64
 
                 blResponding = oProcessSW.Responding
 
-                If dblMemoryVrBefore = dblMemoryVrNow AndAlso dblMemoryPhBefore = dblMemoryPhNow Then
+                If dblMemoryPhBefore = dblMemoryPhNow AndAlso dblMemoryVrBefore = dblMemoryVrNow Then
                     Me.myCAD_WriteInLog("SolidWorks Memory stopped, SolidWorks Process force close", False)
                     ' Unchanged memory together with no response kills at once. If the process
                     ' still responds, the kill comes on the third unchanged check in a row.
@@ -119,8 +118,8 @@ Public Class SolidWorksResponding
                     intNumberNoMemoryChange = 0
                 End If
                 ' Saved after the comparison so the next tick compares against this one.
-                dblMemoryVrBefore = dblMemoryVrNow
                 dblMemoryPhBefore = dblMemoryPhNow
+                dblMemoryVrBefore = dblMemoryVrNow
             End If
         Catch ex As Exception
         End Try
@@ -215,11 +214,11 @@ Friend NotInheritable Class SwResponding
     ''' </summary>
     Public Sub CheckSWState()
         Try
-            Dim blFullScreen As Boolean
+            Dim blVisible As Boolean
 
             blResponding = False
             ' The value read is unused. The call only has to return.
-            blFullScreen = swApp.Visible
+            blVisible = swApp.Visible
             blResponding = True
         Catch ex As Exception
         End Try
