@@ -1550,7 +1550,7 @@ Public Class Addins_ePDMGateway
             epdmGatewayStandard.CreateLogFile("PDM Gateway", "")
             'cas particulier version windows : suppression des fichiers source aprés export
             If rtcmTaskConfigMng.Configuration.TaskExportDoc_Exportvdoc = True AndAlso
-               rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = 1 Then
+               rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = enuVdocAction.ExportDataSheet Then
                 epdmGatewayStandard.myCAD_WriteInLog(epdmGatewayStandard.mcmyCAD.Traduction2("msg283"))
                 epdmGatewayStandard.myCAD_WriteInLog("")
                 epdmGatewayStandard.myCAD_WriteInLog(riedmtiTaskInstance.GetValEx("Notification_logs"))
@@ -1932,7 +1932,6 @@ Public Class Addins_ePDMGateway
                             iedmf5ToDrawingReference = _riedmOnCmdVault.GetObject(EdmObjectType.EdmObject_File, CInt(FileList.EpdmFileID))
                             iedmfFolderDrw = _riedmOnCmdVault.GetObject(EdmObjectType.EdmObject_Folder, CInt(FileList.ParentFolderID))
 
-                            Dim inversion As Integer = CInt(FileList.version)
                         If Not iedmf5ToDrawingReference Is Nothing AndAlso Not iedmfFolderDrw Is Nothing Then
                             _gliedmFilesAndParents.Add(New FileAndParent(iedmf5ToDrawingReference, iedmfFolderDrw))
                         End If
@@ -2737,8 +2736,8 @@ Public Class Addins_ePDMGateway
             ser.Serialize(mwriter, _gliedmFiles4Version)
             mwriter.Flush()
             mstream.Position = 0
-            Dim toString As System.IO.TextReader = New System.IO.StreamReader(mstream)
-            Dim strFileAndFolder As String = toString.ReadToEnd()
+            Dim mreader As System.IO.TextReader = New System.IO.StreamReader(mstream)
+            Dim strFileAndFolder As String = mreader.ReadToEnd()
             ' The XML list stored here is read back in the task host by GetVersionToppoData.
             ' FileAndParentID's property names define its element names.
             otaskInstance.SetValEx("FileAndParentID", strFileAndFolder)

@@ -296,21 +296,20 @@ Friend Class ClDependencies
         Dim stExt As String = LCase(System.IO.Path.GetExtension(stpath))
 
         Select Case stExt
-            ' The literals 0, 4 and 8 equal eIcons.Part, eIcons.Assembly and eIcons.Drawing.
             Case ".sldprt"
-                Return 0
+                Return eIcons.Part
             Case ".prtdot"
-                Return 0
+                Return eIcons.Part
             Case ".prt"
-                Return 0
+                Return eIcons.Part
             Case ".sldasm"
-                Return 4
+                Return eIcons.Assembly
             Case ".asmdot"
-                Return 4
+                Return eIcons.Assembly
             Case ".slddrw"
-                Return 8
+                Return eIcons.Drawing
             Case ".drwdot"
-                Return 8
+                Return eIcons.Drawing
             Case ".easm"
                 Return eIcons.EASM
             Case ".eprt"

@@ -541,7 +541,7 @@ Public Class ClImportGateway
                     iedmSearch5.FindFiles = True
                     iedmSearch5.FindFolders = False
                     iedmSearch5.FileName = sSearchString
-                    iedmSearch5.SetToken(CType(2, EdmSearchToken), False)
+                    iedmSearch5.SetToken(EdmSearchToken.Edmstok_FindFolders, False)
 
                     ' ON AJOUTE LE CRITERE DE RECHERCHE QU'IL NOUS MANQUE
                     Dim stSearchPropriétés As String = String.Empty
@@ -1175,9 +1175,9 @@ searchedcasenext:
                     If vFileToAdd.IsLocked Then
                         AddErrorLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg064", "", "", "", "", "", "") & vFileToAdd.Name)
                         If _rtcmTaskConfigMng.Configuration.TaskImport_CheckInReplace Then
-                            vFileToAdd.UnlockFile(0, "PDM Gateway import", 108, Nothing)
+                            vFileToAdd.UnlockFile(0, "PDM Gateway import", ECheckinOption.ECheckin_ReplaceLocal + ECheckinOption.ECheckin_SameState, Nothing)
                         Else
-                            vFileToAdd.UnlockFile(0, "PDM Gateway import", 44, Nothing)
+                            vFileToAdd.UnlockFile(0, "PDM Gateway import", ECheckinOption.ECheckin_SameState, Nothing)
                         End If
 
                     End If
@@ -1518,7 +1518,7 @@ searchedcasenext:
             '**************************************************************************
             Try
                 ePDMGatewayStandard.myCAD_WriteInLog(vbTab & ePDMGatewayStandard.mcmyCAD.Traduction2("msg064", "", "", "", "", "", "") & edmFile.Name, False)
-                edmFile.UnlockFile(0, "PDM Gateway import", 44, Nothing)
+                edmFile.UnlockFile(0, "PDM Gateway import", ECheckinOption.ECheckin_SameState, Nothing)
             Catch ex As Exception
                 ePDMGatewayStandard.myCAD_WriteInLog(vbTab & ePDMGatewayStandard.mcmyCAD.Traduction2("msg065", "", "", "", "", "", "") & ex.Message, False)
                 Return False
@@ -2067,7 +2067,7 @@ searchedcasenext:
             iedmSearch5.FindFiles = True
             iedmSearch5.FindFolders = False
             iedmSearch5.FileName = sSearchString
-            iedmSearch5.SetToken(CType(2, EdmSearchToken), False)
+            iedmSearch5.SetToken(EdmSearchToken.Edmstok_FindFolders, False)
 
 
             '*****************************************
@@ -2452,15 +2452,15 @@ searchedcase1_1:
 
             sqlDtReader = sqlRequest.ExecuteReader()
 
-            Dim iLongTest As Int64 = CInt(0)
+            Dim iLongTest As Int64 = 0
             Dim stCacheTextValue As String
 
             If VarValue.Length > 64 Then
                 stCacheTextValue = VarValue.Substring(0, 63)
-                iLongTest = CInt(1)
+                iLongTest = 1
             Else
                 stCacheTextValue = VarValue
-                iLongTest = CInt(0)
+                iLongTest = 0
             End If
 
             If sqlDtReader.HasRows Then

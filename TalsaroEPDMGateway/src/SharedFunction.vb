@@ -9,9 +9,9 @@ Friend NotInheritable Class SharedFunction
             ' A disabled launch, or a mode that does not apply to this call, returns True, so not
             ' launching never counts as a failure.
             If _rtcmTaskConfigMng.Configuration.MigrationStartExe Then
-                ' Mode 0 launches once per exported file (Filemode True), and OneAtEnd launches
+                ' ForEachGeneratedFile launches once per exported file (Filemode True), and OneAtEnd launches
                 ' once when Filemode is False.
-                If _rtcmTaskConfigMng.Configuration.MigrationStartExeType = 0 Then
+                If _rtcmTaskConfigMng.Configuration.MigrationStartExeType = Gateway.TaskConfigData.enmStartExe.ForEachGeneratedFile Then
                     If Filemode Then
                         Return LaunchExe(_rtcmTaskConfigMng, ePDMGatewayStandard, stPathExport, pathFile)
                     End If

@@ -54,7 +54,7 @@ Partial Friend Class TaskProcessor
 
             ' These early exits return before registration in r_glepdmBoms, so leaves never appear
             ' there; their header and article are already recorded.
-            If glEpdmBomChilds.Count = 0 AndAlso v_aepdmBom.Epdmfile.ObjectType = 1 Then
+            If glEpdmBomChilds.Count = 0 AndAlso v_aepdmBom.Epdmfile.ObjectType = EdmObjectType.EdmObject_File Then
 
                 Return True
 
@@ -62,7 +62,7 @@ Partial Friend Class TaskProcessor
             ElseIf Path.GetExtension(v_aepdmBom.Epdmfile.Name).ToLower = ".sldprt" Then
                 Dim bReference As Boolean = False
                 For Each ref1 As Object In glEpdmBomChilds
-                    If ref1.FileType = CType(1, EdmFileType) Or ref1.FileType = CType(2, EdmFileType) Then
+                    If ref1.FileType = EdmFileType.EdmFileType_PartDrawing Or ref1.FileType = EdmFileType.EdmFileType_Drawing Then
                         bReference = True
                         Exit For
                     End If
@@ -117,7 +117,7 @@ Partial Friend Class TaskProcessor
                         RefFileName = ""
                         ' A missing value here is logged and aborts the whole level through the
                         ' outer handler.
-                        lpEdmBomCell.GetVar(0, CType(1, EdmBomColumnType), RefVarFileID, RefVarName, RefFileName, resolved)
+                        lpEdmBomCell.GetVar(0, EdmBomColumnType.EdmBomColumn_FileName, RefVarFileID, RefVarName, RefFileName, resolved)
                         If RefVarFileID Is Nothing Then
                             ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg127"), False)
                             ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg128"), False)
@@ -131,7 +131,7 @@ Partial Friend Class TaskProcessor
                         RefVarFileID = Nothing
                         RefVarName = Nothing
                         RefconfigurationName = ""
-                        lpEdmBomCell.GetVar(0, CType(21, EdmBomColumnType), RefVarFileID, RefVarName, RefconfigurationName, resolved)
+                        lpEdmBomCell.GetVar(0, EdmBomColumnType.EdmBomColumn_Configuration, RefVarFileID, RefVarName, RefconfigurationName, resolved)
                         If RefVarFileID Is Nothing Then
                             ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg130"), False)
                             ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg128"), False)
@@ -141,7 +141,7 @@ Partial Friend Class TaskProcessor
                         RefconfigurationName = DirectCast(RefVarFileID, String)
 
                         'rcount
-                        lpEdmBomCell.GetVar(0, CType(11, EdmBomColumnType), RefVarFileID, RefVarName, "", resolved)
+                        lpEdmBomCell.GetVar(0, EdmBomColumnType.EdmBomColumn_Quantity, RefVarFileID, RefVarName, "", resolved)
                         If RefVarFileID Is Nothing Then
                             ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg132"), False)
                             ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg128"), False)
@@ -182,7 +182,7 @@ Partial Friend Class TaskProcessor
 
                             If oEdmFile Is Nothing Then
 
-                                lpEdmBomCell.GetVar(0, CType(23, EdmBomColumnType), RefVarFileID, RefVarName, "", resolved)
+                                lpEdmBomCell.GetVar(0, EdmBomColumnType.EdmBomColumn_ID, RefVarFileID, RefVarName, "", resolved)
                                 If Not RefVarFileID Is Nothing Then
                                     oEdmFile = CType(_riedmVault.GetObject(EdmObjectType.EdmObject_File, RefVarFileID), IEdmFile6)
                                     oEdmFolder5 = _riedmVault.GetFolderFromPath(Path.GetDirectoryName(lpEdmBomCell.GetPathName))
@@ -507,7 +507,7 @@ Partial Friend Class TaskProcessor
 
             ' An exception on a file of this type is logged and reported as success, so the caller
             ' goes on. Rows added before the exception stay in glItemList.
-            If CType(v_aepdmBom.Epdmfile, IEdmFile8).FileType = CType(2, EdmFileType) Then
+            If CType(v_aepdmBom.Epdmfile, IEdmFile8).FileType = EdmFileType.EdmFileType_Drawing Then
                 ePDMGatewayStandard.myCAD_WriteInLog(v_aepdmBom.Epdmfile.Name & ePDMGatewayStandard.mcmyCAD.Traduction("msg257"), False)
 
                 Return True

@@ -62,7 +62,7 @@ Friend Partial Class TaskProcessor
         Catch ex As Exception
             ' The message is logged and not rethrown. The scan stops at the failing entry, and the
             ' entries gathered before it are still returned.
-            DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
+            ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
         End Try
 
         Return _rglFilesAndParents
@@ -90,7 +90,7 @@ Friend Partial Class TaskProcessor
             Next
 
         Catch ex As Exception
-            DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
+            ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction("ExportMessage08", "", "", "", "", "") & " : " & ex.Message, False)
         End Try
 
         Return _rglFilesAndParents
@@ -123,7 +123,7 @@ Friend Partial Class TaskProcessor
                         If IsPartContainCutList(file8, r_aepdmBom.EpdmParentFolder) Then
                             ' Format(1, "#000") gives "001", so the cut list rows get position
                             ' "001/1".
-                            ExtractCutList(r_aepdmBom, False, Format(1, "#000").ToString + "/" + 1.ToString, "1", ListVariablePDF, 1)
+                            ExtractCutList(r_aepdmBom, False, Format(1, "#000") + "/" + 1.ToString, "1", ListVariablePDF, 1)
                         End If
                     End If
                     ' Cut list rows are already in r_aepdmBom here. The BOM is added once after
@@ -137,7 +137,7 @@ Friend Partial Class TaskProcessor
                     If System.IO.Path.GetExtension(System.IO.Path.GetExtension(r_aepdmBom.Epdmfile.Name.ToUpper)).Contains("PRT") Then
                         file8 = r_aepdmBom.Epdmfile
                         If IsPartContainCutList(file8, r_aepdmBom.EpdmParentFolder) Then
-                            ExtractCutList(r_aepdmBom, False, Format(1, "#000").ToString + "/" + 1.ToString, "1", ListVariablePDF, 1)
+                            ExtractCutList(r_aepdmBom, False, Format(1, "#000") + "/" + 1.ToString, "1", ListVariablePDF, 1)
 
                             ' In first-level mode the part's cut-list BOM is added before
                             ' BomExtractionFirstLevel. That call gets r_glepdmBoms itself.
@@ -152,14 +152,14 @@ Friend Partial Class TaskProcessor
                     Return BomExtractionFirstLevel(oProcessArticle, r_aepdmBom, True, "", r_glepdmBoms, ListVariablePDF, 1, intQuantityFantome)
                 End If
             Else
-                DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg157", "", "", "", "", "", ""), False)
+                ePDMGatewayStandard.myCAD_WriteInLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg157", "", "", "", "", "", ""), False)
                 ' Skipping an item counts as success, so the caller carries on.
                 Return True
             End If
 
         Catch ex As Exception
-            DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteInLog("Error in ExtractBoms", False)
-            DirectCast(ePDMGatewayStandard, StandardShared).myCAD_WriteErrInLog(ex, Err)
+            ePDMGatewayStandard.myCAD_WriteInLog("Error in ExtractBoms", False)
+            ePDMGatewayStandard.myCAD_WriteErrInLog(ex, Err)
             Return False
         Finally
             ' FieldHeader is cleared on every exit, including the early Returns and the error

@@ -359,25 +359,25 @@ Partial Friend Class TaskProcessor
             If _rtcmTaskConfigMng.Configuration.PDFExportInFolder Or _rtcmTaskConfigMng.Configuration.PDFExport3D_PDFExportInFolder Then 'copy pdf file in folder 
                 Dim _rieFile As IEdmFile5
                 Dim _rieParentFolder As IEdmFolder5
-                Dim _lnrvc2ArticleAttributs As FieldConverter2
+                Dim _fc2ArticleAttributs As FieldConverter2
                 ' If _glBoms is empty or its last entry is Nothing, the last article is used.
                 ' With no articles either, the index throws and the method returns False.
                 If Not (_glBoms.Count = 0 OrElse _glBoms(_glBoms.Count - 1) Is Nothing) Then
                     _rieFile = _glBoms(_glBoms.Count - 1).Epdmfile
                     _rieParentFolder = _glBoms(_glBoms.Count - 1).EpdmParentFolder
-                    _lnrvc2ArticleAttributs = New FieldConverter2(_rieFile, _rieParentFolder, _glBoms(_glBoms.Count - 1).Configuration, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, ldCurrentTime)
+                    _fc2ArticleAttributs = New FieldConverter2(_rieFile, _rieParentFolder, _glBoms(_glBoms.Count - 1).Configuration, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, ldCurrentTime)
                 Else
                     _rieFile = processArticle._glArticles(processArticle._glArticles.Count - 1).Epdmfile
                     _rieParentFolder = processArticle._glArticles(processArticle._glArticles.Count - 1).EpdmParentFolder
-                    _lnrvc2ArticleAttributs = New FieldConverter2(_rieFile, _rieParentFolder, processArticle._glArticles(processArticle._glArticles.Count - 1).InfoConfiguration, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, ldCurrentTime)
+                    _fc2ArticleAttributs = New FieldConverter2(_rieFile, _rieParentFolder, processArticle._glArticles(processArticle._glArticles.Count - 1).InfoConfiguration, SQLConnection, ePDMGatewayStandard, blConfigOrCustomProperty, ldCurrentTime)
                 End If
 
 
                 ' Each |token| pair is replaced by the evaluator of the last BOM, or of the
                 ' last article if there is none. In "A|x|B|y|" both |x| and |y| are replaced.
                 ' A single unpaired | is left as is.
-                Dim stfilenameALT = Regex.Replace(_rtcmTaskConfigMng.Configuration.ArticleFileName, "[|]{1}([^|]*)[|]{1}", AddressOf _lnrvc2ArticleAttributs.matchEvaluatorFunction)
-                Dim stBOMfilenameALT = Regex.Replace(_rtcmTaskConfigMng.Configuration.BomFileName, "[|]{1}([^|]*)[|]{1}", AddressOf _lnrvc2ArticleAttributs.matchEvaluatorFunction)
+                Dim stfilenameALT = Regex.Replace(_rtcmTaskConfigMng.Configuration.ArticleFileName, "[|]{1}([^|]*)[|]{1}", AddressOf _fc2ArticleAttributs.matchEvaluatorFunction)
+                Dim stBOMfilenameALT = Regex.Replace(_rtcmTaskConfigMng.Configuration.BomFileName, "[|]{1}([^|]*)[|]{1}", AddressOf _fc2ArticleAttributs.matchEvaluatorFunction)
                 ' CompareMethod.Text makes the match case-insensitive. The configuration
                 ' object itself is overwritten, so later use of it in this run sees the
                 ' substituted paths with no placeholders left.

@@ -371,7 +371,7 @@ Friend Class clExportDocumentaire
             Dim bversion As Boolean = ovdocClass.IsVersioningEnable AndAlso Val(ovdocClass.MajorVersion) >= 10 AndAlso Not noversionning
             For Each onodeFile In lstFile
                 If blreplace Then
-                    If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = 1 Or Not bversion Then
+                    If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = enuVdocAction.ExportDataSheet Or Not bversion Then
                         myStandard.myCAD_WriteInLog(myStandard.mcmyCAD.Traduction2("msg248-2", "", "", "", "", "", "") & stNamedSearch, False)
                         ovdocClass.DeleteFile(onodeFile.Attributes("reference").Value.ToString, onodeFile.Attributes("protocol-uri").Value.ToString, True)
                     End If
@@ -428,7 +428,7 @@ Friend Class clExportDocumentaire
             ' VdocAction 1 forces replacement whatever EraseFile says. sbDeleteFile is passed
             ' ByRef down to DeleteOldFile, so a replacement accepted for one file also holds for
             ' the files after it.
-            If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = 1 Then sbDeleteFile = True
+            If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = enuVdocAction.ExportDataSheet Then sbDeleteFile = True
 
             For Each oFlistAnalyse As Addins_ePDMGateway.FileAndParent In lsFilesAndFolder
                 Dim stFolderComment As String = ""
@@ -1130,7 +1130,7 @@ Friend Class clExportDocumentaire
             ' Saves the last partial chunk. xmlMan is Nothing when the product count was a
             ' multiple of 100, so no empty file is written.
             If rtcmTaskConfigMng.Configuration.TaskExportDoc_ExportVar AndAlso xmlMan IsNot Nothing Then
-                stXmlFilePath = Path.Combine(stTempExportFolder, sFilename & "-" & Format(intNbXML, "#000").ToString & ".xml")
+                stXmlFilePath = Path.Combine(stTempExportFolder, sFilename & "-" & Format(intNbXML, "#000") & ".xml")
                 lstTempXmlFile.Add(stXmlFilePath)
                 xmlMan.Save(stXmlFilePath)
             End If
@@ -1294,8 +1294,8 @@ GetVarConfig:
                 rtcmTaskConfigMng.Configuration.TaskExportDoc_FilterExtension = "*"
             End If
             Dim astExtension As String() = rtcmTaskConfigMng.Configuration.TaskExportDoc_FilterExtension.Split(";")
-            For Each stne4ame As String In astExtension
-                If myStandard.mcStrings.CheckEgalityWithJoker(stExtension, stne4ame, False) Then Return True
+            For Each stFilter As String In astExtension
+                If myStandard.mcStrings.CheckEgalityWithJoker(stExtension, stFilter, False) Then Return True
             Next
             Return False
         Catch ex As Exception
@@ -1712,7 +1712,7 @@ GetVarConfig:
         ' gives "000", 7 gives "007", 1234 stays "1234". With 250 products this writes -000 and
         ' -001 of 100 each, and ExportFilesSync saves the remaining 50 as -002.
         If sxmlArticleRootNode.ChildNodes.Count >= 100 Then
-            Dim stXmlFilePath As String = Path.Combine(stTempExportFolder, stname & "-" & Format(intNbXML, "#000").ToString & ".xml")
+            Dim stXmlFilePath As String = Path.Combine(stTempExportFolder, stname & "-" & Format(intNbXML, "#000") & ".xml")
             xmlMan.Save(stXmlFilePath)
             stFileTemp.Add(stXmlFilePath)
             intNbXML += 1

@@ -1831,11 +1831,11 @@ Partial Friend Class clProcessArticle
                         Exit Do
                     End If
                     _edmFolder = _edmFolder.ParentFolder
-                    Dim _igdlfld = _glFolders.Find(Function(m1 As ePDMGatewayStandard2014.Talsaro.EPDM.Library.Folder) (m1.FolderID = _edmFolder.ID))
-                    If _igdlfld Is Nothing Then
+                    Dim _oFolderFound = _glFolders.Find(Function(m1 As ePDMGatewayStandard2014.Talsaro.EPDM.Library.Folder) (m1.FolderID = _edmFolder.ID))
+                    If _oFolderFound Is Nothing Then
                         _glFolders.Add(New ePDMGatewayStandard2014.Talsaro.EPDM.Library.Folder(_riedmVault, _edmFolder, _ePDMGatewayStandard))
                     Else
-                        _igdlfld.IsExport = False
+                        _oFolderFound.IsExport = False
                     End If
 
                 Loop While _edmFolder IsNot Nothing

@@ -170,9 +170,9 @@ Public Class ucTaskExportDocOptionsEx
             Case Else
                 Me.Enabled = False
         End Select
-        '------ NETW-304 Permet de ne pas modifier la diffusion vers la gateway lors de l'import de la config
+        '------ Permet de ne pas modifier la diffusion vers la gateway lors de l'import de la config
         '------ La prise de version n'est pas modofiyé. Il reprend celle qui est configurer
-        If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = 1 Then
+        If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = enuVdocAction.ExportDataSheet Then
             ' Assigning False always takes the branch that disables and unchecks, so
             ' TaskExportDoc_ExportWindows has no effect on this call.
             EnabledDelete(rtcmTaskConfigMng.Configuration.TaskExportDoc_ExportWindows) = False

@@ -220,9 +220,9 @@ Public Class ucTaskExportDocVariable
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        ' This runs after DoWork, so VdocAction = 1 wins over the licence check that may have
+        ' This runs after DoWork, so the ExportDataSheet action wins over the licence check that may have
         ' enabled the panel.
-        If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = 1 Then Me.Enabled = False
+        If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = enuVdocAction.ExportDataSheet Then Me.Enabled = False
         Me.Refresh()
     End Sub
 #End Region

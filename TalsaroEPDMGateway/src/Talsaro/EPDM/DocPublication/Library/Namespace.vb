@@ -44,8 +44,8 @@ Public Enum enmtypeDoc
 End Enum
 
 ''' <summary>
-''' Check-in flags the response import hands to UnlockFile; the sums are the flags the ERP import
-''' passes as numbers (44 keeps the state, 108 also replaces the local copy).
+''' Check-in flags the imports hand to UnlockFile: ECheckin_SameState keeps the state, and adding
+''' ECheckin_ReplaceLocal also replaces the local copy.
 ''' </summary>
 Friend Enum ECheckinOption
     ECheckin_Default = 0

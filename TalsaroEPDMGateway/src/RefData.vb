@@ -1,7 +1,3 @@
-Partial Friend Class TaskProcessor
-
-End Class
-
 ''' <summary>
 ''' Both fields stay Nothing until assigned.
 ''' </summary>
