@@ -165,7 +165,6 @@ Public Class swfModel
         Dim elt As TreeNode = swftvInfo.SelectedNode
         If Not elt Is Nothing AndAlso elt.ImageIndex = 1 Then
             Dim newName As String = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg255", "", "", "", "", "", ""), elt.Text)
-            Dim tmpFolder As String = elt.FullPath
             If newName <> "" Then
                 ' GetInvalidPathChars does not contain a backslash, so one is added here; a name with
                 ' one would split into nested folders on reload.

@@ -167,11 +167,11 @@ Friend Class swffExportvDoc
         myPDMStandard.mcControl.GetAllNodes(swftvInfo, lstNodes, -1, -1)
         If Not nodeSelect = "" Then
             If Not lstNodes Is Nothing Then
-                Dim nosedt = lstNodes.Find(Function(m1 As TreeNode)
+                Dim oNodeToSelect = lstNodes.Find(Function(m1 As TreeNode)
                                                Return m1.Tag = nodeSelect
                                            End Function)
-                If Not nosedt Is Nothing Then
-                    swftvInfo.SelectedNode = nosedt
+                If Not oNodeToSelect Is Nothing Then
+                    swftvInfo.SelectedNode = oNodeToSelect
                 End If
             End If
         End If
@@ -316,9 +316,9 @@ Friend Class swffExportvDoc
                 swforight.swftbpSend.ColumnStyles(2).Width = 0
                 swforight.swfbMessage.Text = swforight.msgfr
             End If
-            Dim onosd = ovdocClass.GetUsersRightFileAndFolder(onodeDestination.FullPath.Replace("\", "/"), True)
-            If Not onosd Is Nothing Then
-                For Each auser In onosd
+            Dim lUsersRights = ovdocClass.GetUsersRightFileAndFolder(onodeDestination.FullPath.Replace("\", "/"), True)
+            If Not lUsersRights Is Nothing Then
+                For Each auser In lUsersRights
                     Dim newuser = swforight.swflUsers.Items.Add(auser.login, 0)
                     If auser.Levelrights = users.rights.Read Then
                         newuser.SubItems.Add(myPDMStandard.mcmyCAD.Traduction2("RightDocument.msg01", "", "", "", "", "", ""))
@@ -343,11 +343,11 @@ Friend Class swffExportvDoc
 
             If blRight = True Then
                 Dim stNodePath As String = oNodeSelect.FullPath
-                Dim atu = oRightInfo.Find(Function(m)
+                Dim oNodeRights = oRightInfo.Find(Function(m)
                                               Return m.Item1 = stNodePath
                                           End Function)
-                If Not atu Is Nothing Then
-                    Dim ot As List(Of users) = atu.Item2
+                If Not oNodeRights Is Nothing Then
+                    Dim ot As List(Of users) = oNodeRights.Item2
                     For Each auser In ot
                         If auser.Levelrights = users.rights.ReadWrite Then
                             ' Group 0 of swflvRights holds read users and group 1 holds read/write
@@ -366,12 +366,12 @@ Friend Class swffExportvDoc
                 Dim alUserRig As New List(Of users)
                 Dim stUserNotFound = ""
                 For Each AllGroupsObjectsR As System.Windows.Forms.ListViewItem In swforight.swflvRights.Groups(0).Items
-                    Dim userdetail = luser.Find(Function(m) m.login.ToLower = CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text.ToLower)
+                    Dim userdetail = luser.Find(Function(m) m.login.ToLower = AllGroupsObjectsR.Text.ToLower)
                     If userdetail Is Nothing Then
-                        Dim stsplit() = CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text.Split("@"c)
-                        ovdocClass.CreateUser(CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text, stsplit(0), stsplit(0), stsplit(0), CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text, True)
+                        Dim stsplit() = AllGroupsObjectsR.Text.Split("@"c)
+                        ovdocClass.CreateUser(AllGroupsObjectsR.Text, stsplit(0), stsplit(0), stsplit(0), AllGroupsObjectsR.Text, True)
                         luser = _ovdocClass.GetAllusers
-                        userdetail = luser.Find(Function(m) m.login.ToLower = CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text.ToLower)
+                        userdetail = luser.Find(Function(m) m.login.ToLower = AllGroupsObjectsR.Text.ToLower)
                     End If
                     If Not userdetail Is Nothing Then
                         ' The level is set on the shared entry in luser and a clone is stored, so
@@ -387,16 +387,16 @@ Friend Class swffExportvDoc
                             MailNotify = MailNotify & ";" & userdetail.login
                         End If
                     Else
-                        stUserNotFound = stUserNotFound & CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text & " "
+                        stUserNotFound = stUserNotFound & AllGroupsObjectsR.Text & " "
                     End If
                 Next
                 For Each AllGroupsObjectsR As System.Windows.Forms.ListViewItem In swforight.swflvRights.Groups(1).Items
-                    Dim userdetail = luser.Find(Function(m) m.login.ToLower = CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text.ToLower)
+                    Dim userdetail = luser.Find(Function(m) m.login.ToLower = AllGroupsObjectsR.Text.ToLower)
                     If userdetail Is Nothing Then
-                        Dim stsplit() = CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text.Split("@"c)
-                        ovdocClass.CreateUser(CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text, stsplit(0), stsplit(0), stsplit(0), CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text, True)
+                        Dim stsplit() = AllGroupsObjectsR.Text.Split("@"c)
+                        ovdocClass.CreateUser(AllGroupsObjectsR.Text, stsplit(0), stsplit(0), stsplit(0), AllGroupsObjectsR.Text, True)
                         luser = _ovdocClass.GetAllusers
-                        userdetail = luser.Find(Function(m) m.login.ToLower = CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text.ToLower)
+                        userdetail = luser.Find(Function(m) m.login.ToLower = AllGroupsObjectsR.Text.ToLower)
                     End If
                     If Not userdetail Is Nothing Then
                         userdetail.Levelrights = users.rights.ReadWrite
@@ -407,7 +407,7 @@ Friend Class swffExportvDoc
                             MailNotify = MailNotify & ";" & userdetail.login
                         End If
                     Else
-                        stUserNotFound = stUserNotFound & CType(AllGroupsObjectsR, System.Windows.Forms.ListViewItem).Text & " "
+                        stUserNotFound = stUserNotFound & AllGroupsObjectsR.Text & " "
                     End If
                 Next
                 If Not stUserNotFound = "" Then
@@ -524,15 +524,15 @@ Friend Class swffExportvDoc
                                 ' Rights chosen while the folder was pending are looked up by the
                                 ' FullPath they were stored under, so the node must still have
                                 ' that path here.
-                                Dim atu = oRightInfo.Find(Function(m)
+                                Dim oNodeRights = oRightInfo.Find(Function(m)
                                                               Return m.Item1 = oNode.FullPath
                                                           End Function)
-                                If Not atu Is Nothing Then
+                                If Not oNodeRights Is Nothing Then
                                     blShowRights = True
                                     If _ovdocClass.MajorVersion >= 9 Then
-                                        AddRightToFolder2(oNode, atu)
+                                        AddRightToFolder2(oNode, oNodeRights)
                                     Else
-                                        AddRightToFolder(oNode, atu)
+                                        AddRightToFolder(oNode, oNodeRights)
                                     End If
                                 End If
                             End If
@@ -617,22 +617,22 @@ Friend Class swffExportvDoc
                         End If
                         ' Every ancestor of the folder except the level 0 root also gets a read
                         ' right on the object itself (enmEntity.Thisobject).
-                        Dim saveso As System.Windows.Forms.TreeNode = onode
+                        Dim oAncestor As System.Windows.Forms.TreeNode = onode
                         Do
-                            saveso = saveso.Parent
-                            If saveso Is Nothing Then
+                            oAncestor = oAncestor.Parent
+                            If oAncestor Is Nothing Then
                                 Exit Do
                             Else
-                                If saveso.Level = 0 Then
+                                If oAncestor.Level = 0 Then
                                     Exit Do
                                 Else
-                                    Dim ancestorGroups As List(Of Groups) = ovdocClass.GetRights(saveso.FullPath.Replace("\", "/"), False)
+                                    Dim ancestorGroups As List(Of Groups) = ovdocClass.GetRights(oAncestor.FullPath.Replace("\", "/"), False)
                                     If Not ancestorGroups.Exists(Function(m) m.protocol_uri = stGroupR AndAlso m.right = "R" AndAlso m.entity = "OBJECT") Then
-                                        ovdocClass.AddRightToFolder(saveso.Tag, stGroupR, ClVdoc.enmright.Read, ClVdoc.enmEntity.Thisobject)
+                                        ovdocClass.AddRightToFolder(oAncestor.Tag, stGroupR, ClVdoc.enmright.Read, ClVdoc.enmEntity.Thisobject)
                                     End If
                                 End If
                             End If
-                        Loop Until saveso.Parent Is Nothing
+                        Loop Until oAncestor.Parent Is Nothing
                     End If
 
 
@@ -662,22 +662,22 @@ Friend Class swffExportvDoc
                         End If
                         ' As for the read group, ancestors grant the read/write group read access
                         ' only.
-                        Dim saveso As System.Windows.Forms.TreeNode = onode
+                        Dim oAncestor As System.Windows.Forms.TreeNode = onode
                         Do
-                            saveso = saveso.Parent
-                            If saveso Is Nothing Then
+                            oAncestor = oAncestor.Parent
+                            If oAncestor Is Nothing Then
                                 Exit Do
                             Else
-                                If saveso.Level = 0 Then
+                                If oAncestor.Level = 0 Then
                                     Exit Do
                                 Else
-                                    Dim ancestorGroups As List(Of Groups) = ovdocClass.GetRights(saveso.FullPath.Replace("\", "/"), False)
+                                    Dim ancestorGroups As List(Of Groups) = ovdocClass.GetRights(oAncestor.FullPath.Replace("\", "/"), False)
                                     If Not ancestorGroups.Exists(Function(m) m.protocol_uri = stGroupRW AndAlso m.right = "R" AndAlso m.entity = "OBJECT") Then
-                                        ovdocClass.AddRightToFolder(saveso.Tag, stGroupRW, ClVdoc.enmright.Read, ClVdoc.enmEntity.Thisobject)
+                                        ovdocClass.AddRightToFolder(oAncestor.Tag, stGroupRW, ClVdoc.enmright.Read, ClVdoc.enmEntity.Thisobject)
                                     End If
                                 End If
                             End If
-                        Loop Until saveso.Parent Is Nothing
+                        Loop Until oAncestor.Parent Is Nothing
                     End If
                 End If
 
@@ -717,8 +717,6 @@ Friend Class swffExportvDoc
 
             If Not onode Is Nothing Then
                 If onode.Level = levelToRights Then
-                    Dim atextfolder = onode.Text
-
                     ' A group is requested only when at least one user has that level.
                     If alNewUsersRead.Count > 0 Then
                         Dim oldGroupRead = ovdocClass.CreateGroupRightAuto(onode.Tag, ClVdoc.enmright.Read)
@@ -779,14 +777,14 @@ Friend Class swffExportvDoc
         Dim onode = swftvInfo.SelectedNode
         Try
             If Not onode Is Nothing Then
-                Dim resulttt = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg250", "", "", "", "", "", ""))
-                If Not resulttt = "" Then
+                Dim stNewName = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg250", "", "", "", "", "", ""))
+                If Not stNewName = "" Then
                     ' Characters from GetInvalidPathChars and path separators become '_'. The name must differ,
                     ' ignoring case, from every sibling's name.
-                    resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
+                    stNewName = Regex.Replace(stNewName, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
                     For Each oObject As System.Windows.Forms.TreeNode In onode.Nodes
-                        If oObject.Text.ToLower = resulttt.ToLower Then
-                            MessageBox.Show(myPDMStandard.mcmyCAD.Traduction2("RightDocument.msg13", resulttt, "", "", "", "", ""), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        If oObject.Text.ToLower = stNewName.ToLower Then
+                            MessageBox.Show(myPDMStandard.mcmyCAD.Traduction2("RightDocument.msg13", stNewName, "", "", "", "", ""), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
                         End If
                     Next
@@ -795,9 +793,9 @@ Friend Class swffExportvDoc
                     ' other node it gets image 5. Only image 3 nodes enable the rights command and
                     ' carry stored rights.
                     If onode.ImageIndex = 2 Then
-                        newtn = onode.Nodes.Add(resulttt, resulttt, 3, 3)
+                        newtn = onode.Nodes.Add(stNewName, stNewName, 3, 3)
                     Else
-                        newtn = onode.Nodes.Add(resulttt, resulttt, 5, 5)
+                        newtn = onode.Nodes.Add(stNewName, stNewName, 5, 5)
                     End If
                     onode.ExpandAll()
                     swftvInfo.SelectedNode = newtn
@@ -877,11 +875,11 @@ Friend Class swffExportvDoc
         Dim onode = swftvInfo.SelectedNode
         If onode IsNot Nothing Then
             If onode.ImageIndex = 3 Or onode.ImageIndex = 5 Then
-                Dim resulttt = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg255", "", "", "", "", "", ""), onode.Text)
+                Dim stNewName = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg255", "", "", "", "", "", ""), onode.Text)
                 Dim stFullPath = onode.FullPath
-                If Not resulttt = "" Then
-                    resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
-                    onode.Text = resulttt
+                If Not stNewName = "" Then
+                    stNewName = Regex.Replace(stNewName, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
+                    onode.Text = stNewName
                     For i As Integer = 0 To oRightInfo.Count - 1
                         Dim stKey As String = oRightInfo(i).Item1
                         If stKey = stFullPath OrElse stKey.StartsWith(stFullPath & swftvInfo.PathSeparator) Then
@@ -969,8 +967,8 @@ Friend Class swffExportvDoc
                 swftxtSearch.SelectionStart = swftxtSearch.Text.Length
                 ' Removals run after the restore and before re-creation, so a renamed node's old
                 ' path is dropped before its new path is added.
-                For Each asrtr In lsRemoveNode
-                    Dim onodefind = GetNodeByFullPath(swftvInfo, asrtr)
+                For Each stRemovedPath In lsRemoveNode
+                    Dim onodefind = GetNodeByFullPath(swftvInfo, stRemovedPath)
                     If Not onodefind Is Nothing Then
                         onodefind.Remove()
                     End If
@@ -1004,8 +1002,8 @@ Friend Class swffExportvDoc
                         alNewNodeToAdd.Add(New Tuple(Of String, Integer)(anode.FullPath, anode.ImageIndex))
                     Next
                     AddAllNodeCorresponding("*")
-                    For Each asrtr In lsRemoveNode
-                        Dim onodefind = GetNodeByFullPath(swftvInfo, asrtr)
+                    For Each stRemovedPath In lsRemoveNode
+                        Dim onodefind = GetNodeByFullPath(swftvInfo, stRemovedPath)
                         If Not onodefind Is Nothing Then
                             onodefind.Remove()
                         End If
@@ -1234,17 +1232,17 @@ Friend Class swffExportvDoc
     Private Sub swfsbCreateNewModel_Click(sender As System.Object, e As System.EventArgs) Handles swfsbCreateNewModel.Click, swftsmNewModel.Click
         Dim onode = swftvInfo.SelectedNode
         If Not onode Is Nothing Then
-            Dim resulttt = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg250", "", "", "", "", "", ""))
-            If Not resulttt = "" Then
-                resulttt = Regex.Replace(resulttt, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
+            Dim stNewName = InputBox(myPDMStandard.mcmyCAD.Traduction2("msg243", "", "", "", "", "", ""), myPDMStandard.mcmyCAD.Traduction2("msg250", "", "", "", "", "", ""))
+            If Not stNewName = "" Then
+                stNewName = Regex.Replace(stNewName, "[" + Regex.Escape(New String(System.IO.Path.GetInvalidPathChars()) & "\/") + "]", "_")
                 For Each oObject As System.Windows.Forms.TreeNode In onode.Nodes
-                    If oObject.Text.ToLower = resulttt.ToLower Then
-                        MessageBox.Show("Le dossier " & resulttt & " existe déja !", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    If oObject.Text.ToLower = stNewName.ToLower Then
+                        MessageBox.Show("Le dossier " & stNewName & " existe déja !", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Exit Sub
                     End If
                 Next
                 Dim newtn As System.Windows.Forms.TreeNode
-                newtn = onode.Nodes.Add(resulttt, resulttt, 3, 3)
+                newtn = onode.Nodes.Add(stNewName, stNewName, 3, 3)
 
                 ' Each template path has "$model" replaced by the new node's FullPath, and its
                 ' missing segments are created with image 4. Example: "$model\Plans" under new

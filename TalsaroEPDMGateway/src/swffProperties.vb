@@ -216,7 +216,7 @@ Public Class swffProperties
                 ' Text is set as well as Value because the tag is rebuilt from Text when OK is
                 ' pressed.
                 swfVarOptions.NumericUpDown1.Value = CDec(strValues(0))
-                swfVarOptions.NumericUpDown1.Text = CStr(strValues(0))
+                swfVarOptions.NumericUpDown1.Text = strValues(0)
             ElseIf newValue.StartsWith("SBR#-") = True Then
                 'sélection des n derniers caractères  :-nbChar
                 Dim strValues() As String = newValue.Replace("SBR#-", "").Split(New Char() {CChar(":")}, StringSplitOptions.RemoveEmptyEntries)
@@ -226,13 +226,13 @@ Public Class swffProperties
                 If strValues.Length = 1 Then
                     swfVarOptions.swfrbOption3.Checked = True
                     swfVarOptions.NumericUpDown3.Value = CDec(strValues(0))
-                    swfVarOptions.NumericUpDown3.Text = CStr(strValues(0))
+                    swfVarOptions.NumericUpDown3.Text = strValues(0)
                 Else
                     swfVarOptions.swfrbOption4.Checked = True
                     swfVarOptions.NumericUpDown4.Value = CDec(strValues(0))
-                    swfVarOptions.NumericUpDown4.Text = CStr(strValues(0))
+                    swfVarOptions.NumericUpDown4.Text = strValues(0)
                     swfVarOptions.NumericUpDown5.Value = CDec(strValues(1))
-                    swfVarOptions.NumericUpDown5.Text = CStr(strValues(1))
+                    swfVarOptions.NumericUpDown5.Text = strValues(1)
                 End If
             ElseIf newValue.StartsWith("SBR#") = True Then
                 'sélection des n premiers caractères  :nbChar
@@ -243,21 +243,21 @@ Public Class swffProperties
 
                     swfVarOptions.swfrbOption2.Checked = True
                     swfVarOptions.NumericUpDown2.Value = CDec(strValues(0))
-                    swfVarOptions.NumericUpDown2.Text = CStr(strValues(0))
+                    swfVarOptions.NumericUpDown2.Text = strValues(0)
                 Else
                     swfVarOptions.swfrbOption5.Checked = True
                     swfVarOptions.NumericUpDown6.Value = CDec(strValues(0))
-                    swfVarOptions.NumericUpDown6.Text = CStr(strValues(0))
+                    swfVarOptions.NumericUpDown6.Text = strValues(0)
                     swfVarOptions.NumericUpDown7.Value = CDec(strValues(1))
-                    swfVarOptions.NumericUpDown7.Text = CStr(strValues(1))
+                    swfVarOptions.NumericUpDown7.Text = strValues(1)
                 End If
             ElseIf newValue.StartsWith("SPLIT#") = True Then
                 'sélection selon un caractère et une position
                 Dim strValues() As String = newValue.Replace("SPLIT#", "").Split(CChar(":"))
                 swfVarOptions.swfrbSplit.Checked = True
-                swfVarOptions.swftxtSplitChar.Text = CStr(strValues(0))
+                swfVarOptions.swftxtSplitChar.Text = strValues(0)
                 swfVarOptions.swfupSplit.Value = CDec(strValues(1))
-                swfVarOptions.swfupSplit.Text = CStr(strValues(1))
+                swfVarOptions.swfupSplit.Text = strValues(1)
             End If
 
         Catch ex As Exception

@@ -172,14 +172,14 @@ Public Class ucExportedVarCutListMgr
 
             If ItemArray IsNot Nothing Then
 
-                For Each FormatThis As ListViewItem In ItemArray
-                    If FormatThis IsNot Nothing Then
+                For Each PastedItem As ListViewItem In ItemArray
+                    If PastedItem IsNot Nothing Then
                         ' Cells 0 and 1 of each pasted row become ERPField and EPDMVar, and the
                         ' entry is tagged with the current class, not the class it was copied
                         ' from.
-                        Dim VarToAdd As New TaskConfigData.ExportData("", FormatThis.SubItems(0).Text, FormatThis.SubItems(1).Text, 0, "Char", stClassArticle)
+                        Dim VarToAdd As New TaskConfigData.ExportData("", PastedItem.SubItems(0).Text, PastedItem.SubItems(1).Text, 0, "Char", stClassArticle)
                         ExportedVariables.Add(VarToAdd)
-                        lvItemsCutList.Items.Add(FormatThis.Clone)
+                        lvItemsCutList.Items.Add(PastedItem.Clone)
                         lvItemsCutList.Refresh()
                     End If
                 Next
@@ -269,7 +269,6 @@ Public Class ucExportedVarCutListMgr
     Private Sub MoveItemToDown(ByVal v_lvListe As ListView, ByVal v_tgVariables As List(Of TaskConfigData.ExportData))
         Try
 
-            Dim intRowDestination As Integer
             Dim intRowIndexSource As Integer = -1
             Dim intRowIndexDestination As Integer = -1
             Dim tgVariable As TaskConfigData.ExportData
@@ -399,7 +398,6 @@ Public Class ucExportedVarCutListMgr
             lvItemsCutList.Select()
             If lvItemsCutList.SelectedItems.Count = 1 Then
                 itSelected = lvItemsCutList.SelectedItems(0)
-                Dim intindex As Integer = lvItemsCutList.SelectedItems(0).Index
                 Dim tgVariables As TaskConfigData.ExportData
 
                 ' Find matches ERPField and EPDMVar only, ignoring ClassArticle, so the first

@@ -819,7 +819,6 @@ Public Class ucExportedVarMgr
             If lvItems.SelectedItems.Count = 1 Then
                 Dim litem As ListViewItem
                 litem = lvItems.SelectedItems(0)
-                Dim _i = lvItems.SelectedItems(0).Index
                 Select Case enTypeVar
                     Case enmTypeVar.Article
                         Dim rExpVariable As TaskConfigData.ExportData
@@ -880,7 +879,6 @@ Public Class ucExportedVarMgr
 
         Dim litem As ListViewItem
         litem = lvItems.SelectedItems(0)
-        Dim _i = lvItems.SelectedItems(0).Index
         Dim rExpVariable As TaskConfigData.ExportData
         Select Case enTypeVar
             Case enmTypeVar.Article

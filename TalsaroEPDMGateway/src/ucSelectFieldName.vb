@@ -55,7 +55,6 @@ Public Class ucSelectFieldName
                 Return True
             End If
 
-            Dim listes As New List(Of String)
             ' Each |...| pair is rewritten as |¤...| before splitting on "|", so variable segments
             ' start with ¤ and fixed text does not. For example, "ABC|Counter#|-|D#Proj|" becomes
             ' "ABC|¤Counter#|-|¤D#Proj|" and splits into "ABC", "¤Counter#", "-", "¤D#Proj" and a

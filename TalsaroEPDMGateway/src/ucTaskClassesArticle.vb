@@ -44,14 +44,14 @@ Public Class ucTaskClassesArticle
 
                 ' Add a New Variable in the list
                 Dim sTabLine(2) As String
-                Dim vo001 As System.Windows.Forms.ListViewItem, itmpdmVarType As Integer
+                Dim lvItem As System.Windows.Forms.ListViewItem, itmpdmVarType As Integer
 
                 sTabLine(0) = swftxtName.Text
                 sTabLine(1) = swfcbEPDMVar.Text
                 sTabLine(2) = swftxtEPDMValue.Text
 
-                vo001 = New System.Windows.Forms.ListViewItem(sTabLine)
-                v_lvItems.Items.Add(vo001)
+                lvItem = New System.Windows.Forms.ListViewItem(sTabLine)
+                v_lvItems.Items.Add(lvItem)
 
                 'Add a new variable
                 ePDMGStandard.mcPdm.GetTypeVariable(_riedmVault, sTabLine(1), itmpdmVarType)
@@ -314,13 +314,13 @@ _exit:
             If Not rtcmTaskConfigMng.Configuration.ListClasseArticle Is Nothing AndAlso rtcmTaskConfigMng.Configuration.ListClasseArticle.Count <> 0 Then
                 For Each Variable As TaskConfigData.ClasseData In rtcmTaskConfigMng.Configuration.ListClasseArticle
                     Dim sTabLine(2) As String
-                    Dim vo001 As ListViewItem
+                    Dim lvItem As ListViewItem
 
                     sTabLine(0) = Variable.Name
                     sTabLine(1) = Variable.EPDMVar
                     sTabLine(2) = Variable.Value
-                    vo001 = New ListViewItem(sTabLine)
-                    lvItemsClass.Items.Add(vo001)
+                    lvItem = New ListViewItem(sTabLine)
+                    lvItemsClass.Items.Add(lvItem)
                 Next
             Else
                 rtcmTaskConfigMng.Configuration.ListClasseArticle = New List(Of TaskConfigData.ClasseData)

@@ -143,7 +143,6 @@ Public Class ucTaskClassesFolders
 
             Dim start As Integer = 0
             Dim [end] As Integer = 0
-            Dim colonneIdx As Integer = -1
             lvSubItem = Nothing
             ' Columns are visited in display order, so reordered headers still map to the right
             ' subitem. With three 160-pixel columns, pos 200 lies in the second displayed column

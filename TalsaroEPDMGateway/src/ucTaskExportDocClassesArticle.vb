@@ -201,10 +201,10 @@ Public Class ucTaskExportDocClassesArticle
             ' Find the column under the cursor, following the columns' display order
             Dim stDebut As Integer = lvItemsClass.PointToClient(Cursor.Position).X
             Dim stFin As Integer = 0
-            Dim stFilteredLeader As Integer = 0
+            Dim stColumnStart As Integer = 0
 
             ' For display position j, the inner loop finds the column shown there and tests
-            ' stDebut against its span (stFilteredLeader, stFin), both ends excluded. With three
+            ' stDebut against its span (stColumnStart, stFin), both ends excluded. With three
             ' 160-pixel columns and stDebut = 200, the first span (0, 160) misses and the second
             ' (160, 320) hits. If nothing hits, iSelSubItem stays an empty subitem without a Tag
             ' and no editor opens.
@@ -212,20 +212,20 @@ Public Class ucTaskExportDocClassesArticle
                 For i = 0 To lvItemsClass.Columns.Count - 1
                     If lvItemsClass.Columns(i).DisplayIndex = j Then
                         stFin += lvItemsClass.Columns(i).Width
-                        If stDebut > stFilteredLeader And stDebut < stFin Then
+                        If stDebut > stColumnStart And stDebut < stFin Then
                             iSelected = i
                             iSelSubItem = lvItem.SubItems(i)
                             r_rectSelSubItem = iSelSubItem.Bounds
-                            GoTo step03
+                            GoTo ColumnFound
                         Else
-                            stFilteredLeader = stFin
+                            stColumnStart = stFin
                             Exit For
                         End If
 
                     End If
                 Next i
             Next j
-step03:
+ColumnFound:
 
             ' Width of the columns displayed before the selected one
             Dim iScroll As Integer = 0

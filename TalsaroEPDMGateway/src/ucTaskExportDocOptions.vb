@@ -103,8 +103,7 @@ Public Class ucTaskExportDocOptions
 
             ' Select Case True picks the first flag that is True, so Windows wins if both are set.
             ' If neither is set, both radios keep their unchecked designer state.
-            Dim vRbxml As Boolean = True
-            Select Case vRbxml
+            Select Case True
                 Case rtcmTaskConfigMng.Configuration.TaskExportDoc_ExportWindows
                     rbWindows.Checked = True
                     rbVdoc.Checked = False

@@ -539,7 +539,6 @@ Partial Public Class ucTaskExportDocVarMgr
 
 
                 Dim slExportDocumentVar = lvItems.SelectedItems(0)
-                Dim index As Integer = lvItems.SelectedItems(0).Index
 
 
                 ' change value in Dictonary
@@ -572,7 +571,6 @@ Partial Public Class ucTaskExportDocVarMgr
 
         ' remove and add in list
         Dim slExportDocumentVar = lvItems.SelectedItems(0)
-        Dim index As Integer = lvItems.SelectedItems(0).Index
 
         ' change value in Dictonary
         Dim diExportDocumentVar As TaskConfigData.ExportData = ExportedVariables.Find(Function(m1) m1.ClassArticle = stClassArticle _

@@ -426,7 +426,6 @@ Public Class ucTaskImportAvanced
                         End If
 
                         If oForm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                            Dim stExt As String = IO.Path.GetExtension(sFilePath)
 
                             If Not LVitemSelected Is Nothing Then
                                 LVitemSelected.Text = IO.Path.GetExtension(sFilePath)

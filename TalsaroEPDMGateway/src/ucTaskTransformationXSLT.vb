@@ -35,7 +35,6 @@ Public Class ucTaskTransformationXSLT
                    ByRef r_rtcmTaskConfigMng As TaskConfigurationManagement(Of TaskConfigData), _
                    ByVal _ePDMGStandard As ePDMGatewayStandard2014.Standard)
 
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucTaskTransformationXSLT))
 
         Me.InitializeComponent()
         Me._riedmVault = v_riedmVault
