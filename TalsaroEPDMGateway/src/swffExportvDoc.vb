@@ -347,8 +347,7 @@ Friend Class swffExportvDoc
                                               Return m.Item1 = stNodePath
                                           End Function)
                 If Not oNodeRights Is Nothing Then
-                    Dim ot As List(Of users) = oNodeRights.Item2
-                    For Each auser In ot
+                    For Each auser In oNodeRights.Item2
                         If auser.Levelrights = users.rights.ReadWrite Then
                             ' Group 0 of swflvRights holds read users and group 1 holds read/write
                             ' users; the same split is used when the dialog returns.
@@ -558,8 +557,7 @@ Friend Class swffExportvDoc
     Friend Function AddRightToFolder(ByRef onode As System.Windows.Forms.TreeNode, ByVal orights As Tuple(Of String, List(Of users))) As Boolean
         Dim stGroupR As String
         Dim stGroupRW As String
-        Dim luserr = orights.Item2
-        Dim alNewUsersRead = luserr.FindAll(Function(m) m.Levelrights = users.rights.Read)
+        Dim alNewUsersRead = orights.Item2.FindAll(Function(m) m.Levelrights = users.rights.Read)
         Dim alNewUsersWrite = orights.Item2.FindAll(Function(m) m.Levelrights = users.rights.ReadWrite)
         Try
             If onode.Level < levelToRights Then

@@ -649,9 +649,9 @@ Public Class ucTaskFormatExport
 
                 rtcmTaskConfigMng.Configuration.ExportTypeCsv = swfcbTypeCsv.SelectedIndex
 
-                ' Index 0 is the plain CSV type, which keeps the parts-only level and the
+                ' Generic is the plain CSV type, which keeps the parts-only level and the
                 ' header-line option.
-                If rtcmTaskConfigMng.Configuration.ExportTypeCsv = 0 Then 'CSV
+                If rtcmTaskConfigMng.Configuration.ExportTypeCsv = TaskConfigData.eExportTypeCsv.Generic Then 'CSV
                     swfrbPartOnly.Visible = True
                     cbxMultiFile.Enabled = True
                     cbxExportHeadLigne.Enabled = True
