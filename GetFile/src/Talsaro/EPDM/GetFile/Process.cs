@@ -24,7 +24,6 @@ namespace Talsaro.EPDM.GetFile
         [STAThread()]
         public static int Main(string[] argv)
         {
-            int returnValue = default;
             try
             {
                 Talsaro.Library.Trace.Initialize();
@@ -50,7 +49,7 @@ namespace Talsaro.EPDM.GetFile
             }
 
             // Always 0, even after errors; failures are visible only in the event log.
-            return returnValue;
+            return 0;
         }
 
         public static bool BatchProcess(string[] v_arssFiles, string v_ssDestinationDirectoryPath)
@@ -58,17 +57,15 @@ namespace Talsaro.EPDM.GetFile
             bool retour = default;
             var r_ssFulFilePath= "";
             string ssFileName;
-            string ssFileNameTemp;
             var listeFichiers = new List<IEdmSearchResult5>();
             bool bWarnOrErr = false;
-            int bIsNotCheckOut = default;
+            int bSkipFile = default;
             string sfindVariable = null;
             string sfindVariableValue = null;
             try
             {
-                foreach (string ssFileNameTemp_loopVariable in v_arssFiles)
+                foreach (string ssFileNameTemp in v_arssFiles)
                 {
-                    ssFileNameTemp = ssFileNameTemp_loopVariable;
                     bWarnOrErr = false;
                     sfindVariable = null;
                     sfindVariableValue = null;
@@ -95,7 +92,7 @@ namespace Talsaro.EPDM.GetFile
                     if (listeFichiers.Count == 1)
                     {
                         // A lock by another user is reported, but the vault copy is still fetched
-                        // because bIsNotCheckOut is 0.
+                        // because bSkipFile is 0.
                         if (listeFichiers[0].LockedByUserID != 0 && listeFichiers[0].LockedByUserID != _iedmUser.ID)
                         {
                             using (StreamWriter w = File.AppendText(_ssOutPutFileName))
@@ -106,7 +103,7 @@ namespace Talsaro.EPDM.GetFile
 
                             r_ssFulFilePath = listeFichiers[0].Path;
                             bWarnOrErr = true;
-                            bIsNotCheckOut = 0;
+                            bSkipFile = 0;
                         }
                         else if (listeFichiers[0].LockedByUserID == _iedmUser.ID)
                         {
@@ -118,12 +115,12 @@ namespace Talsaro.EPDM.GetFile
                             }
 
                             bWarnOrErr = true;
-                            bIsNotCheckOut = -1;
+                            bSkipFile = -1;
                         }
                         else
                         {
                             r_ssFulFilePath = listeFichiers[0].Path;
-                            bIsNotCheckOut = 0;
+                            bSkipFile = 0;
                         }
                     }
                     else if (listeFichiers.Count == 0)
@@ -145,7 +142,7 @@ namespace Talsaro.EPDM.GetFile
                         }
 
                         bWarnOrErr = true;
-                        bIsNotCheckOut = -1;
+                        bSkipFile = -1;
                     }
                     else if (listeFichiers.Count > 1)
                     {
@@ -156,13 +153,13 @@ namespace Talsaro.EPDM.GetFile
                         }
 
                         bWarnOrErr = true;
-                        bIsNotCheckOut = -1;
+                        bSkipFile = -1;
                     }
 
                     // 0 means fetch and open; -1 means skip. The value carries over from the
                     // previous file only if no branch above set it, which cannot happen since
                     // Count is 0, 1 or more.
-                    if (bIsNotCheckOut == 0)
+                    if (bSkipFile == 0)
                         GetFileFromPath(ref r_ssFulFilePath, v_ssDestinationDirectoryPath);
                     // ALL opens both the log and the file, COPIED only the file, ERROR only the
                     // log; other values open nothing.
@@ -172,30 +169,30 @@ namespace Talsaro.EPDM.GetFile
                             {
                                 if (bWarnOrErr)
                                 {
-                                    System.Diagnostics.Process ssendMail = new System.Diagnostics.Process();
-                                    ssendMail.StartInfo.FileName = _ssOutPutFileName;
-                                    ssendMail.StartInfo.Verb = "open";
-                                    ssendMail.Start();
+                                    System.Diagnostics.Process oOpenLog = new System.Diagnostics.Process();
+                                    oOpenLog.StartInfo.FileName = _ssOutPutFileName;
+                                    oOpenLog.StartInfo.Verb = "open";
+                                    oOpenLog.Start();
                                 }
 
-                                if (bIsNotCheckOut == 0)
+                                if (bSkipFile == 0)
                                 {
-                                    System.Diagnostics.Process FilePath = new System.Diagnostics.Process();
-                                    FilePath.StartInfo.FileName = r_ssFulFilePath;
-                                    FilePath.StartInfo.Verb = "open";
-                                    FilePath.Start();
+                                    System.Diagnostics.Process oOpenFile = new System.Diagnostics.Process();
+                                    oOpenFile.StartInfo.FileName = r_ssFulFilePath;
+                                    oOpenFile.StartInfo.Verb = "open";
+                                    oOpenFile.Start();
                                 }
 
                                 break;
                             }
                         case (int)ResultManagement.COPIED:
                             {
-                                if (bIsNotCheckOut == 0)
+                                if (bSkipFile == 0)
                                 {
-                                    System.Diagnostics.Process FilePath = new System.Diagnostics.Process();
-                                    FilePath.StartInfo.FileName = r_ssFulFilePath;
-                                    FilePath.StartInfo.Verb = "open";
-                                    FilePath.Start();
+                                    System.Diagnostics.Process oOpenFile = new System.Diagnostics.Process();
+                                    oOpenFile.StartInfo.FileName = r_ssFulFilePath;
+                                    oOpenFile.StartInfo.Verb = "open";
+                                    oOpenFile.Start();
                                 }
 
                                 break;
@@ -204,10 +201,10 @@ namespace Talsaro.EPDM.GetFile
                             {
                                 if (bWarnOrErr)
                                 {
-                                    System.Diagnostics.Process ssendMail = new System.Diagnostics.Process();
-                                    ssendMail.StartInfo.FileName = _ssOutPutFileName;
-                                    ssendMail.StartInfo.Verb = "open";
-                                    ssendMail.Start();
+                                    System.Diagnostics.Process oOpenLog = new System.Diagnostics.Process();
+                                    oOpenLog.StartInfo.FileName = _ssOutPutFileName;
+                                    oOpenLog.StartInfo.Verb = "open";
+                                    oOpenLog.Start();
                                 }
 
                                 break;
@@ -234,14 +231,14 @@ namespace Talsaro.EPDM.GetFile
             foreach (string folder in _glFolders)
             {
                 var search = riedmVault.CreateSearch();
-                var albumFolderName = Path.Combine(riedmVault.RootFolderPath, folder);
-                var folderAlbum = riedmVault.GetFolderFromPath(albumFolderName);
+                var searchFolderPath = Path.Combine(riedmVault.RootFolderPath, folder);
+                var searchFolder = riedmVault.GetFolderFromPath(searchFolderPath);
                 // Folders that do not exist in the vault are skipped silently.
-                if (folderAlbum is not null)
+                if (searchFolder is not null)
                 {
                     search.FileName = v_ssFileName;
                     search.Recursive = true;
-                    search.StartFolderID = folderAlbum.ID;
+                    search.StartFolderID = searchFolder.ID;
                     if (v_ssEpdmVar != null && v_ssEpdmVarValue != null)
                     {
                         object oVariableName = v_ssEpdmVar;
