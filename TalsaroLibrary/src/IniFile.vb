@@ -469,7 +469,7 @@ Public Class IniFile
             ' CR LF is passed as the default so it works as a "key missing" marker. An INI value
             ' sits on a single line and cannot start with CR LF. A present but empty value gives a
             ' zero first byte instead, so it reads as "", not as the caller's default.
-            lssDefaultValue = CStr(vbCrLf)
+            lssDefaultValue = vbCrLf
             lsbBuffer = ReadBuffer(v_ssSectionName, v_ssKeyName, lssDefaultValue)
             If (lsbBuffer Is Nothing) Then
                 gProgramTrace.Error( _
@@ -588,7 +588,7 @@ Public Class IniFile
 
         ' The same CR LF marker as in the overload with a default. Here a match means the key is
         ' missing, and that throws.
-        Dim lssDefaultValue As String = CStr(vbCrLf)
+        Dim lssDefaultValue As String = vbCrLf
         lsbBuffer = ReadBuffer(v_ssSectionName, v_ssKeyName, lssDefaultValue)
 
         If (lsbBuffer Is Nothing) Then
@@ -783,7 +783,7 @@ Public Class IniFile
             Throw New ArgumentNullException("", "v_ssSectionName Is Null")
         End If
 
-        lssKeyValue = CStr(vbCrLf)
+        lssKeyValue = vbCrLf
         lsbBuffer = ReadBuffer(v_ssSectionName, Nothing, lssKeyValue)
         If (lsbBuffer Is Nothing) Then
             gProgramTrace.Error( _
@@ -891,7 +891,7 @@ Public Class IniFile
         End If
 
         ' call to GetPrivateProfileString with NULL
-        lssSection = CStr(vbCrLf)
+        lssSection = vbCrLf
         lsbBuffer = ReadBuffer(Nothing, Nothing, lssSection)
         If (lsbBuffer Is Nothing) Then
             gProgramTrace.Error( _

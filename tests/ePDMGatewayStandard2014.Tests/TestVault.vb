@@ -14,7 +14,7 @@ Friend Class TestVault
     Public ReadOnly Parts As IEdmFolder5
 
     Private Shared Function MakeRoot() As String
-        Dim root = Path.Combine(Path.GetTempPath(), "gtw001-tests-" & Guid.NewGuid().ToString("N"))
+        Dim root = Path.Combine(Path.GetTempPath(), "gtw-library-tests-" & Guid.NewGuid().ToString("N"))
         Environment.SetEnvironmentVariable("PDM_VAULT_ROOT", root)
         Return root
     End Function
