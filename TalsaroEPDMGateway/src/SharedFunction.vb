@@ -9,8 +9,8 @@ Friend NotInheritable Class SharedFunction
             ' A disabled launch, or a mode that does not apply to this call, returns True, so not
             ' launching never counts as a failure.
             If _rtcmTaskConfigMng.Configuration.MigrationStartExe Then
-                ' ForEachGeneratedFile launches once per exported file (Filemode True), and OneAtEnd launches
-                ' once when Filemode is False.
+                ' ForEachGeneratedFile launches once per exported file (Filemode True), and OneAtEnd
+                ' launches once when Filemode is False.
                 If _rtcmTaskConfigMng.Configuration.MigrationStartExeType = Gateway.TaskConfigData.enmStartExe.ForEachGeneratedFile Then
                     If Filemode Then
                         Return LaunchExe(_rtcmTaskConfigMng, ePDMGatewayStandard, stPathExport, pathFile)

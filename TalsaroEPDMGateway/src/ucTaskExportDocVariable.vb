@@ -220,8 +220,8 @@ Public Class ucTaskExportDocVariable
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        ' This runs after DoWork, so the ExportDataSheet action wins over the licence check that may have
-        ' enabled the panel.
+        ' This runs after DoWork, so the ExportDataSheet action wins over the licence check that may
+        ' have enabled the panel.
         If rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocAction = enuVdocAction.ExportDataSheet Then Me.Enabled = False
         Me.Refresh()
     End Sub

@@ -1,8 +1,9 @@
 // Stand-in of the licence server "Registrations.Service" that ePDMGatewayStandard2014
-// (clmyCAD.RegistrationsPDM, CheckValidity) and SYVERIOControlsRdWpfTitle (swfAbout) call. The real component cannot be had. This one keeps the
-// encrypted keys it is given (*.Lynkey files in the Registrations folders) and hands them back,
-// but it never grants anything: every product, edition, serial and key is refused (NotValid),
-// and its licence form says so. The licence checks of ePDMGatewayStandard2014 and TalsaroEPDMGateway stay in force.
+// (clmyCAD.RegistrationsPDM, CheckValidity) and SYVERIOControlsRdWpfTitle (swfAbout) call. The real
+// component cannot be had. This one keeps the encrypted keys it is given (*.Lynkey files in the
+// Registrations folders) and hands them back, but it never grants anything: every product, edition,
+// serial and key is refused (NotValid), and its licence form says so. The licence checks of
+// ePDMGatewayStandard2014 and TalsaroEPDMGateway stay in force.
 using System;
 using System.Collections.Generic;
 using System.IO;

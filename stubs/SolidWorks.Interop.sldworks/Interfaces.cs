@@ -1,4 +1,5 @@
-// Stand-in of the CAD program's API: the types and members the callers in ePDMGatewayStandard2014 and TalsaroEPDMGateway use.
+// Stand-in of the CAD program's API: the types and members the callers in ePDMGatewayStandard2014
+// and TalsaroEPDMGateway use.
 // The working classes are in SldWorksClass.cs, Documents.cs and Drawings.cs.
 using System.Runtime.CompilerServices;
 
