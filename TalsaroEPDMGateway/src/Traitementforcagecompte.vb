@@ -85,9 +85,9 @@ Friend Class users : Implements ICloneable
     ''' </summary>
     Public WriteOnly Property SetRight() As String
         Set(ByVal value As String)
-            ' Only exactly "R" gives Read; any other value, including an empty string or Nothing,
-            ' gives ReadWrite.
-            If value = "R" Then
+            ' Only exactly "R W" gives ReadWrite; any other value, including an empty string or
+            ' Nothing, gives Read.
+            If value <> "R W" Then
                 Levelrights = rights.Read
             Else
                 Levelrights = rights.ReadWrite
