@@ -154,7 +154,7 @@ Partial Public Class clStandard
             Dim StopTime As DateTime = DateTime.Now
             StopTime = StopTime.AddMinutes(2)
             Dim EndDateTime As Double = StopTime.ToOADate
-            Dim Processes() As Process = Process.GetProcessesByName("sldbgproc.exe")
+            Dim Processes() As Process = Process.GetProcessesByName("sldbgproc")
             If Processes.Length = 0 Then Exit Sub
             Dim MakeDrawing As Process = Processes(0)
             Do
@@ -184,7 +184,7 @@ Partial Public Class clStandard
         Try
             For Each ThisProcess As Process In Process.GetProcesses
                 ' Compared in lower case, so the name match ignores case.
-                If ThisProcess.ProcessName.ToLower = "sldbgproc.exe" Then
+                If ThisProcess.ProcessName.ToLower = "sldbgproc" Then
                     Return True
                 End If
             Next
