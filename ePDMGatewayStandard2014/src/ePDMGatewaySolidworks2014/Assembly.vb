@@ -218,18 +218,22 @@ Public Class Assembly
 
     ''' <summary>
     ''' Depth-first walk that adds each child before walking into it, so parents always come before
-    ''' their children in the collection.
+    ''' their children in the collection. inLevel comes in as swComponent's level and goes out as the
+    ''' deepest level walked under it.
     ''' </summary>
     Private Sub TraverseComponent(ByRef swComponent As Global.SolidWorks.Interop.sldworks.Component2, ByRef clComponents As Microsoft.VisualBasic.Collection, ByVal blSubLevel As Boolean, ByRef inLevel As Integer)
 
         Dim vChildComp As Array
         vChildComp = CType(swComponent.GetChildren(), Array)
+        Dim inComponentLevel As Integer = inLevel
 
         For Each swChildComp As Global.SolidWorks.Interop.sldworks.Component2 In vChildComp
 
-            If blSubLevel = True Or inLevel = 1 Then
+            If blSubLevel = True Or inComponentLevel = 1 Then
                 clComponents.Add(swChildComp)
-                TraverseComponent(swChildComp, clComponents, blSubLevel, inLevel)
+                Dim inChildLevel As Integer = inComponentLevel + 1
+                TraverseComponent(swChildComp, clComponents, blSubLevel, inChildLevel)
+                If inChildLevel > inLevel Then inLevel = inChildLevel
             End If
 
         Next
