@@ -36,9 +36,9 @@ Partial Public Class frmAttachedFiles
         ' Both radio buttons are set so that exactly one is checked.
         swfcbSearchPDF.Checked = Not Attachedoptions.GenerateFile
         ucfPDFName.TextValue = Attachedoptions.PDFFileName
-        ucfPDFFolder.TextValue = Attachedoptions.PDFFileName
-        ucfName.TextValue = Attachedoptions.PDFFileName
-        ucfFolder.TextValue = Attachedoptions.PDFFileName
+        ucfPDFFolder.TextValue = Attachedoptions.PDFFolder
+        ucfName.TextValue = Attachedoptions.FileName
+        ucfFolder.TextValue = Attachedoptions.Folder
         swftExtentionToCheck.Text = Attachedoptions.ExtentionToCheck
         swfExportInXML.Checked = Attachedoptions.ExportInfoInXMLFile
         swfExportInXML.Checked = Attachedoptions.ExportInfoInXMLFile
@@ -63,9 +63,9 @@ Partial Public Class frmAttachedFiles
         ' checked, GenerateFile is True.
         Attachedoptions.GenerateFile = Not swfcbSearchPDF.Checked
         Attachedoptions.PDFFileName = ucfPDFName.TextValue
-        Attachedoptions.PDFFileName = ucfPDFFolder.TextValue
-        Attachedoptions.PDFFileName = ucfName.TextValue
-        Attachedoptions.PDFFileName = ucfFolder.TextValue
+        Attachedoptions.PDFFolder = ucfPDFFolder.TextValue
+        Attachedoptions.FileName = ucfName.TextValue
+        Attachedoptions.Folder = ucfFolder.TextValue
         Attachedoptions.ExtentionToCheck = swftExtentionToCheck.Text
         Attachedoptions.ExportInfoInXMLFile = swfExportInXML.Checked
         Attachedoptions.ExportInFolder = swfcbExportOutOfVault.Checked
