@@ -1040,9 +1040,12 @@ Public Class Addins_ePDMGateway
                 spTaskFormatExport = Nothing
                 spTaskBOM = Nothing
                 spTaskFilterExport = Nothing
+                spTaskClassesDefinition = Nothing
+                spTaskClassesFolders = Nothing
                 spTaskTransformationXSLT = Nothing
                 spTaskImport = Nothing
                 spTaskImportOptions = Nothing
+                spTaskImportVariable = Nothing
                 spTaskImportAvanced = Nothing
                 spTaskexportdocOptionsEx = Nothing
                 spTaskexportdocOptions = Nothing
