@@ -66,10 +66,16 @@ Partial Friend Class TaskProcessor
     End Function
 
     ''' <summary>
-    ''' Always builds a new BOM document and returns its root, so callers add BOM nodes beside the
-    ''' EPDM_GATEWAY_ACTION marker.
+    ''' Returns the root that callers add BOM nodes to, beside the EPDM_GATEWAY_ACTION marker. With
+    ''' AddToExistingFile and an existing file, that file is reopened, so BOMs are appended.
+    ''' Otherwise a new BOM document is built.
     ''' </summary>
     Private Function SW_CreateXMLBOM(ssExportArticlePath As String) As XmlNode
+        If _rtcmTaskConfigMng.Configuration.AddToExistingFile AndAlso System.IO.File.Exists(ssExportArticlePath) Then
+            _alxmlBOMXML = New XmlManagement
+            _alxmlBOMXML.OpenFile(ssExportArticlePath)
+            Return _alxmlBOMXML.FindNode("EPDM_GATEWAY")
+        End If
         _alxmlBOMXML = New XmlManagement("EPDM_GATEWAY", "1.0", "utf-8", True)
 
         Dim ssRootNode As XmlNode = _alxmlBOMXML.FindNode("EPDM_GATEWAY")

@@ -179,7 +179,7 @@ Partial Friend Class TaskProcessor
                 End If
 
                 If _rtcmTaskConfigMng.Configuration.ImportUseReponseFile Then
-                    If Path.GetFileName(stBOMPath) = Path.GetFileName(stBOMXMLStruct) Then stBOMPath = Path.GetFileName(stBOMPath)
+                    If Path.GetFileName(stBOMPath) = Path.GetFileName(stBOMXMLStruct) Then stBOMXMLStruct = Path.GetFileName(stBOMPath)
                     If Not _rtcmTaskConfigMng.Configuration.ImportPathCheckFolder Is Nothing AndAlso Not String.IsNullOrEmpty(stBOMPath) Then slastfile.Add(New ImportFileInfo With {.stFileImport = AddOnlyKnownExtension(Path.Combine(_rtcmTaskConfigMng.Configuration.ImportPathCheckFolder, stBOMXMLStruct), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension), .fileaParent = fcFieldConverter})
                 End If
 
@@ -188,6 +188,10 @@ Partial Friend Class TaskProcessor
                 If stBOMPath <> "" Then
                     If Not stLastBomPathDone.Contains(AddOnlyKnownExtension(Path.Combine(_rssExportDirectory, stBOMPath), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension)) Then
                         stLastBomPathDone.Add(AddOnlyKnownExtension(Path.Combine(_rssExportDirectory, stBOMPath), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension))
+
+                        If _rtcmTaskConfigMng.Configuration.AddToExistingFile AndAlso File.Exists(stLastBomPathDone.Last) Then
+                            ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, stLastBomPathDone.Last, sFullBOMPath)
+                        End If
                     End If
                 End If
 
@@ -421,7 +425,7 @@ Partial Friend Class TaskProcessor
             Next
         End If
 
-        sxmlArticleRootNode.AppendChild(node_BOM_SW)
+        If node_BOM_SW IsNot Nothing Then sxmlArticleRootNode.AppendChild(node_BOM_SW)
 
         sBom_Items_List = _alxmlBOMXML.oXml.CreateNode(XmlNodeType.Element, "BOM_ITEMS_LIST", "")
         sBOM_SW.AppendChild(sBom_Items_List)

@@ -119,6 +119,23 @@ Public Class ExportJobTests
         Assert.Equal({"BOM1", "BOM2"}, tables.Select(Function(t) t.@name))
         Assert.Equal({"ITEM", "PART", "QTY"}, tables(0).Descendants("BOM_ITEM").First().Elements("FIELD").Select(Function(f) f.@name))
         Assert.Equal({"POS=A", "REF=B-200", "NAME=Bolt", "COUNT=4"}, tables(1).Descendants("BOM_ITEM").Single().Elements("FIELD").Select(Function(f) f.@name & "=" & f.@value))
+
+        ' The parent's header with no variable set, then appended to the file already there.
+        v.Settings.Configuration.ExportSWParent = True
+        Assert.True(v.Export("frame.slddrw"))
+        v.Settings.Configuration.AddToExistingFile = True
+        Assert.True(v.Export("frame.slddrw"))
+        Assert.Equal({"BOM1", "BOM2", "BOM1", "BOM2"}, v.Xml("BOM-frame.xml").Root.Elements("BOM_SW").Select(Function(t) t.@name))
+
+        ' A BOM named into a subfolder, with an answer of the same name and no answer folder.
+        With v.Settings.Configuration
+            .AddToExistingFile = False
+            .BomFileName = "sub/BOM-|I#Name|"
+            .ImportUseReponseFile = True
+            .ImportNameXMLBOM = .BomFileName
+        End With
+        Assert.True(v.Export("frame.slddrw"))
+        Assert.Equal(2, v.Xml("sub/BOM-frame.xml").Root.Elements("BOM_SW").Count())
     End Sub
 
     ' What runs without the CAD program: the drawing's PDF and the models' 3D PDFs copied to
@@ -272,4 +289,5 @@ Public Class ExportJobTests
         Assert.Equal("frame.sldasm=F-300", Numbers(v.Xml("ART-frame.xml")).First())
         Assert.Empty(v.Std.mcPdm.LoadListDocPublication(v.Vault, "Weekly").Configuration.DocPublication_ListFile)
     End Sub
+
 End Class
