@@ -274,14 +274,14 @@ Friend Class clExportDocumentaire
     ''' <summary>
     ''' Reads the chosen folder's files once and applies the old-copy rules to every selected file
     ''' against that same list. Nothing or an empty list means there is nothing to replace. It
-    ''' returns True on every path.
+    ''' returns False as soon as an old copy may not be replaced.
     ''' </summary>
     Private Function CheckExistingFile(ByVal sturiFolder As String, ByRef lstFilesAndFolder As List(Of FileAndParent), ByVal ovdocClass As ClVdoc, ByRef blreplace As Boolean) As Boolean
         Dim ofileInfo As List(Of XmlNode) = ovdocClass.GetFilesByFolder(sturiFolder)
         If ofileInfo Is Nothing Then Return True
         If ofileInfo.Count = 0 Then Return True
         For Each oFileF In lstFilesAndFolder
-            DeleteOldFileByOptions(ofileInfo, oFileF.EpdmFile, oFileF.ParentFolder, blreplace)
+            If DeleteOldFileByOptions(ofileInfo, oFileF.EpdmFile, oFileF.ParentFolder, blreplace) = False Then Return False
         Next
         Return True
     End Function

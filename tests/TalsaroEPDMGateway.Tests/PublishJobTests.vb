@@ -101,6 +101,18 @@ Public Class PublishJobTests
         Assert.True(File.Exists(Path.Combine(Data, "Docs", "New", "plate.sldprt")))
         Dim notification = ServerState().Elements("notification").Single()
         Assert.Equal({"alice@example.com", "Plate ready"}, {notification.@recipients, notification.@subject})
+
+        ' Chosen again when an old copy is refused without asking: the launch stops.
+        With t.Settings.Configuration
+            .TaskExportDoc_VdocActiveNotify = False
+            .TaskExportDoc_EraseFileNoReplaceMessage = True
+        End With
+        DocTask.OnDialog(Sub(f)
+                             Dim d = TryCast(f, swffExportvDoc)
+                             If d Is Nothing Then Return
+                             d.swftvInfo.SelectedNode = d.swftvInfo.Nodes(0).Nodes("Docs").Nodes("New")
+                             d.swfbApply.PerformClick()
+                         End Sub, Sub() Assert.False(t.Launch(t.Rows("plate.sldprt"))))
     End Sub
 
     ' The file goes up into the folder its path pattern names under the space, created on the
