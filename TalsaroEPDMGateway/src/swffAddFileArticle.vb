@@ -181,11 +181,11 @@ Public Class swffAddFileArticle
     End Sub
 
     ''' <summary>
-    ''' When the box is checked every node gets checked. When it is cleared, everything is unchecked
+    ''' When the box is cleared every node gets checked. When it is checked, everything is unchecked
     ''' and then only the top-level nodes are checked again, so children start unchecked.
     ''' </summary>
     Private Sub swfcbCheckChild_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles swfcbCheckChild.CheckedChanged
-        If sender.Checked Then
+        If Not sender.Checked Then
             ' The click handlers ignore sender and e, so Nothing is passed for both.
             Me.swftsmAllCheched_Click(Nothing, Nothing)
         Else

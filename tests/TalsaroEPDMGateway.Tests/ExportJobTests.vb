@@ -290,4 +290,23 @@ Public Class ExportJobTests
         Assert.Empty(v.Std.mcPdm.LoadListDocPublication(v.Vault, "Weekly").Configuration.DocPublication_ListFile)
     End Sub
 
+    ' A launch on one file, with the menu entry on, offers the file's dependencies; the box
+    ' that keeps children unchecked leaves only the file checked.
+    <Fact>
+    Public Sub Launch_OnOneFile_OffersItsDependencies()
+        Dim t As New DocTask()
+        t.Add("frame.sldasm", "<assembly><component path='plate.sldprt' configuration='Default'/></assembly>", "F-1")
+        t.Settings.Configuration.Task_ToolsUsed = TaskConfigData.ToolsName.Export
+        t.Settings.Configuration.AddMenuEntry = True
+        Dim checks As Boolean() = Nothing
+        DocTask.OnDialog(Sub(f)
+                             Dim d = TryCast(f, swffAddFileArticle)
+                             If d Is Nothing Then Return
+                             d.swfcbCheckChild.Checked = False
+                             d.swfcbCheckChild.Checked = True
+                             checks = {d.swftvListDoc.Nodes(0).Checked, d.swftvListDoc.Nodes(0).Nodes(0).Checked}
+                             d.swfbCancel.PerformClick()
+                         End Sub, Sub() Assert.False(t.Launch(t.Rows("frame.sldasm"))))
+        Assert.Equal({True, False}, checks)
+    End Sub
 End Class
