@@ -103,6 +103,9 @@ Partial Friend Class TaskProcessor
                             File.Delete(stFileArticle)
                         End If
                         If _rtcmTaskConfigMng.Configuration.ExportHeadLine = True Then
+                            For Each Head As TaskConfigData.ExportData In _rtcmTaskConfigMng.Configuration.ArticleVariables
+                                stHeaderLine += Head.ERPField + stSeparateur
+                            Next
                             ' GetFomatCSV is passed as the encoding for both the header and
                             ' no-header variants.
                             File.WriteAllText(stFileArticle, stHeaderLine + vbCrLf + stFieldValue, GetFomatCSV)
@@ -147,7 +150,7 @@ Partial Friend Class TaskProcessor
                         For Each Head As TaskConfigData.ExportData In _rtcmTaskConfigMng.Configuration.HeaderBomVariables
                             stHeaderLine += Head.ERPField + stSeparateur
                         Next
-                        String.Concat(stHeaderLine, vbCrLf)
+                        stFieldValue = String.Concat(stHeaderLine, vbCrLf)
                     End If
 
                     EpdmFile = EpdmBom.Epdmfile

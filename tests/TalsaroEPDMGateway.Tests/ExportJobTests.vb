@@ -95,6 +95,10 @@ Public Class ExportJobTests
         Assert.Equal({"F-300;Frame;", "P-100;Plate;", "H-400;Hinge;", "B-200;Bolt;"}, c.Lines("ART-frame.csv"))
         Assert.Equal({"PIECE;frame;001;F-300;", "LIEN;frame;plate;;1;P-100;1;", "LIEN;frame;hinge;001/001;2;H-400;2;",
                       "PIECE;hinge;001;H-400;", "LIEN;hinge;bolt;;2;B-200;2;"}, c.Lines("BOM-frame.csv"))
+        c.Settings.Configuration.ExportHeadLine = True
+        Assert.True(c.Export("frame.sldasm"))
+        Assert.Equal({"Number;Description;", "F-300;Frame;"}, c.Lines("ART-frame.csv").Take(2))
+        Assert.Equal({"Number;", "PIECE;frame;001;F-300;"}, c.Lines("BOM-frame.csv").Take(2))
     End Sub
 
     ' The BOM tables of the drawing, read through the document reader, to CSV and to XML: the
