@@ -653,9 +653,9 @@ Partial Friend Class TaskProcessor
                 End If
             End If
 
-            ' This result replaces boolCheck, so it alone decides the return value of any run that
-            ' gets here.
-            boolCheck = ExportAllArticleMigration(lstFolderMigration, _gliedmFilesAndParents)
+            ' The article export runs even after a failed folder extraction, and that failure
+            ' is kept in the return value.
+            boolCheck = ExportAllArticleMigration(lstFolderMigration, _gliedmFilesAndParents) AndAlso boolCheck
 
             boolCheck = boolCheck
         Catch ex As Exception
