@@ -1034,6 +1034,7 @@ Friend Class clExportDocumentaire
             myStandard.mcIO.CreateFolder(stTempExportFolder)
             Dim ilCount As Integer = lsFilesAndFolder.Count
             oTaskInstance.SetProgressRange(ilCount, 0, myStandard.mcmyCAD.Traduction2("msg246", "", "", "", "", "", ""))
+            cGenerate = New GeneratePDF(rdVault, _redmCmd, myStandard, False)
             stTempFolderPDF = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
             Dim stWindFolderPath As String = ""
 
@@ -1147,6 +1148,8 @@ Friend Class clExportDocumentaire
             End If
 
             If blStatusExport = False Then v_ReturnppoData = lstDataError.ToArray
+            cGenerate.Release(False)
+            cGenerate = Nothing
             Return blStatusExport
 
         Catch ex As Exception
