@@ -190,7 +190,9 @@ Partial Friend Class TaskProcessor
                         stLastBomPathDone.Add(AddOnlyKnownExtension(Path.Combine(_rssExportDirectory, stBOMPath), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension))
 
                         If _rtcmTaskConfigMng.Configuration.AddToExistingFile AndAlso File.Exists(stLastBomPathDone.Last) Then
-                            ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, stLastBomPathDone.Last, sFullBOMPath)
+                            If Not ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, stLastBomPathDone.Last, sFullBOMPath) Then
+                                Throw New ApplicationException(vbTab & vbTab & ePDMGatewayStandard.mcmyCAD.Traduction2("msg181") & sFullBOMPath)
+                            End If
                         End If
                     End If
                 End If
@@ -202,7 +204,9 @@ Partial Friend Class TaskProcessor
 
                         If _rtcmTaskConfigMng.Configuration.AddToExistingFile Then
                             If File.Exists(AddOnlyKnownExtension(Path.Combine(_rssExportDirectory, stArticlePath), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension)) Then
-                                ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, AddOnlyKnownExtension(Path.Combine(_rssExportDirectory, stArticlePath), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension), AddOnlyKnownExtension(Path.Combine(sTempDirectory, Path.GetFileName(stArticlePath)), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension))
+                                If Not ePDMGatewayStandard.mcmyCAD.CopyTempFileInFolderExport(_riedmVault, AddOnlyKnownExtension(Path.Combine(_rssExportDirectory, stArticlePath), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension), AddOnlyKnownExtension(Path.Combine(sTempDirectory, Path.GetFileName(stArticlePath)), ".xml", _rtcmTaskConfigMng.Configuration.ExportListToReplaceExtension)) Then
+                                    Throw New ApplicationException(vbTab & vbTab & ePDMGatewayStandard.mcmyCAD.Traduction2("msg181") & sFullArticlePath)
+                                End If
                             End If
                         End If
                     End If
