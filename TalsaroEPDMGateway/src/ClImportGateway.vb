@@ -1393,6 +1393,7 @@ searchedcasenext:
 
                 Catch ex As Exception
                     AddErrorLog(ePDMGatewayStandard.mcmyCAD.Traduction2("msg043", "", "", "", "", "", "") & flFileToprocess.FullName & "': " & ex.Message & vbNewLine)
+                    blMoveFile = False
                 End Try
             Next
 

@@ -191,6 +191,14 @@ Public Class ImportJobTests
         Assert.Equal(2, bolt.CurrentVersion)
         Assert.False(Directory.Exists(batch))
         Assert.Equal(2, File.ReadAllLines(Path.Combine(Root, "Archive", "Batch1", "PDMGatewayImport.Status")).Length)
+
+        ' A manifest that does not load fails the run, and the folder stays when asked.
+        Dim broken = Path.Combine(Import, "Batch2")
+        Directory.CreateDirectory(broken)
+        File.WriteAllText(Path.Combine(broken, "list.xml"), "<EPDM_GATEWAY>")
+        cfg.TaskImport_NoMoveErrorFile = True
+        Assert.False(Run(cfg))
+        Assert.True(Directory.Exists(broken))
     End Sub
 
     ' Mapping: ERP field names are keys in any case. Two entries for one field stop the import
