@@ -1451,6 +1451,7 @@ searchedcasenext:
                     File.Copy(stSourceFilePath, stFullPathNewFile, True)
                 Catch ex As Exception
                     ePDMGatewayStandard.myCAD_WriteInLog(vbTab & ePDMGatewayStandard.mcmyCAD.Traduction2("msg043.4", "", "", "", "", "", "") & "-> " & ex.Message, False)
+                    Return False
                 End Try
 
             End If
