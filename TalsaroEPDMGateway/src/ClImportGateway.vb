@@ -955,6 +955,7 @@ searchedcasenext:
 
                     End Try
                 End Using
+                SQLConnection.Close()
             End If
 
             Return blResult
