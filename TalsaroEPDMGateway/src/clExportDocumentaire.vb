@@ -1400,11 +1400,10 @@ GetVarConfig:
                                         myStandard.myCAD_WriteInLog(myStandard.myCAD_WriteInLog(myStandard.mcmyCAD.Traduction2("msg291", "", "", "", "", "", ""), False) & rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocDateFormatPDM & myStandard.myCAD_WriteInLog(myStandard.mcmyCAD.Traduction2("msg292", "", "", "", "", "", "") & oattribut.ErpProperty & " = " & ddateCultureSys.ToString, False), False)
                                     End Try
 
-                                    ' The zone is picked by its position in the list returned by
-                                    ' GetSystemTimeZones, so which zone applies depends on the
-                                    ' zones that machine lists. The value is sent in "s" format
-                                    ' followed by "Z", i.e. yyyy-MM-ddTHH:mm:ssZ.
-                                    Dim oTimeZone As TimeZoneInfo = TimeZoneInfo.GetSystemTimeZones()(45)
+                                    ' The date is read in this machine's time zone. The value is
+                                    ' sent in "s" format followed by "Z", i.e.
+                                    ' yyyy-MM-ddTHH:mm:ssZ.
+                                    Dim oTimeZone As TimeZoneInfo = TimeZoneInfo.Local
                                     oVarList.Add(New String() {oattribut.ErpProperty, TimeZoneInfo.ConvertTimeToUtc(ddateCultureSys, oTimeZone).ToString("s") & "Z", "date"})
                                     myStandard.myCAD_WriteInLog("Attribut:" & Regex.Replace(myStandard.mcStrings.RemoveDiacritics(oattribut.ErpProperty.ToLower), "[^A-Za-z0-9]", "") & ", Value:" & ddateCultureSys.ToString & "ConvertToTimezone : " & TimeZoneInfo.ConvertTimeToUtc(ddateCultureSys, oTimeZone).ToString("s") & "Z , Type: date", False)
                                 Catch ex As Exception

@@ -131,7 +131,13 @@ Public Class PublishJobTests
             .TaskExportDoc_VdocActiveRights = True
             .TaskExportDoc_ExportVar = True
             .TaskExportDoc_ListVariables.Add(New TaskConfigData.ExportData("*", "NUMBER", "Number", 0, "", "*"))
+            .TaskExportDoc_ListVariables.Add(New TaskConfigData.ExportData("*", "RELEASED", "Released", 0, "", "*"))
+            .TaskExportDoc_CheckDateTechCenter = True
+            .TaskExportDoc_VarDate = "Released"
         End With
+        Dim vars = t.Folder.GetFile("plate.sldprt").GetEnumeratorVariable("")
+        vars.SetVar("Released", "@", CObj("15/01/2024"))
+        vars.Flush()
         Dim rows = t.Rows("plate.sldprt")
 
         DocTask.OnDialog(Sub(f)
@@ -148,6 +154,8 @@ Public Class PublishJobTests
         Dim state = ServerState()
         Dim doc = state.Elements("item").Single(Function(i) i.@path = "Docs/P-100/plate.sldprt")
         Assert.Equal({"Plate P-100", "part", "P-100"}, {doc.@title, doc.@class, doc.Elements().Single(Function(e) e.@name = "number").@value})
+        ' A date variable goes up as this machine's local date in UTC.
+        Assert.Equal(TimeZoneInfo.ConvertTimeToUtc(New Date(2024, 1, 15)).ToString("s") & "Z", doc.Elements().Single(Function(e) e.@name = "released").@value)
         Dim folder = state.Elements("item").Single(Function(i) i.@path = "Docs/P-100").@id
         Dim alice = state.Elements("user").Single(Function(u) u.@login = "alice@example.com").@id
         Dim group = state.Elements("group").Single(Function(g) g.Elements("member").Any(Function(m) m.@user = alice)).@id
