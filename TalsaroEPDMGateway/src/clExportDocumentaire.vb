@@ -1432,6 +1432,8 @@ GetVarConfig:
 
             Dim fileName As String = ""
             Dim stPathToSend As String = GetFinallyPathToSend(riedmFile, riedmParentFolder, ofieldConvert, fileName)
+            ' A file whose extension is not in the dependency list is sent as it is, without a zip.
+            Dim blSendZip As Boolean = rtcmTaskConfigMng.Configuration.TaskExportDoc_SendAlldependencies AndAlso stPathToSend <> stOldName
             'suppression du ficher si option de remplacement
             If rtcmTaskConfigMng.Configuration.TaskExportDoc_EraseFile AndAlso bversion = False Then
                 ' With EraseFile on and no server versioning, a copy with exactly the same name,
@@ -1443,18 +1445,18 @@ GetVarConfig:
             Dim stFileID As String = ""
             Dim sourcecheckin As Boolean = False
             'Creation du document
-            Dim documentID As String = ovdocClass.CreateDocument(stPathToSend, rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocTimeOut, sourcecheckin, rtcmTaskConfigMng.Configuration.TaskExportDoc_SendAlldependencies, stFileID)
+            Dim documentID As String = ovdocClass.CreateDocument(stPathToSend, rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocTimeOut, sourcecheckin, blSendZip, stFileID)
             ' If the first call reports sourcecheckin, the session is authenticated again and the
             ' upload is tried once more, with no further retry.
             If sourcecheckin = True Then
                 ovdocClass.Authentification()
-                documentID = ovdocClass.CreateDocument(stPathToSend, rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocTimeOut, sourcecheckin, rtcmTaskConfigMng.Configuration.TaskExportDoc_SendAlldependencies, stFileID)
+                documentID = ovdocClass.CreateDocument(stPathToSend, rtcmTaskConfigMng.Configuration.TaskExportDoc_VdocTimeOut, sourcecheckin, blSendZip, stFileID)
             End If
 
             ' An empty document ID, or an empty result ID from AddDocument, means failure.
             If documentID <> "" Then
                 myStandard.myCAD_WriteInLog(myStandard.mcmyCAD.Traduction2("msg289", "", "", "", "", "", "") & stClasseName, False)
-                Dim resultID As String = ovdocClass.AddDocument(documentID, stPathFolderExport, fileName, stTitle, stClasseName, oVarList, lstCollectionName, rtcmTaskConfigMng.Configuration.TaskExportDoc_SeparatorList, stDescription, rtcmTaskConfigMng.Configuration.TaskExportDoc_SendAlldependencies, stFileID)
+                Dim resultID As String = ovdocClass.AddDocument(documentID, stPathFolderExport, fileName, stTitle, stClasseName, oVarList, lstCollectionName, rtcmTaskConfigMng.Configuration.TaskExportDoc_SeparatorList, stDescription, blSendZip, stFileID)
                 If resultID = "" Then Return False
                 URIFile = resultID
             Else
@@ -1529,10 +1531,6 @@ GetVarConfig:
                     fileName = Path.GetFileName(stPrincipaleFile)
                     Return stPrincipaleFile
                 End If
-                ' The first file whose extension is not in the list switches SendAlldependencies
-                ' off in the configuration itself. Later CAD files in the same run are then sent
-                ' without a zip, and CreateDocument and AddDocument receive False too.
-                rtcmTaskConfigMng.Configuration.TaskExportDoc_SendAlldependencies = False
             End If
 
             If rtcmTaskConfigMng.Configuration.TaskExportDoc_RenameFileNameWithExport Then

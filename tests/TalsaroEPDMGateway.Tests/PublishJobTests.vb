@@ -162,5 +162,19 @@ Public Class PublishJobTests
         Assert.Contains(state.Elements("right"), Function(r) r.@group = group AndAlso r.@item = folder AndAlso r.@right = "RW")
         Dim notification = state.Elements("notification").Single()
         Assert.Equal({"alice@example.com", "uri://vdoc/resource/" & doc.@id}, {notification.@recipients, notification.@files})
+
+        ' With the dependencies option, a file outside the CAD list goes up as it is and the CAD
+        ' file after it as its zip.
+        With t.Settings.Configuration
+            .TaskExportDoc_PathDocSpace = "Docs\Deps"
+            .TaskExportDoc_VdocActiveNotify = False
+            .TaskExportDoc_VdocActiveRights = False
+            .TaskExportDoc_SendAlldependencies = True
+        End With
+        rows = t.Rows("notes.txt", "plate.sldprt")
+        Assert.True(t.Launch(rows))
+        Assert.True(t.Run("ProcessExportDocument", rows))
+        Assert.Equal("notes", File.ReadAllText(Path.Combine(Data, "Docs", "Deps", "notes.txt")))
+        Assert.StartsWith("PK", File.ReadAllText(Path.Combine(Data, "Docs", "Deps", "plate.sldprt")))
     End Sub
 End Class
